@@ -1,0 +1,54 @@
+Partial Class frmBackup
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtNotifyEmailTo As System.Windows.Forms.TextBox
+    Friend WithEvents ckNotify As System.Windows.Forms.CheckBox
+    Friend WithEvents gbTaskOccurranceDetail As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlOnce As System.Windows.Forms.Panel
+    Friend WithEvents lblOccursOnce As System.Windows.Forms.Label
+    Friend WithEvents pnlMonthly As System.Windows.Forms.Panel
+    Friend WithEvents optMonthOnDayOfWeek As System.Windows.Forms.RadioButton
+    Friend WithEvents optMonthOnDayOfMonth As System.Windows.Forms.RadioButton
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents pnlDaily As System.Windows.Forms.Panel
+    Friend WithEvents optWeekdays As System.Windows.Forms.RadioButton
+    Friend WithEvents optDailyEvery As System.Windows.Forms.RadioButton
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents udDaily As System.Windows.Forms.NumericUpDown
+    Friend WithEvents pnlWeekly As System.Windows.Forms.Panel
+    Friend WithEvents lblWeeksOn As System.Windows.Forms.Label
+    Friend WithEvents udWeeks As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblEveryWeek As System.Windows.Forms.Label
+    Friend WithEvents ckSaturday As System.Windows.Forms.CheckBox
+    Friend WithEvents ckFriday As System.Windows.Forms.CheckBox
+    Friend WithEvents ckThursday As System.Windows.Forms.CheckBox
+    Friend WithEvents ckWednesday As System.Windows.Forms.CheckBox
+    Friend WithEvents ckTuesday As System.Windows.Forms.CheckBox
+    Friend WithEvents ckMonday As System.Windows.Forms.CheckBox
+    Friend WithEvents ckSunday As System.Windows.Forms.CheckBox
+    Friend WithEvents gbTaskOccurs As System.Windows.Forms.GroupBox
+    Friend WithEvents optOccursComputerStarts As System.Windows.Forms.RadioButton
+    Friend WithEvents optOccursMonthly As System.Windows.Forms.RadioButton
+    Friend WithEvents optOccursWeekly As System.Windows.Forms.RadioButton
+    Friend WithEvents optOccursDaily As System.Windows.Forms.RadioButton
+    Friend WithEvents optOccursOnce As System.Windows.Forms.RadioButton
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents gbEmailSenderInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtNotifySender As System.Windows.Forms.TextBox
+    Friend WithEvents gbEmailServerInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdNotifyTestOutbound As System.Windows.Forms.Button
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txtNotifyPassword As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents txtNotifyUserName As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents txtNotifyOutboundServer As System.Windows.Forms.TextBox
+    Friend WithEvents txtNotifyOutboundPort As System.Windows.Forms.TextBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents cboFileName6 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboFileName3 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboFileName5 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboFileName1 As System.Windows.Forms.ComboBox
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmBackup
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cboFileName4 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboFileName2 As System.Windows.Forms.ComboBox
+    Friend WithEvents lblExampleBackupFileName As System.Windows.Forms.Label
+    Friend WithEvents lblExampleZipFileName As System.Windows.Forms.Label
+    Friend WithEvents cboZipName4 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboZipName2 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents cboZipName6 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboZipName3 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboZipName5 As System.Windows.Forms.ComboBox
+    Friend WithEvents cboZipName1 As System.Windows.Forms.ComboBox
+    Friend WithEvents tabMaintain As System.Windows.Forms.TabPage
+    Friend WithEvents gbRemoveRemote As System.Windows.Forms.GroupBox
+    Friend WithEvents optRemoveNumberofDaysOld As System.Windows.Forms.RadioButton
+    Friend WithEvents optRemoveNumberofCopies As System.Windows.Forms.RadioButton
+    Friend WithEvents ckMaintainRemoveFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents gbRemoveLocal As System.Windows.Forms.GroupBox
+    Friend WithEvents udRemoveAltDays As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udRemoveAltCopies As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents optRemoveAltNumberofDaysOld As System.Windows.Forms.RadioButton
+    Friend WithEvents optRemoveAltNumberofCopies As System.Windows.Forms.RadioButton
+    Friend WithEvents ckMaintainRemoveAlternateFiles As System.Windows.Forms.CheckBox
+    Friend WithEvents udRemoveDays As System.Windows.Forms.NumericUpDown
+    Friend WithEvents udRemoveCopies As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtNotifyEmailSubject As System.Windows.Forms.TextBox
+    Friend WithEvents gbTaskRunOptions As System.Windows.Forms.GroupBox
+    Friend WithEvents optRunUsingCredentials As System.Windows.Forms.RadioButton
+    Friend WithEvents optRunIfLoggedIn As System.Windows.Forms.RadioButton
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents txtSTPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtSTUserName As System.Windows.Forms.TextBox
+    Friend WithEvents gbTaskStartsOn As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdPickDate1 As System.Windows.Forms.Button
+    Friend WithEvents txtTaskStartDate As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents lblTaskEndsOn As System.Windows.Forms.Label
+    Friend WithEvents lblTaskStartsOn As System.Windows.Forms.Label
+    Friend WithEvents cmdPickDate2 As System.Windows.Forms.Button
+    Friend WithEvents txtTaskEndsOn As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents cdlLocalFolder As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents cdlRemoteFolder As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents lstFTPTest As System.Windows.Forms.ListBox
+    Friend WithEvents lblConfirmPassword As System.Windows.Forms.Label
+    Friend WithEvents lblZipPassword As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,62 @@
+Partial Class frmEligibility
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtINS As System.Windows.Forms.TextBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents cmdLookupPrv As System.Windows.Forms.Button
+    Friend WithEvents txtPRV As System.Windows.Forms.TextBox
+    Friend WithEvents lblSBR As System.Windows.Forms.Label
+    Friend WithEvents cmdLookupSbr As System.Windows.Forms.Button
+    Friend WithEvents txtSBR As System.Windows.Forms.TextBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents lblInsuranceName As System.Windows.Forms.Label
+    Friend WithEvents lblProviderName As System.Windows.Forms.Label
+    Friend WithEvents lblSubscriberName As System.Windows.Forms.Label
+    Friend WithEvents gbSubscriber As System.Windows.Forms.GroupBox
+    Friend WithEvents txtSBRState As System.Windows.Forms.TextBox
+    Friend WithEvents txtSBRZip As System.Windows.Forms.TextBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents txtSBRA2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents txtSBRCity As System.Windows.Forms.TextBox
+    Friend WithEvents txtSBRA1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents txtSBRDOB As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents cboSBRSex As System.Windows.Forms.ComboBox
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents txtSBRMI As System.Windows.Forms.TextBox
+    Friend WithEvents txtSBRFName As System.Windows.Forms.TextBox
+    Friend WithEvents txtSBRLName As System.Windows.Forms.TextBox
+    Friend WithEvents gbINS As System.Windows.Forms.GroupBox
+    Friend WithEvents txtPayerID As System.Windows.Forms.TextBox
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents txtInsuranceName As System.Windows.Forms.TextBox
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents txtInsuranceID As System.Windows.Forms.TextBox
+    Friend WithEvents txtGroupNumber As System.Windows.Forms.TextBox
+    Friend WithEvents lblPatientName As System.Windows.Forms.Label
+    Friend WithEvents cmdLookupPt As System.Windows.Forms.Button
+    Friend WithEvents txtPAT As System.Windows.Forms.TextBox
+    Friend WithEvents cmdRemove As System.Windows.Forms.Button
+    Friend WithEvents cmdAdd As System.Windows.Forms.Button
+    Friend WithEvents optInsuredIsGuarantor As System.Windows.Forms.RadioButton
+    Friend WithEvents optInsuredIsPatient As System.Windows.Forms.RadioButton
+    Friend WithEvents lblInsuredIs As System.Windows.Forms.Label
+    Friend WithEvents picPAT As System.Windows.Forms.PictureBox
+    Friend WithEvents picINS As System.Windows.Forms.PictureBox
+    Friend WithEvents picPRV As System.Windows.Forms.PictureBox
+    Friend WithEvents picSBR As System.Windows.Forms.PictureBox
+    Friend WithEvents txtIssueDate As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents cmdSetupEligibility As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents lblCarrier As System.Windows.Forms.Label
+    Friend WithEvents txtCarrier As System.Windows.Forms.TextBox
+    Friend WithEvents lblSTSE As System.Windows.Forms.Label
+
+    Friend WithEvents colPractice As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPatient As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class

@@ -1,0 +1,60 @@
+Partial Class frmEligibility
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents colCPTM1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCPTM2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colCPTDelete As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents cboJobSchedule As System.Windows.Forms.ComboBox
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents udResultsLater As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents lblNextAppt As System.Windows.Forms.Label
+    Friend WithEvents lblNextAppointment As System.Windows.Forms.Label
+    Friend WithEvents tbrApptResults As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdDeleteRows As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tabAgent As System.Windows.Forms.TabPage
+    Friend WithEvents splitPSSAgent As System.Windows.Forms.SplitContainer
+    Friend WithEvents lblWhatisPSSAgent As System.Windows.Forms.Label
+    Friend WithEvents gbPSSAgentSettings As System.Windows.Forms.GroupBox
+    Friend WithEvents lblLogLevelDescription As System.Windows.Forms.Label
+    Friend WithEvents cmdSaveAgentSettingsChanges As System.Windows.Forms.Button
+    Friend WithEvents lblCPU As System.Windows.Forms.Label
+    Friend WithEvents lblLastCheck As System.Windows.Forms.Label
+    Friend WithEvents udLogLevel As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents udInterval As System.Windows.Forms.NumericUpDown
+    Friend WithEvents tabAgentTables As System.Windows.Forms.TabControl
+    Friend WithEvents tabAgentLog As System.Windows.Forms.TabPage
+    Friend WithEvents tbrAgentLog As System.Windows.Forms.ToolStrip
+    Friend WithEvents cboShowLast As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents cmdRefreshAgentLog As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tabAgentJobs As System.Windows.Forms.TabPage
+    Friend WithEvents flxAgentLog As System.Windows.Forms.DataGridView
+    Friend WithEvents lblShowLast As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents flxAgentJobs As System.Windows.Forms.DataGridView
+    Friend WithEvents tbrAgentJobs As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdRefreshAgentJobs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents colAgentJobUID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentJobType As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentJobDatabase As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentJobID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentJobLastRun As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentJobNextRun As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentLogDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentLogCPU As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentLogUser As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colAgentLogNote As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents tabFilter As System.Windows.Forms.TabPage
+    Friend WithEvents cboProvider As System.Windows.Forms.ComboBox
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents lblSpecialty As System.Windows.Forms.Label
+    Friend WithEvents cmdRemoveSpecialty As System.Windows.Forms.Button
+    Friend WithEvents lstJobSpecialties As System.Windows.Forms.ListBox
+    Friend WithEvents cmdAddSpecialty As System.Windows.Forms.Button
+    Friend WithEvents cboJobSpecialties As System.Windows.Forms.ComboBox
+
+End Class

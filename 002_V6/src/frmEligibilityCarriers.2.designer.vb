@@ -1,0 +1,63 @@
+Partial Class frmEligibilityCarriers
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ckCompressP As System.Windows.Forms.CheckBox
+    Friend WithEvents txtEncryptP As System.Windows.Forms.TextBox
+    Friend WithEvents ckRenameP As System.Windows.Forms.CheckBox
+    Friend WithEvents ckEncryptP As System.Windows.Forms.CheckBox
+    Friend WithEvents tabCarrierOptions As System.Windows.Forms.TabControl
+    Friend WithEvents tabGeneral As System.Windows.Forms.TabPage
+    Friend WithEvents lblTPID As System.Windows.Forms.Label
+    Friend WithEvents txtTPID As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents cboTestProd As System.Windows.Forms.ComboBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtContactEmail As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtSubmitterID As System.Windows.Forms.TextBox
+    Friend WithEvents txtContactPhone As System.Windows.Forms.TextBox
+    Friend WithEvents txtBillingContact As System.Windows.Forms.TextBox
+    Friend WithEvents txtSubmitterFirstName As System.Windows.Forms.TextBox
+    Friend WithEvents txtSubmitterLastName As System.Windows.Forms.TextBox
+    Friend WithEvents txtCarrierContactNumber As System.Windows.Forms.TextBox
+    Friend WithEvents txtCarrierNickName As System.Windows.Forms.TextBox
+    Friend WithEvents txtCarrierName As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents TabXmit As System.Windows.Forms.TabPage
+    Friend WithEvents pnlWeb As System.Windows.Forms.Panel
+    Friend WithEvents txtWebPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtWebUserName As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents txtWebAddress As System.Windows.Forms.TextBox
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents pnlDialup As System.Windows.Forms.Panel
+    Friend WithEvents cboPortSpeed As System.Windows.Forms.ComboBox
+    Friend WithEvents txtBBSLogin As System.Windows.Forms.TextBox
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents cboBBSScript As System.Windows.Forms.ComboBox
+    Friend WithEvents txtBBSPassword As System.Windows.Forms.TextBox
+    Friend WithEvents txtBBSPhone As System.Windows.Forms.TextBox
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents cboModemName As System.Windows.Forms.ComboBox
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents txtBBSAlternatePW As System.Windows.Forms.TextBox
+    Friend WithEvents cboTerminalEmulation As System.Windows.Forms.ComboBox
+    Friend WithEvents cboFileXFerProtocol As System.Windows.Forms.ComboBox
+    Friend WithEvents pnlFTP As System.Windows.Forms.Panel
+
+End Class

@@ -1,0 +1,55 @@
+Partial Class frmMail
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents PreviewSplitPanel As System.Windows.Forms.SplitContainer
+    Friend WithEvents tvwFolders As System.Windows.Forms.TreeView
+    Friend WithEvents tbrFolders As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdAddFolder As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdEditFolder As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdRemoveFolder As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbrReports As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdRead As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdMark As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdAddMail As System.Windows.Forms.ToolStripButton
+    Friend WithEvents imgFolders As System.Windows.Forms.ImageList
+    Friend WithEvents mnuReports As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnuFolders As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoveFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReadMail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMarkMail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDeleteMail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddMail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCheckMail2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuView As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuShowPreviewPane As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtSearchFor As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents mnuCheckMail As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents cdlOpenFile As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents cmdCollapseAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdExpandAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ctxMail As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ctxFolders As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuAddFolder2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReadMail2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMarkMail2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDeleteMail2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddMail2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditFolder2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDeleteFolder2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tmrloadReports As System.Windows.Forms.Timer
+    Friend WithEvents tmrImportNewReports As System.Windows.Forms.Timer
+    Friend WithEvents tmrSearch As System.Windows.Forms.Timer
+    Friend WithEvents cdlExportFile As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents cmdPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents rtb As TXTextControl.TextControl
+    Friend WithEvents mnuMailRules As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdMarkUnread As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuEditNote As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSendToFolder As System.Windows.Forms.ToolStripMenuItem
+End Class

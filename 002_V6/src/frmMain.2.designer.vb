@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ContentsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IndexToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SearchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAbout As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
+    Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
+    Friend WithEvents tbrMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
+    Friend WithEvents cmdProcessNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoteAssistance As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCheckForUpdates As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdProcessHold As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdProcessPrevious As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdOptions As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdCarrierSettings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdMail As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdERAs As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuClaims As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReports As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdERAReasonCodes As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdLicensing As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuHome As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdERAOptions As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdPractices As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuERAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdSend As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdFTP As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdTerminal As System.Windows.Forms.ToolStripButton
+    Friend WithEvents progBarDownload As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents cmdExit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tmrChecknew As System.Windows.Forms.Timer
+    Friend WithEvents cmdMailStatusCodes As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdReports As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdBackup As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents mnuBackupLog As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEligibility As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdEligibility As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdEligibilitySetup As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdEligibilityFTP As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tmrAutoRunTasks As System.Windows.Forms.Timer
+    Friend WithEvents cmdUsers As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdUserGroups As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdChangePassword As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tmrUpgrade As System.Windows.Forms.Timer
+    Friend WithEvents cmdReportsProAdmin As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbrClaims As System.Windows.Forms.ToolStrip
+    Friend WithEvents tbrERAs As System.Windows.Forms.ToolStrip
+End Class
