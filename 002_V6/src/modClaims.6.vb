@@ -143,7 +143,6 @@ Module modClaims
 
     Public iBookmark As Long
 
-    Public strErrorFoundArray() As String
 
     ''' <summary>
     ''' Advances iRawDataRow to the next row whose EXCLUDED is null, then points iMxRow at the first

@@ -1,0 +1,1 @@
+namespace CommStudio.Connections { public class Connection { } }
