@@ -837,7 +837,7 @@ namespace TransferStudio
 	/// The five header bytes: the type, then four bytes that hold either a position (little-endian)
 	/// or the flags Flag3..Flag0.
 	/// </summary>
-	class ZModemHeader
+	partial class ZModemHeader
 	{
 		private byte[] data;
 

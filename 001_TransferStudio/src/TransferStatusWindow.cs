@@ -237,7 +237,7 @@ namespace TransferStudio
 			// 
 			// imageList
 			// 
-			this.imageList.ImageStream = ((System.Windows.Forms.ImageListStreamer)(resources.GetObject("imageList.ImageStream")));
+			TransferStatusImages.Fill(this.imageList);
 			this.imageList.TransparentColor = System.Drawing.Color.Transparent;
 			this.imageList.Images.SetKeyName(0, "");
 			this.imageList.Images.SetKeyName(1, "");
@@ -246,7 +246,7 @@ namespace TransferStudio
 			// 
 			// icon
 			// 
-			this.icon.Image = ((System.Drawing.Image)(resources.GetObject("icon.Image")));
+			this.icon.Image = this.imageList.Images[0];
 			this.icon.Location = new System.Drawing.Point(13, 17);
 			this.icon.Name = "icon";
 			this.icon.Size = new System.Drawing.Size(32, 32);
@@ -395,7 +395,7 @@ namespace TransferStudio
 		private void transfer_EndFile(object sender, Transfer2.EndFileEventArgs e)
 		{
 			// If the transfer was successfull
-			if (e.FileStatus == TransferFileStatus.Success)
+			if (e.FileStatus == TransferFileStatus.Completed)
 			{
 				// Save the filename of the file that was transfered so we can open it later
 				this.lastFileTransferred = transfer.LocalFilename;

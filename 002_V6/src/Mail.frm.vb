@@ -256,7 +256,7 @@ Partial Public Class frmMail
                                         End If
                                     ElseIf IsDate(System.IO.File.GetLastWriteTime(astrZipEntries(x))) Then
                                         If CDate(System.IO.File.GetLastWriteTime(astrZipEntries(x))) >= CDate("01/01/1800") And CDate(System.IO.File.GetLastWriteTime(astrZipEntries(x))) <= CDate("12/31/9999") Then
-                                            .AddWithValue("@ReportDate", fInfo.LastWriteTime)
+                                            .AddWithValue("@ReportDate", System.IO.File.GetLastWriteTime(astrZipEntries(x)))
                                         Else
                                             .AddWithValue("@ReportDate", Today)
                                         End If

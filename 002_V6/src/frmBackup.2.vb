@@ -17,7 +17,7 @@ Partial Public Class frmBackup
     ''' cleared that flag, "Cancel" stays put, and "No" drops the edits by refilling from the next
     ''' row.
     ''' </summary>
-    Private Sub cmdNext_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub cmdNext_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles cmdNext.Click
         If cmdSave.Enabled Then
             Select Case MsgBox("You have made changes to this record. Would you like to save first?", vbYesNoCancel, "Save changes?")
                 Case MsgBoxResult.Yes
@@ -41,7 +41,7 @@ Partial Public Class frmBackup
     ''' <summary>
     ''' Same save prompt and rules as cmdNext_Click, moving one row back.
     ''' </summary>
-    Private Sub cmdPrev_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub cmdPrev_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles cmdPrev.Click
         If cmdSave.Enabled Then
             Select Case MsgBox("You have made changes to this record. Would you like to save first?", vbYesNoCancel, "Save changes?")
                 Case MsgBoxResult.Yes
@@ -61,8 +61,53 @@ Partial Public Class frmBackup
         End If
     End Sub
 
-    Private Sub cmdSave_Click(eventSender As System.Object, eventArgs As System.EventArgs)
+    Private Sub cmdSave_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles cmdSave.Click
         SaveFields()
+    End Sub
+
+    ''' <summary>
+    ''' The save prompt of cmdNext_Click: False when the user cancels or the save fails.
+    ''' </summary>
+    Private Function OkToLeaveRecord() As Boolean
+        If cmdSave.Enabled Then
+            Select Case MsgBox("You have made changes to this record. Would you like to save first?", vbYesNoCancel, "Save changes?")
+                Case MsgBoxResult.Yes
+                    SaveFields()
+                    If cmdSave.Enabled = True Then Return False
+                Case MsgBoxResult.Cancel
+                    Return False
+            End Select
+        End If
+        Return True
+    End Function
+
+    Private Sub cmdFirst_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdFirst.Click
+        If Not OkToLeaveRecord() Then Exit Sub
+        If tblData.Rows.Count > 0 Then
+            iCurrentRow = 0
+            FillFields()
+        End If
+    End Sub
+
+    Private Sub cmdLast_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdLast.Click
+        If Not OkToLeaveRecord() Then Exit Sub
+        If tblData.Rows.Count > 0 Then
+            iCurrentRow = tblData.Rows.Count - 1
+            FillFields()
+        End If
+    End Sub
+
+    Private Sub cmdNew_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdNew.Click
+        If Not OkToLeaveRecord() Then Exit Sub
+        ClearFields()
+    End Sub
+
+    Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDelete.Click
+        Throw New NotImplementedException("Backup: delete a job")
+    End Sub
+
+    Private Sub cmdLookup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdLookup.Click
+        Throw New NotImplementedException("Backup: look up a job")
     End Sub
 
     Private Sub frmBackup_Load(sender As System.Object, e As EventArgs) Handles MyBase.Load

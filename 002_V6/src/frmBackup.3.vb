@@ -119,6 +119,7 @@ Partial Public Class frmBackup
             If ckThursday.Checked = True Then sTemp = sTemp & "H"
             If ckFriday.Checked = True Then sTemp = sTemp & "F"
             If ckSaturday.Checked = True Then sTemp = sTemp & "S"
+            rAdd.Item("WeeklyWeekdays") = sTemp
             If optMonthOnDayOfWeek.Checked = True Then
                 rAdd.Item("MonthlyOpt") = 1        'Day of week in month
             Else
@@ -278,6 +279,7 @@ Partial Public Class frmBackup
             If ckThursday.Checked = True Then sTemp = sTemp & "H"
             If ckFriday.Checked = True Then sTemp = sTemp & "F"
             If ckSaturday.Checked = True Then sTemp = sTemp & "S"
+            tblData.Rows(iCurrentRow).Item("WeeklyWeekdays") = sTemp
             If optMonthOnDayOfWeek.Checked = True Then
                 tblData.Rows(iCurrentRow).Item("MonthlyOpt") = 1        'Day of week in month
             Else
@@ -311,14 +313,14 @@ Partial Public Class frmBackup
             tblData.Rows(iCurrentRow).Item("FTPType") = cboFTPType.SelectedIndex
             tblData.Rows(iCurrentRow).Item("FTPAlgorythm") = cboKeyAlgorithm.SelectedIndex
             tblData.Rows(iCurrentRow).Item("FTPAddress") = txtFTPAddress.Text
-            tblData.Rows(iCurrentRow).Item("FTPPort") = txtFTPPort.Text
+            If IsNumeric(txtFTPPort.Text) Then tblData.Rows(iCurrentRow).Item("FTPPort") = txtFTPPort.Text Else tblData.Rows(iCurrentRow).Item("FTPPort") = 22
             tblData.Rows(iCurrentRow).Item("FTPUser") = txtFTPUser.Text
             tblData.Rows(iCurrentRow).Item("FTPPassword") = txtFTPPassword.Text
             tblData.Rows(iCurrentRow).Item("FTPUploadPath") = txtFTPUploadPath.Text
 
             tblData.Rows(iCurrentRow).Item("Notify") = ckNotify.Checked
             tblData.Rows(iCurrentRow).Item("NotifyOutboundServer") = txtNotifyOutboundServer.Text
-            tblData.Rows(iCurrentRow).Item("NotifyPort") = txtNotifyOutboundPort.Text
+            If IsNumeric(txtNotifyOutboundPort.Text) Then tblData.Rows(iCurrentRow).Item("NotifyPort") = txtNotifyOutboundPort.Text Else tblData.Rows(iCurrentRow).Item("NotifyPort") = 25
             tblData.Rows(iCurrentRow).Item("NotifyOutboundUser") = txtNotifyUserName.Text
             tblData.Rows(iCurrentRow).Item("NotifyOutboundPassword") = txtNotifyPassword.Text
             tblData.Rows(iCurrentRow).Item("NotifySender") = txtNotifySender.Text

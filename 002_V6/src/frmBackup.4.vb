@@ -6,11 +6,11 @@ Partial Public Class frmBackup
 
 
     ''' <summary>
-    ''' Checks the step held in iCurrentTab and stops at the first problem found, with a message for
+    ''' Checks the step given by iWhichTab and stops at the first problem found, with a message for
     ''' it. Steps with nothing to check, or whose feature is switched off, return True.
     ''' </summary>
     Private Function VerifyTabContents(ByVal iWhichTab As Integer) As Boolean
-        Select Case iCurrentTab
+        Select Case iWhichTab
             Case 0
                 'Ensure at least one backup
                 If optBackupSelected.Checked And lstDatabases.CheckedItems.Count = 0 Then
@@ -221,7 +221,7 @@ Partial Public Class frmBackup
     ''' text is a substring of sInvalidFileNameCharacters.
     ''' </summary>
     Private Function CheckCharacters(ByVal sInput As String) As Boolean
-        If sInvalidFileNameCharacters.IndexOf(sInput) > -1 Then
+        If sInput <> "" AndAlso sInvalidFileNameCharacters.IndexOf(sInput) > -1 Then
             MsgBox("A filename cannot contain any of the following characters:" & vbCrLf & "\ / : * ?   < > |", vbOKOnly, "Invalid Character Detected")
             Return False
         Else
@@ -321,7 +321,7 @@ Partial Public Class frmBackup
         cmdSave.Enabled = True
     End Sub
 
-    Private Sub ckBackuptoMultipleFiles_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ckBackuptoMultipleFiles_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ckBackuptoMultipleFiles.CheckedChanged
         If ckBackuptoMultipleFiles.Checked = True And blnProMode = False Then
             MsgBox("The feature you are trying to use is available only to those who have purchased a license for Backup Pro for Lytec. Please contact your SELRABEX Software Suite Reseller for details")
             ckBackuptoMultipleFiles.Checked = False

@@ -73,7 +73,7 @@ Partial Public Class frmBackup
         End If
         cmdSave.Enabled = True
     End Sub
-    Private Sub cmdBrowseRemoteDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdBrowseRemoteDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowseRemoteDir.Click
         If txtRemoteDir.Text <> "" Then
             ' The dialog is pre-pointed only at a folder that exists; otherwise it keeps whatever
             ' SelectedPath it already had.
@@ -360,35 +360,35 @@ Partial Public Class frmBackup
         blnScheduledTaskChanged = True
         cmdSave.Enabled = True
     End Sub
-    Private Sub cmdLookupMonthlyMonths_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdLookupMonthlyMonths_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLookupMonthlyMonths.Click
         ' gloListboxTextbox tells frmCheckedListBox which text box receives the picked values. It
         ' must be assigned before ShowDialog, and it is overwritten by each lookup button.
         gloListboxTextbox = txtMonthlyMonths
         frmCheckedListBox.ShowDialog()
     End Sub
-    Private Sub cmdLookupMonthlyDays_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdLookupMonthlyDays_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLookupMonthlyDays.Click
         ' Opening the day picker also selects the day-of-month mode, so the chosen days match the
         ' active monthly option.
         optMonthOnDayOfMonth.Checked = True
         gloListboxTextbox = txtMonthlyDays
         frmCheckedListBox.ShowDialog()
     End Sub
-    Private Sub cmdLookupMonthlyWeeknumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdLookupMonthlyWeeknumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLookupMonthlyWeeknumber.Click
         ' The week-number and weekday pickers both belong to the day-of-week mode, so either one
         ' selects that mode first.
         optMonthOnDayOfWeek.Checked = True
         gloListboxTextbox = txtMonthlyWeeks
         frmCheckedListBox.ShowDialog()
     End Sub
-    Private Sub cmdLookupMonthlyWeekdays_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdLookupMonthlyWeekdays_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdLookupMonthlyWeekdays.Click
         optMonthOnDayOfWeek.Checked = True
         gloListboxTextbox = txtMonthlyWeekdays
         frmCheckedListBox.ShowDialog()
     End Sub
-    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
-    Private Sub ckSchedule_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ckSchedule_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckSchedule.CheckedChanged
         If ckSchedule.Checked Then
             ' The target computer is always this machine when scheduling is on, and it is cleared
             ' when scheduling is off.
@@ -418,7 +418,7 @@ Partial Public Class frmBackup
     Private Sub lstDatabases_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstDatabases.ItemCheck
         cmdSave.Enabled = True
     End Sub
-    Private Sub ckAppend_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ckAppend_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckAppend.CheckedChanged
         cmdSave.Enabled = True
     End Sub
     Private Sub optRunIfLoggedIn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optRunIfLoggedIn.CheckedChanged
@@ -440,23 +440,23 @@ Partial Public Class frmBackup
         blnScheduledTaskChanged = True
         cmdSave.Enabled = True
     End Sub
-    Private Sub tmStart_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tmStart_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmStart.ValueChanged
         blnScheduledTaskChanged = True
         cmdSave.Enabled = True
     End Sub
-    Private Sub txtMonthlyMonths_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtMonthlyMonths_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMonthlyMonths.TextChanged
         blnScheduledTaskChanged = True
         cmdSave.Enabled = True
     End Sub
-    Private Sub txtMonthlyDays_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtMonthlyDays_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMonthlyDays.TextChanged
         blnScheduledTaskChanged = True
         cmdSave.Enabled = True
     End Sub
-    Private Sub txtMonthlyWeeks_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtMonthlyWeeks_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMonthlyWeeks.TextChanged
         blnScheduledTaskChanged = True
         cmdSave.Enabled = True
     End Sub
-    Private Sub txtMonthlyWeekdays_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtMonthlyWeekdays_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtMonthlyWeekdays.TextChanged
         blnScheduledTaskChanged = True
         cmdSave.Enabled = True
     End Sub
@@ -518,19 +518,19 @@ Partial Public Class frmBackup
     Private Sub optCompressMultipleZipFile_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optCompressMultipleZipFile.CheckedChanged
         cmdSave.Enabled = True
     End Sub
-    Private Sub ckCompressAppend_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ckCompressAppend_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckCompressAppend.CheckedChanged
         cmdSave.Enabled = True
     End Sub
     Private Sub txtCompressPassword_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCompressPassword.TextChanged
         cmdSave.Enabled = True
     End Sub
-    Private Sub txtCompressPassword2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtCompressPassword2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCompressPassword2.TextChanged
         cmdSave.Enabled = True
     End Sub
     Private Sub ckCompressRemoveOriginalFiles_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ckCompressRemoveOriginalFiles.CheckedChanged
         cmdSave.Enabled = True
     End Sub
-    Private Sub txtRemoteDir_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRemoteDir_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRemoteDir.TextChanged
         cmdSave.Enabled = True
     End Sub
     Private Sub txtCopyFolderName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCopyFolderName.TextChanged
@@ -620,6 +620,18 @@ Partial Public Class frmBackup
     End Sub
     Private Sub udRemoveAltDays_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udRemoveAltDays.ValueChanged
         cmdSave.Enabled = True
+    End Sub
+    Private Sub optRemoveNumberofDaysOld_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optRemoveNumberofDaysOld.CheckedChanged
+        cmdSave.Enabled = True
+    End Sub
+    Private Sub txtDescription_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDescription.TextChanged
+        cmdSave.Enabled = True
+    End Sub
+    Private Sub txtNotifyEmailsOnError_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNotifyEmailsOnError.TextChanged
+        cmdSave.Enabled = True
+    End Sub
+    Private Sub cmdPickDate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPickDate1.Click, cmdPickDate2.Click
+        Throw New NotImplementedException("Backup: pick a schedule date")
     End Sub
     ''' <summary>
     ''' Sends one fixed test message. Every field is checked before any connection is opened, and

@@ -219,11 +219,11 @@ Partial Public Class frmBackup
             'loop thru the filenames
             For i = 0 To UBound(sFilenames)
                 'does it exist
-                If IO.File.Exists(sFilenames(i).ToString) Then
+                If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString) Then
                     lstCurrentActivity.Items.Add("Removing Prior SQL Backup file: " & sFilenames(i).ToString)
                     lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
                     'yes, so delete it
-                    IO.File.Delete(sFilenames(i).ToString)
+                    IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString)
                 End If
             Next
         End If
@@ -558,10 +558,11 @@ Partial Public Class frmBackup
                 'we're going to delete any files from SQL and the actual directory that are older than the day count
                 'create our sql statement and then save the actual date offset
                 If IsNumeric(dtPrimaryRow("RemoveBackupDayCount")) = True Then
-                    sSelect = "Select * from Backup_Files WHERE Backup_Run <=@CompareDate"
+                    sSelect = "Select * from Backup_Files WHERE Backup_Run <=@CompareDate AND Backup_UID = @JobID"
 
                     Using cmdSelect As New SqlClient.SqlCommand(sSelect, cnSQL)
                         cmdSelect.Parameters.AddWithValue("@CompareDate", Today().AddDays(dtPrimaryRow("RemoveBackupDayCount") * -1))
+                        cmdSelect.Parameters.AddWithValue("@JobID", iBackupUID)
                         Try
                             Using rdr As SqlClient.SqlDataReader = cmdSelect.ExecuteReader
                                 While rdr.Read
@@ -587,9 +588,10 @@ Partial Public Class frmBackup
                             asBackupErrors(UBound(asBackupErrors)) = lstCurrentActivity.Items(lstCurrentActivity.Items.Count - 1)
                         End Try
                     End Using
-                    sSelect = "DELETE from Backup_Files WHERE Backup_Run <=@CompareDate"
+                    sSelect = "DELETE from Backup_Files WHERE Backup_Run <=@CompareDate AND Backup_UID = @JobID"
                     Using cmdDeleteRows As New SqlClient.SqlCommand(sSelect, cnSQL)
                         cmdDeleteRows.Parameters.AddWithValue("@CompareDate", Today().AddDays(dtPrimaryRow("RemoveBackupDayCount") * -1))
+                        cmdDeleteRows.Parameters.AddWithValue("@JobID", iBackupUID)
                         Try
                             cmdDeleteRows.ExecuteNonQuery()
                         Catch ex As Exception

@@ -56,7 +56,7 @@ Partial Public Class frmBackup
         Loop
     End Function
 
-    Private Sub cmdRunNow_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdRunNow_Click(sender As Object, e As System.EventArgs) Handles cmdRunNow.Click
         Dim iRetVal As Integer = 0
 
         ' An enabled Save button means the form holds unsaved edits, and the run would use the
@@ -101,12 +101,12 @@ Partial Public Class frmBackup
         End If
     End Sub
 
-    Private Sub cmdCancel_Click(sender As Object, e As EventArgs)
+    Private Sub cmdCancel_Click(sender As Object, e As EventArgs) Handles cmdCancel.Click
         ' Only raises the flag; nothing is stopped here.
         blnCancel = True
     End Sub
 
-    Private Sub cmdOK_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdOK_Click(sender As System.Object, e As System.EventArgs) Handles cmdOK.Click
         ' Reverses the panel swap made when the run started.
         pnlRunLog.Left = -1333
         pnlSettings.Left = 3
@@ -123,7 +123,7 @@ Partial Public Class frmBackup
         cmdOK.Enabled = True
     End Sub
 
-    Private Sub tmrRunBackup_Tick(sender As System.Object, e As System.EventArgs)
+    Private Sub tmrRunBackup_Tick(sender As System.Object, e As System.EventArgs) Handles tmrRunBackup.Tick
         'Kick off backup
         tmrRunBackup.Enabled = False
         ' The timer is disabled first so the job starts only once per time the timer is enabled.
@@ -134,7 +134,7 @@ Partial Public Class frmBackup
     ''' Reacts to Enabled, not Checked. The computer name is shown only while scheduling is
     ''' available.
     ''' </summary>
-    Private Sub ckSchedule_EnabledChanged(sender As Object, e As System.EventArgs)
+    Private Sub ckSchedule_EnabledChanged(sender As Object, e As System.EventArgs) Handles ckSchedule.EnabledChanged
         'Enable or disable the options
         If ckSchedule.Enabled Then
             txtTaskCPUName.Text = My.Computer.Name.ToUpper

@@ -39,7 +39,7 @@ Partial Public Class frmBackup
             Next
         End Using
     End Sub
-    Private Sub cmdSave_EnabledChanged(sender As Object, e As EventArgs)
+    Private Sub cmdSave_EnabledChanged(sender As Object, e As EventArgs) Handles cmdSave.EnabledChanged
         ' Run now stays disabled while changes are unsaved.
         If cmdSave.Enabled = True Then
             cmdRunNow.Enabled = False

@@ -100,7 +100,7 @@ Partial Public Class frmCarrierOptions
 
     End Sub
 
-    Private Sub txtDestinationAddress_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtDestinationAddress_TextChanged(sender As Object, e As EventArgs) Handles txtDestinationAddress.TextChanged
         ' Any edit makes the form savable again.
         cmdDestinationOK.Enabled = True
     End Sub
@@ -109,19 +109,19 @@ Partial Public Class frmCarrierOptions
         cmdDestinationOK.Enabled = True
     End Sub
 
-    Private Sub txtDestinationPassword_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtDestinationPassword_TextChanged(sender As Object, e As EventArgs) Handles txtDestinationPassword.TextChanged
         cmdDestinationOK.Enabled = True
     End Sub
 
-    Private Sub txtDestinationPort_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtDestinationPort_TextChanged(sender As Object, e As EventArgs) Handles txtDestinationPort.TextChanged
         cmdDestinationOK.Enabled = True
     End Sub
 
-    Private Sub txtDestinationUploadPath_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtDestinationUploadPath_TextChanged(sender As Object, e As EventArgs) Handles txtDestinationUploadPath.TextChanged
         cmdDestinationOK.Enabled = True
     End Sub
 
-    Private Sub txtDestinationUserName_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtDestinationUserName_TextChanged(sender As Object, e As EventArgs) Handles txtDestinationUserName.TextChanged
         cmdDestinationOK.Enabled = True
     End Sub
 End Class

@@ -574,7 +574,7 @@ Partial Public Class frmCarrierOptions
        
     End Sub
 
-    Private Sub cmdDestinationCancel_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub cmdDestinationCancel_Click(sender As System.Object, e As System.EventArgs) Handles cmdDestinationCancel.Click
 
         gbDestinationDetails.Dock = DockStyle.None
         gbDestinationDetails.Left = -1333

@@ -21,7 +21,7 @@ Partial Public Class frmERAAutopostWizard
     ''' </summary>
     Dim iDefaultEntryDate As Integer
     Dim dtpDefaultEntryDate As Date
-    Private Sub frmAutopostWizard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmAutopostWizard_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         blnPosted = False
         ' The detail menu is shown only on the listed machine names, and only for user names
         ' ending in one of the listed suffixes.

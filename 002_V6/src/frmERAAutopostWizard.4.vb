@@ -110,7 +110,7 @@ Partial Public Class frmERAAutopostWizard
             If flxGrid.TextMatrix(lngLoop1, 0) = "B" Then
                 flxGrid.Row = CInt(lngLoop1)
                 flxGrid.Col = 6
-                If flxGrid.BackColor = System.Drawing.Color.Red Then
+                If flxGrid.CellBackColor = System.Drawing.Color.Red Then
                     blnRedRowFound = True
                 Else
                     blnRedRowFound = False
@@ -343,7 +343,7 @@ Partial Public Class frmERAAutopostWizard
                                     ' and Decimal, Byte, Int32 and Single columns get 0. Columns
                                     ' of any other type are left out of the statement.
                                     For lngloop2 = 0 To dtBDCols.Columns.Count - 1
-                                        Select Case dtBDCols.Columns(lngloop2).ColumnName.ToUpper
+                                        Select Case dtBDCols.Columns(CInt(lngloop2)).ColumnName.ToUpper
                                             Case "UNIQUE ID"
                                                 sValueColumnNames = sValueColumnNames & ", [UNIQUE ID]"
                                                 ' Evaluated when each INSERT runs, so several
@@ -525,12 +525,12 @@ Partial Public Class frmERAAutopostWizard
                                                     cmdInsert.Parameters.AddWithValue("@EFT" & CStr(lngItemCounter), 0)
                                                 End If
                                             Case Else
-                                                Select Case dtBDCols.Columns(lngloop2).DataType.ToString
+                                                Select Case dtBDCols.Columns(CInt(lngloop2)).DataType.ToString
                                                     Case "System.String"
-                                                        sValueColumnNames = sValueColumnNames & ", [" & dtBDCols.Columns(lngloop2).ColumnName & "]"
+                                                        sValueColumnNames = sValueColumnNames & ", [" & dtBDCols.Columns(CInt(lngloop2)).ColumnName & "]"
                                                         sHoldValues = sHoldValues & ", ''"
                                                     Case "System.Decimal", "System.Byte", "System.Int32", "System.Single"
-                                                        sValueColumnNames = sValueColumnNames & ", [" & dtBDCols.Columns(lngloop2).ColumnName & "]"
+                                                        sValueColumnNames = sValueColumnNames & ", [" & dtBDCols.Columns(CInt(lngloop2)).ColumnName & "]"
                                                         sHoldValues = sHoldValues & ", 0"
                                                 End Select
                                         End Select
@@ -778,6 +778,7 @@ Partial Public Class frmERAAutopostWizard
                                     Try
                                         cmdInsert.ExecuteNonQuery()
                                         cmdInsertTran.Commit()
+                                        blnPosted = True
                                         'update balances
                                         Dim sChartNum As String = .TextMatrix(CInt(lngLoop1), 5)
                                         ' After a commit, the new running totals are copied into

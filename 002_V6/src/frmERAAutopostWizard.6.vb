@@ -302,10 +302,8 @@ Partial Public Class frmERAAutopostWizard
         dr("POST_DATE") = dtpPostDate.Value
         dr("CHECK_DATE") = lblCheckDate.Text
         dr("CHECK_NUMBER") = lblCheckNum.Text
-        ' The posted amount is taken from the same check amount text as CHECK_AMOUNT, with "$"
-        ' removed.
         dr("CHECK_AMOUNT") = lblCheckAmount.Text.Replace("$", "")
-        dr("POSTED_AMOUNT") = lblCheckAmount.Text.Replace("$", "")
+        dr("POSTED_AMOUNT") = lblCheckPostAmt.Text.Replace("$", "")
         tblReportHeader.Rows.Add(dr)
 
         ' The report file name is set before ShowDialog so it is in place when the viewer opens.

@@ -8,7 +8,7 @@ Partial Public Class frmERAAutopostWizard
     Inherits System.Windows.Forms.Form
 
     Dim intCellCol As Integer
-    Dim intCellRow As Integer
+    Dim intCellRow As Integer = -1
 
 #Region " Reports "
     Private Sub PrintERAPostReport()
@@ -230,7 +230,7 @@ Partial Public Class frmERAAutopostWizard
 
         ' The running total is read and written back before the report opens. If either step
         ' fails, the error is shown and the sub leaves without showing the report.
-        cmdSqlCommand = New SqlCommand("SELECT * FROM ERA_OPTIONS", cnSQL)
+        cmdSqlCommand = New SqlCommand("SELECT * FROM " & gloV6DBName & ".DBO.ERA_OPTIONS", cnSQL)
         Try
             drSqlDataReader = cmdSqlCommand.ExecuteReader()
             Using drSqlDataReader
@@ -252,7 +252,7 @@ Partial Public Class frmERAAutopostWizard
 
         lngTotalTimeSaved = lngTotalTimeSaved + lngTimeSaved
         ' With no WHERE clause, the same total is written to every row of ERA_OPTIONS.
-        cmdSqlCommand = New SqlCommand("UPDATE ERA_OPTIONS SET TIME_SAVED=@TIMESAVED", cnSQL)
+        cmdSqlCommand = New SqlCommand("UPDATE " & gloV6DBName & ".DBO.ERA_OPTIONS SET TIME_SAVED=@TIMESAVED", cnSQL)
         Try
             cmdSqlCommand.Parameters.AddWithValue("@TIMESAVED", lngTotalTimeSaved)
             cmdSqlCommand.ExecuteNonQuery()

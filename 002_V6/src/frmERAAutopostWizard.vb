@@ -65,7 +65,7 @@ Partial Public Class frmERAAutopostWizard
     ''' cnSQL does not run against whichever database the wizard last selected. The check skips the
     ''' switch when it is already on the main one.
     ''' </summary>
-    Private Sub frmERAAutopostWizard_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmERAAutopostWizard_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' Restore the database back to the orig name
         If cnSQL.Database <> gloV6DBName Then
@@ -74,7 +74,7 @@ Partial Public Class frmERAAutopostWizard
 
     End Sub
 
-    Private Sub frmERAAutopostWizard_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmERAAutopostWizard_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         If e.KeyCode = Keys.F11 Then
 

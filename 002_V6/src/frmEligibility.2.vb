@@ -12,7 +12,7 @@ Partial Public Class frmEligibility
     Inherits System.Windows.Forms.Form
 
 #Region "Load"
-    Private Sub frmEligibility_Load(sender As Object, e As EventArgs)
+    Private Sub frmEligibility_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Visibility of tabs on main form
         tbrActivityLog.Visible = True
         tbrJobDetails.Visible = True

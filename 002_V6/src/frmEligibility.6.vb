@@ -283,7 +283,7 @@ Partial Public Class frmEligibility
                                         objNewRow.Cells(colJobSex.Index).Value = "M"
                                     End If
                                     objNewRow.Cells(colJobSubscriber.Index).Value = arrPatient(11).ToString
-                                    strANSI = "1100" & ChrW(30) & "HL*3*2*22*0~" & vbNewLine & "1200" & ChrW(30) & "TRN*1*" & iPracticeUIDs.Item(cboPractices.SelectedIndex) & "-" & dtPatients.Rows(iI)("ApptID").ToString & "-" & arrPatient(0).ToString & "*9V6E000000~" & vbNewLine
+                                    strANSI = "1100" & ChrW(30) & "HL*3*2*22*0~" & vbNewLine & "1200" & ChrW(30) & "TRN*1*" & iPracticeUIDs(cboPractices.SelectedIndex) & "-" & dtPatients.Rows(iI)("ApptID").ToString & "-" & arrPatient(0).ToString & "*9V6E000000~" & vbNewLine
                                     strANSI &= "1300" & ChrW(30) & "NM1*IL*1*" & arrPatient(6).ToString & "*" & arrPatient(5).ToString & "*" & arrPatient(7).ToString & "***MI*" & arrPatient(18).ToString & "~" & vbNewLine
                                     If arrPatient(17).ToString <> "" Then
                                         strANSI &= "1400" & ChrW(30) & "REF*1L*" & arrPatient(17).ToString & "~" & vbNewLine
@@ -347,7 +347,7 @@ Partial Public Class frmEligibility
                                     'Patient ANSI Data
                                     'put in LOOP ID 2010CA (Patient Name)
                                     strANSI = "2900" & ChrW(30) & "HL*4*3*23*0~" & vbNewLine
-                                    strANSI &= "3000" & ChrW(30) & "TRN*1*" & iPracticeUIDs.Item(cboPractices.SelectedIndex) & "-" & dtPatients.Rows(iI)("ApptID").ToString & "-" & arrPatient(0).ToString & "*9V6E000000~" & vbNewLine
+                                    strANSI &= "3000" & ChrW(30) & "TRN*1*" & iPracticeUIDs(cboPractices.SelectedIndex) & "-" & dtPatients.Rows(iI)("ApptID").ToString & "-" & arrPatient(0).ToString & "*9V6E000000~" & vbNewLine
                                     If Not txtPtM.Text = "" Then
                                         strANSI &= "3100" & ChrW(30) & "NM1*03*1*" & arrPatient(6).ToString & "*" & arrPatient(5).ToString & "*" & arrPatient(7).ToString & "~" & vbNewLine
                                     Else

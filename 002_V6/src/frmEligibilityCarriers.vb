@@ -39,7 +39,7 @@ Partial Public Class frmEligibilityCarriers
     Friend WithEvents Label35 As System.Windows.Forms.Label
     Friend WithEvents ckSTSE As System.Windows.Forms.CheckBox
 
-    Private Sub frmCarrierOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmCarrierOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
 
 

@@ -11,7 +11,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Partial Public Class frmMail
   Inherits System.Windows.Forms.Form
 
-  Private blnFlxMailBusy As Boolean
+  Private blnFlxMailBusy As Boolean = True
   Private astrMailFolderKeys() As String
 
 

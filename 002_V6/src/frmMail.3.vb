@@ -335,7 +335,7 @@ Partial Public Class frmMail
         blnFlxMailBusy = False
     End Sub
 
-    Private Sub cmdAddFolder_Click(sender As Object, e As EventArgs) Handles cmdAddFolder.Click
+    Private Sub cmdAddFolder_Click(sender As Object, e As EventArgs) Handles cmdAddFolder.Click, mnuAddFolder.Click, mnuAddFolder2.Click
         AddFolder()
     End Sub
 End Class

@@ -10,7 +10,7 @@ Partial Public Class frmMail
     ''' <summary>
     ''' Controls whether selecting mail marks it read. The Mark button ignores this flag.
     ''' </summary>
-    Private blnMarkMailReadOnClick As Boolean
+    Private blnMarkMailReadOnClick As Boolean = True
 
     Private Sub CheckMailRules()
         ' Rules are read in PRIORITY order. Every rule that matches is applied, and its statements
@@ -153,7 +153,7 @@ Partial Public Class frmMail
 
                                 If dt.Rows(i).Item(9).ToString = "1" Then
                                     blnMatchMade = True
-                                    strUpdate &= "UPDATE MAIL SET Last_Viewed='" & CStr(Now()) & "' WHERE UID=" & drMailToCheck.Item("UID") & ";" & vbNewLine
+                                    strUpdate &= "UPDATE MAIL SET First_Viewed='" & CStr(Now()) & "', Last_Viewed='" & CStr(Now()) & "' WHERE UID=" & drMailToCheck.Item("UID") & ";" & vbNewLine
                                 End If
                                 If Not dt.Rows(i).Item(12).ToString = "" Then
                                     blnMatchMade = True
@@ -295,7 +295,7 @@ Partial Public Class frmMail
 
 
 
-    Private Sub cmdRemoveFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveFolder.Click
+    Private Sub cmdRemoveFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemoveFolder.Click, mnuRemoveFolder.Click, mnuDeleteFolder2.Click
         DeleteFolder()
     End Sub
 
@@ -476,11 +476,11 @@ Partial Public Class frmMail
         End If
     End Sub
 
-    Private Sub cmdRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRead.Click
+    Private Sub cmdRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRead.Click, mnuReadMail.Click, mnuReadMail2.Click
         ReadReport()
     End Sub
 
-    Private Sub cmdMark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMark.Click
+    Private Sub cmdMark_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMark.Click, mnuMarkMail.Click, mnuMarkMail2.Click
         MarkMail(True)
     End Sub
 

@@ -74,7 +74,7 @@ Partial Public Class frmMail
             ElseIf X(i).StartsWith("NM1" & DelimSeg & "PR") Then
                 strPayerName = GetANSIReportValue(3, 0, X(i), True, DelimSeg, DelimElem)
             ElseIf X(i).StartsWith("NM1" & DelimSeg & "85") Then
-                If GetANSIReportValue(3, 0, X(i), True, DelimSeg, DelimElem) = "2" Then
+                If GetANSIReportValue(2, 0, X(i), True, DelimSeg, DelimElem) = "2" Then
                     strProviderName = GetANSIReportValue(3, 0, X(i), True, DelimSeg, DelimElem)
                 Else
                     strProviderName = GetANSIReportValue(4, 0, X(i), True, DelimSeg, DelimElem) & " " & GetANSIReportValue(3, 0, X(i), True, DelimSeg, DelimElem)

@@ -335,7 +335,7 @@ Partial Public Class frmMail
 							End If
 						End If
 
-						If UBound(subComponents) > 1 AndAlso components(3).ToString.Length > 0 Then
+						If UBound(subComponents) > 1 AndAlso subComponents(2).ToString.Length > 0 Then
 							Select Case subComponents(2).ToString
 								Case "36"
 									strBatchEntity = "Employer"
@@ -406,7 +406,7 @@ Partial Public Class frmMail
 
 							End If
 
-							If UBound(subComponents) > 1 AndAlso components(3).ToString.Length > 0 Then
+							If UBound(subComponents) > 1 AndAlso subComponents(2).ToString.Length > 0 Then
 								Select Case subComponents(2).ToString
 									Case "36"
 										strBatchEntity2 = "Employer"
@@ -1023,13 +1023,13 @@ Partial Public Class frmMail
 				drNew(20) = dBatchAcceptedAmt
 				drNew(18) = iBatchAcceptedQty
 				drNew(19) = iBatchRejectedQty
-				drNew(9) = strBatchStatusDesc
+				drNew(9) = strBatchCategoryDesc
 				drNew(8) = strBatchCategory
 				drNew(21) = dBatchRejectedAmt
 				drNew(11) = strBatchStatusDesc
 				drNew(10) = strBatchStatus
 				drNew(12) = strBatchEntity
-				drNew(14) = strBatchStatusDesc2
+				drNew(14) = strBatchCategoryDesc2
 				drNew(13) = strBatchCategory2
 				drNew(16) = strBatchStatusDesc2
 				drNew(15) = strBatchStatus2

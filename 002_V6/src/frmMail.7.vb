@@ -507,6 +507,11 @@ Partial Public Class frmMail
     Private Sub flxMail_MouseUp(sender As Object, e As MouseEventArgs) Handles flxMail.MouseUp
         blnFlxMouseDown = False
     End Sub
+    Private Sub flxMail_MouseDown(sender As Object, e As MouseEventArgs) Handles flxMail.MouseDown
+        If e.Button <> MouseButtons.Left Then Exit Sub
+        nodeOriginallySelected = tvwFolders.SelectedNode
+        blnFlxMouseDown = True
+    End Sub
     Private Sub flxMail_MouseMove(sender As Object, e As MouseEventArgs) Handles flxMail.MouseMove
         If blnFlxMouseDown Then
             If flxMail.SelectedRows.Count > 0 Then

@@ -245,7 +245,7 @@ Partial Public Class frmMail
                     End If
                 Next intFile
 
-                If intFile = 999999 Then
+                If blnFound = True Then
                     MsgBox("You have reached the limit of files by having a MILLION files with the same name. You will need to delete some to continue")
                     Exit Sub
                 End If
@@ -316,6 +316,20 @@ Partial Public Class frmMail
 
     Private Sub mnuSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSearch.Click
         Call LoadMail()
+    End Sub
+
+    Private Sub txtSearchFor_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtSearchFor.KeyDown
+        If e.KeyCode <> Keys.Enter Then Exit Sub
+        e.SuppressKeyPress = True
+        Call LoadMail()
+    End Sub
+
+    Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click, mnuDeleteMail.Click, mnuDeleteMail2.Click
+        Throw New NotImplementedException("Mail: delete mail")
+    End Sub
+
+    Private Sub cmdAddMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddMail.Click, mnuAddMail.Click, mnuAddMail2.Click
+        Throw New NotImplementedException("Mail: add mail")
     End Sub
 
     Private Sub mnuArchiveMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuArchiveMail.Click
@@ -424,6 +438,18 @@ Partial Public Class frmMail
         ' This needs a selected folder node.
         gloFormLoadModifier = tvwFolders.SelectedNode.Text
         frmAddEditFolder.ShowDialog()
+    End Sub
+
+    Private Sub cmdEditFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditFolder.Click, mnuEditFolder.Click, mnuEditFolder2.Click
+        ProposedDialogToolStripMenuItem_Click(sender, e)
+    End Sub
+
+    Private Sub cmdCollapseAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCollapseAll.Click
+        tvwFolders.CollapseAll()
+    End Sub
+
+    Private Sub cmdExpandAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExpandAll.Click
+        tvwFolders.ExpandAll()
     End Sub
 
     Private Sub mnuCategorizePayments_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCategorizePayments.Click

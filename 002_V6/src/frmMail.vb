@@ -55,11 +55,30 @@ Partial Public Class frmMail
     Friend WithEvents colRulesChecked As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents mnuCategorizePayments As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuAdvancedERAOptions As System.Windows.Forms.ToolStripMenuItem
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    ' Splitting an ERA file into one mail row per check is on unless rSettings(45) switches it off.
+    Private blnSplitERAs As Boolean = True
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Sets up the mail screen. The order matters: folders and status codes are loaded before
     ''' reports are imported and a folder is selected.
     ''' </summary>
-    Private Sub frmReports_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmReports_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.MdiParent = frmMain
 
         ' A setting of "0" only switches these flags off; no other value turns them on here.
@@ -119,6 +138,18 @@ Partial Public Class frmMail
                 End Try
             End Using
         End With
+    End Sub
+
+    Private Sub ReadReport()
+        Throw New NotImplementedException("Mail: read or open a message (ReadReport)")
+    End Sub
+
+    Private Sub UnMarkMail()
+        Throw New NotImplementedException("Mail: mark as unread (UnMarkMail)")
+    End Sub
+
+    Private Sub EnableAppropriateCarriersToCheckForMail()
+        Throw New NotImplementedException("Mail: check mail (EnableAppropriateCarriersToCheckForMail)")
     End Sub
 
 End Class

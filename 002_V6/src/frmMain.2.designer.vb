@@ -53,4 +53,12 @@ Partial Class frmMain
     Friend WithEvents cmdReportsProAdmin As System.Windows.Forms.ToolStripButton
     Friend WithEvents tbrClaims As System.Windows.Forms.ToolStrip
     Friend WithEvents tbrERAs As System.Windows.Forms.ToolStrip
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents mnuRelay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUtilities As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuERASplitter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbrEligibility As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdEligibilityResults As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbrSettings As System.Windows.Forms.ToolStrip
 End Class

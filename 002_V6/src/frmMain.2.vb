@@ -321,6 +321,24 @@ Partial Public Class frmMain
         ShowButtons("H")
     End Sub
 
+    ''' <summary>
+    ''' Shows the button bar of the chosen menu ("H" home, "C" claims, "R" reports, "S" settings,
+    ''' "E" ERAs, "EL" eligibility) under the main bar, and highlights that menu.
+    ''' </summary>
+    Private Sub ShowButtons(ByVal strMenu As String)
+        tbrClaims.Visible = (strMenu = "C")
+        tbrSettings.Visible = (strMenu = "S")
+        tbrERAs.Visible = (strMenu = "E")
+        tbrEligibility.Visible = (strMenu = "EL")
+
+        mnuHome.BackColor = IIf(strMenu = "H", Color.LightSteelBlue, Color.Empty)
+        mnuClaims.BackColor = IIf(strMenu = "C", Color.LightSteelBlue, Color.Empty)
+        mnuReports.BackColor = IIf(strMenu = "R", Color.LightSteelBlue, Color.Empty)
+        mnuSettings.BackColor = IIf(strMenu = "S", Color.LightSteelBlue, Color.Empty)
+        mnuERAs.BackColor = IIf(strMenu = "E", Color.LightSteelBlue, Color.Empty)
+        mnuEligibility.BackColor = IIf(strMenu = "EL", Color.LightSteelBlue, Color.Empty)
+    End Sub
+
     Private Sub cmdSend_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSend.Click
         ' The Load event runs inside Show the first time the form is displayed, so it sees
         ' MAINMENU. The value is cleared straight after so later openers start empty. If frmStatus

@@ -30,7 +30,7 @@ Partial Public Class frmMain
 
     Friend WithEvents tmrAutoClose As System.Windows.Forms.Timer
 
-    Private Sub cmdEligibilityResults_Click(sender As Object, e As EventArgs)
+    Private Sub cmdEligibilityResults_Click(sender As Object, e As EventArgs) Handles cmdEligibilityResults.Click
         frmEligibilityResults.Show()
     End Sub
 
@@ -38,7 +38,7 @@ Partial Public Class frmMain
     ''' The timer is disabled before Close so no further tick can fire during shutdown. Starting
     ''' from 0, the form closes on the fourth tick.
     ''' </summary>
-    Private Sub tmrAutoClose_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrAutoClose_Tick(sender As Object, e As EventArgs) Handles tmrAutoClose.Tick
         If iAutoCloseMinutes > 2 Then
             WriteToAgentLog("Closing Validator Program after Auto Task", 1)
             tmrAutoClose.Enabled = False
@@ -414,7 +414,7 @@ Partial Public Class frmMain
         End Function
     End Class
 
-    Private Sub mnuERASplitter_Click(sender As Object, e As EventArgs)
+    Private Sub mnuERASplitter_Click(sender As Object, e As EventArgs) Handles mnuERASplitter.Click
         frmERASplitter.Show()
     End Sub
 

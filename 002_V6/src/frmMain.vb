@@ -5,7 +5,7 @@ Partial Public Class frmMain
     Inherits Form
 
 
-    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         gloSharedDataFolder = EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)) & "SELRABEX\V6\"
         gloV6DBName = "V6"
         Dim streamer As StreamReader
@@ -14,8 +14,8 @@ Partial Public Class frmMain
         Dim adminFileName As String
 
         'Need to establish a common folder path for updates, or else different launch points can look for updates in different places
-        If Not Directory.Exists("C:\ProgramData\SELRABEX\V6\") Then Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\")
-        Dim updateCheck As New DirectoryInfo("C:\ProgramData\SELRABEX\V6\")
+        If Not Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\")) Then Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\"))
+        Dim updateCheck As New DirectoryInfo(WinPath("C:\ProgramData\SELRABEX\V6\"))
         Dim dblicensing As New DataTable("LICENSING")
         Dim CanContinue As Boolean
         gloPracticeListTableName = ""
@@ -62,16 +62,16 @@ Partial Public Class frmMain
         Next
         Do
 
-            If File.Exists(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)) & "SELRABEX\V6\userlogin.udl") Then
-                streamer = File.OpenText(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)) & "SELRABEX\V6\userlogin.udl")
+            If File.Exists(WinPath(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)) & "SELRABEX\V6\userlogin.udl")) Then
+                streamer = File.OpenText(WinPath(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)) & "SELRABEX\V6\userlogin.udl"))
                 clientLogin = streamer.ReadToEnd
                 streamer.Close()
             End If
 
 
             If clientLogin = "" Then
-                If File.Exists(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl") Then
-                    streamer = File.OpenText(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl")
+                If File.Exists(WinPath(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl")) Then
+                    streamer = File.OpenText(WinPath(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl"))
                     clientLogin = streamer.ReadToEnd
                     streamer.Close()
 
@@ -85,8 +85,8 @@ Partial Public Class frmMain
                 Else
                     adminFileName = gloSharedDataFolder & "dblogin.dat"
                 End If
-                If System.IO.File.Exists(adminFileName) Then
-                    streamer = File.OpenText(adminFileName)
+                If System.IO.File.Exists(WinPath(adminFileName)) Then
+                    streamer = File.OpenText(WinPath(adminFileName))
                     dbLogin = streamer.ReadToEnd
                     streamer.Close()
                 End If
@@ -99,7 +99,7 @@ Partial Public Class frmMain
                     dbLogin = (gloLookupResult)
                 End If
 
-                fs = New FileStream(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl", FileMode.Create, FileAccess.Write)
+                fs = New FileStream(WinPath(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl"), FileMode.Create, FileAccess.Write)
                 sw = New StreamWriter(fs)
                 sw.WriteLine(AES_Encrypt(dbLogin, "CONNECTION_KEY_PLACEHOLDER"))
                 sw.Close()
@@ -151,8 +151,8 @@ Partial Public Class frmMain
 
             Catch ex As Exception
                 If MsgBox("Login attempt to SQL instance '" & connectinfo(0) & "' failed with the following error:" & vbNewLine & ex.Message & vbNewLine & "Would you like to change your connection information?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.DefaultButton3, "Change connection information?") = MsgBoxResult.Yes Then
-                    If File.Exists(gloSharedDataFolder & "dblogin.dat") Then
-                        Kill(gloSharedDataFolder & "dblogin.dat")
+                    If File.Exists(WinPath(gloSharedDataFolder & "dblogin.dat")) Then
+                        Kill(WinPath(gloSharedDataFolder & "dblogin.dat"))
                     End If
                     Continue Do
                 Else

@@ -102,7 +102,7 @@ Partial Public Class frmNewV6Setup
         End If
     End Sub
 
-    Private Sub frmNewV6Setup_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub frmNewV6Setup_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dim sRegData As String = ""
         Dim bSetupValidator As Boolean = False
         Dim oReg As RegistryKey
@@ -367,5 +367,9 @@ Partial Public Class frmNewV6Setup
         End Select
         Return True
     End Function
+
+    Private Sub SetupNewValidator()
+        Throw New NotImplementedException("Start-up: first-run setup (SetupNewValidator)")
+    End Sub
 
 End Class

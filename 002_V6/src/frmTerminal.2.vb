@@ -20,13 +20,13 @@ Partial Public Class frmTerminal
         If cmdSendReceive.Text = "Auto Send" Then
             If cboCarriers.SelectedIndex > CInt(-1) Then
                 gloXmitMode = "S"
-                If IsDBNull(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT")) Then
-                    Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item(0).ToString)
+                If IsDBNull(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT")) Then
+                    Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item(0).ToString)
                 Else
-                    If tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString = "" Then
-                        Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item(0).ToString)
+                    If tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString = "" Then
+                        Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item(0).ToString)
                     Else
-                        Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString)
+                        Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString)
                     End If
                 End If
             End If
@@ -136,14 +136,14 @@ Partial Public Class frmTerminal
         ' WaitTime could let Tick fire again mid-script.
         tmrAutoRun.Enabled = False
         If cboCarriers.SelectedIndex > CInt(-1) Then
-            If IsDBNull(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT")) Then
-                Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item(0).ToString)
+            If IsDBNull(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT")) Then
+                Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item(0).ToString)
             Else
                 ' An empty SCRIPT falls back to column 0, the same as a null one.
-                If tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString = "" Then
-                    Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item(0).ToString)
+                If tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString = "" Then
+                    Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item(0).ToString)
                 Else
-                    Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString)
+                    Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString)
                 End If
             End If
         End If
@@ -153,13 +153,13 @@ Partial Public Class frmTerminal
         If cmdReceive.Text = "Auto Receive" Then
             If cboCarriers.SelectedIndex > CInt(-1) Then
                 gloXmitMode = "R"
-                If IsDBNull(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT")) Then
-                    Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item(0).ToString)
+                If IsDBNull(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT")) Then
+                    Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item(0).ToString)
                 Else
-                    If tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString = "" Then
-                        Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item(0).ToString)
+                    If tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString = "" Then
+                        Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item(0).ToString)
                     Else
-                        Scripting(tblModemCarriers(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString)
+                        Scripting(tblModemCarriers.Rows(Me.cboCarriers.SelectedIndex).Item("SCRIPT").ToString)
                     End If
                 End If
             End If
@@ -168,7 +168,7 @@ Partial Public Class frmTerminal
         End If
     End Sub
 
-    Private Sub cboCarriers_Click(sender As Object, e As EventArgs)
+    Private Sub cboCarriers_Click(sender As Object, e As EventArgs) Handles cboCarriers.Click
     End Sub
 
     Private Sub WaitTime(interval As Integer)
@@ -178,7 +178,7 @@ Partial Public Class frmTerminal
         'and try to do the same thing.
         Dim sw As New Stopwatch
         sw.Start()
-        Do While sw.ElapsedMilliseconds < interval
+        Do While sw.ElapsedMilliseconds < interval * 1000
             ' Other events, including button clicks and timer ticks, can run during the wait.
             Application.DoEvents()
         Loop

@@ -136,12 +136,12 @@ Partial Public Class frmTerminal
           GoTo MyError
         End If
         AddStatus("Sending Logon ID (Submitter Number)")
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         strMessage = modemAuto.ReadUntil(2000, "Password:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         strArray = Split("AECN: START|New password:", "|")
         ' With a list of prompts, ReadUntil sets intChoice to the index of the prompt that
         ' matched. Any other value falls to Case Else and is handled as an error, so the Case
@@ -160,23 +160,23 @@ Partial Public Class frmTerminal
               modemAuto.Write("@sndzmode2" & vbCr)
             End If
           Case 1
-            If tblModemCarriers(cboCarriers.SelectedIndex)("BBSPW2").ToString = "" Then
+            If tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSPW2").ToString = "" Then
               ' An empty BBSPW2 is filled from BBSUSERPW through IncrementCabbsPW, so the expiry
               ' prompt always has a value to offer.
-              tblModemCarriers(cboCarriers.SelectedIndex)("BBSPW2") = IncrementCabbsPW(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
+              tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSPW2") = IncrementCabbsPW(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
             End If
 
-            AddStatus("sending password " & tblModemCarriers(cboCarriers.SelectedIndex)("BBSPW2").ToString)
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSPW2").ToString)
+            AddStatus("sending password " & tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSPW2").ToString)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSPW2").ToString)
             strMessage = modemAuto.ReadUntil(2000, "again:", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            AddStatus("sending password " & tblModemCarriers(cboCarriers.SelectedIndex)("BBSPW2").ToString & " again")
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSPW2").ToString & vbCr)
+            AddStatus("sending password " & tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSPW2").ToString & " again")
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSPW2").ToString & vbCr)
             'Update the password
             Using cmd As New SqlClient.SqlCommand("UPDATE CARRIER_SETTINGS SET BBSUSERPW = [BBSPW2], BBSPW2=''  WHERE CAR_ABBR=@CARABBR", cnSQL)
-              cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
+              cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers.Rows(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
               Try
                 cmd.ExecuteNonQuery()
               Catch ex As Exception
@@ -277,13 +277,13 @@ GetReports:
           GoTo MyError
         End If
         AddStatus("Sending Logon ID (Submitter Number)")
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         strMessage = modemAuto.ReadUntil(4000, "Enter password:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
         AddStatus("Sending Password")
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
 
         'II. Upload the source file.
 
@@ -401,14 +401,14 @@ GetReports:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         AddStatus("Waiting for Password Request")
         strMessage = modemAuto.ReadUntil(4000, "Password?", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
         AddStatus("Sending Password")
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         ReDim strArray(1)
         strArray = Split("Please Login|<RETURN>", "|")
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
@@ -570,13 +570,13 @@ GetReports:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         AddStatus("Logon has been sent, waiting for password request")
         strMessage = modemAuto.ReadUntil(4000, "Password", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         AddStatus("Password has been sent")
         strArray = Split("password has expired|Login Incorrect|Selection:", "|")
         strMessage = modemAuto.ReadUntil(8000, strArray, intChoice)
@@ -585,18 +585,18 @@ GetReports:
             AddStatus("Password has expired, incrementing last digit")
 
             'increment the password
-            tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW") = IncrementCabbsPW(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
+            tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW") = IncrementCabbsPW(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
             strMessage = modemAuto.ReadUntil(4000, "new password", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
 GetNewPW:
             strMessage = modemAuto.ReadUntil(4000, "Password Again", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             ' "new password" here means the host refused the value. The password is incremented
             ' again and offered from GetNewPW for as long as the host keeps asking.
             strArray = Split("Updated|new password", "|")
@@ -605,8 +605,8 @@ GetNewPW:
               AddStatus("Password Updated Successfully")
               'Update the password
               Using cmd As New SqlClient.SqlCommand("UPDATE CARRIER_SETTINGS SET BBSUSERPW = @NEWPW  WHERE CAR_ABBR=@CARABBR", cnSQL)
-                cmd.Parameters.AddWithValue("@NEWPW", tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
-                cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
+                cmd.Parameters.AddWithValue("@NEWPW", tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
+                cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers.Rows(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
                 Try
                   cmd.ExecuteNonQuery()
                 Catch ex As Exception
@@ -626,8 +626,8 @@ GetNewPW:
               modemAuto.Write("3" & vbCr)
             ElseIf intChoice = 1 Then
               'increment and try it again
-              tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW") = IncrementCabbsPW(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
-              modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+              tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW") = IncrementCabbsPW(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
+              modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
               GoTo GetNewPW
             Else
               GoTo MyError
@@ -685,7 +685,7 @@ GetNewPW:
 
               ' A TEST_PROD value starting with "T" picks test. Anything else, including an empty
               ' value, picks production.
-              If tblModemCarriers(cboCarriers.SelectedIndex)("TEST_PROD").ToString.StartsWith("T") Then
+              If tblModemCarriers.Rows(cboCarriers.SelectedIndex)("TEST_PROD").ToString.StartsWith("T") Then
                 'Send Test Claim
                 modemAuto.Write("2" & vbCr)
                 AddStatus("Choosing TEST MODE!")
@@ -880,7 +880,7 @@ SkipEntry:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         AddStatus("Waiting for continue or password request...")
         strArray = Split("password|continue", "|")
 
@@ -890,7 +890,7 @@ SkipEntry:
         Select Case intChoice
           Case 0
 
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             AddStatus("Password has been requested and sent")
 
           Case 1
@@ -900,7 +900,7 @@ SkipEntry:
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             AddStatus("Password has been sent")
           Case Else
             GoTo MyError
@@ -923,15 +923,15 @@ SkipEntry:
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             ' The expired password is written to history before it is replaced.
-            RecordPasswordHistory(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString, gloCurrentCarrierAbbr)
+            RecordPasswordHistory(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString, gloCurrentCarrierAbbr)
             ' A queued future password is used first and is deleted from FUTURE_PASSWORDS straight
             ' away, before the host confirms the change. With none queued, CreateRandomPassword
             ' supplies one.
             If sAltPw <> "" Then
               AddStatus("Password has expired, switching to next password")
-              tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW") = sAltPw
+              tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW") = sAltPw
               'Remove the next password from our list
               Using cmd As New SqlClient.SqlCommand("DELETE FROM FUTURE_PASSWORDS WHERE PASSWORD=@PW AND CARRIER=@CARRIER", cnSQL)
                 cmd.Parameters.AddWithValue("@PW", sAltPw)
@@ -944,19 +944,19 @@ SkipEntry:
               End Using
             Else
               AddStatus("Password has expired, randomly creating new password")
-              tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW") = CreateRandomPassword()
+              tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW") = CreateRandomPassword()
             End If
             strMessage = modemAuto.ReadUntil(3000, "New Password", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
             ' The new password is typed once for each of the two "New Password" prompts.
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             strMessage = modemAuto.ReadUntil(3000, "New Password", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             strMessage = modemAuto.ReadUntil(3000, "continue?", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
@@ -965,8 +965,8 @@ SkipEntry:
             ' The table is updated only after the host's "continue?" prompt. If the update fails,
             ' the run stops with blnOnce set.
             Using cmd As New SqlClient.SqlCommand("UPDATE CARRIER_SETTINGS SET BBSUSERPW = @NEWPW  WHERE CAR_ABBR=@CARABBR", cnSQL)
-              cmd.Parameters.AddWithValue("@NEWPW", tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
-              cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
+              cmd.Parameters.AddWithValue("@NEWPW", tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
+              cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers.Rows(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
               Try
                 cmd.ExecuteNonQuery()
               Catch ex As Exception
@@ -1101,10 +1101,10 @@ SkipUp:
         ' uploaded streams rather than typed text.
         Dim AOL As Encoding = Encoding.Default
         Dim bytes() As Byte
-        bytes = AOL.GetBytes("$BCBSF$ LOGON " & tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & " " & tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & " $BCBSF$")
+        bytes = AOL.GetBytes("$BCBSF$ LOGON " & tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & " " & tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & " $BCBSF$")
         Dim ms As New MemoryStream(bytes)
         AddStatus("Attempting to Log On to BCBS of Florida's BBS")
-        AddStatus("Sending Command: $BCBSF$ LOGON " & tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & " " & tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & " $BCBSF$")
+        AddStatus("Sending Command: $BCBSF$ LOGON " & tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & " " & tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & " $BCBSF$")
         ' The logon command always goes as XmodemCRC. The PROTOCOL setting is applied only after
         ' logon.
         fileTransfer.Protocol = TransferProtocol.XmodemCRC
@@ -1117,7 +1117,7 @@ SkipUp:
         ' PROTOCOL "0" to "2" only change the local Xmodem variant. "3" and any other value first
         ' upload a SET PROTOCOL command over the current protocol, then switch locally and wait 3
         ' s.
-        Select Case tblModemCarriers(cboCarriers.SelectedIndex)("PROTOCOL").ToString
+        Select Case tblModemCarriers.Rows(cboCarriers.SelectedIndex)("PROTOCOL").ToString
           Case "0"
             fileTransfer.Protocol = TransferProtocol.Xmodem1k
             AddStatus("Changing to XModem1K protocol")
@@ -1209,12 +1209,12 @@ SkipUp:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         strMessage = modemAuto.ReadUntil(8000, "Password?", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         strArray = Split("system|Denied", "|")
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
         Select Case intChoice
@@ -1247,7 +1247,7 @@ SkipUp:
                 Select Case fileTransfer.Protocol
                   Case TransferProtocol.Xmodem, TransferProtocol.XmodemCRC, TransferProtocol.Xmodem1k
                     modemAuto.Write("X" & vbCr)
-                    AddStatus("Choosing Y modem protocol")
+                    AddStatus("Choosing X modem protocol")
                   Case TransferProtocol.Ymodem
                     modemAuto.Write("Y" & vbCr)
                     AddStatus("Choosing Y modem protocol")
@@ -1287,13 +1287,13 @@ SkipUp:
           GoTo MyError
         End If
         AddStatus("Marking All Reports")
-        modemAuto.Write(27 & "4")
+        modemAuto.Write(Chr(27) & "4")
         strMessage = modemAuto.ReadUntil(2000, "X", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
         AddStatus("Choosing to Download Reports")
-        modemAuto.Write(27 & "1")
+        modemAuto.Write(Chr(27) & "1")
         strMessage = modemAuto.ReadUntil(3000, "Quit:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
@@ -1301,7 +1301,7 @@ SkipUp:
         Select Case fileTransfer.Protocol
           Case TransferProtocol.Xmodem, TransferProtocol.XmodemCRC, TransferProtocol.Xmodem1k
             modemAuto.Write("X" & vbCr)
-            AddStatus("choosing Y modem protocol")
+            AddStatus("choosing X modem protocol")
           Case TransferProtocol.Ymodem
             modemAuto.Write("Y" & vbCr)
             AddStatus("choosing Y modem protocol")
@@ -1321,13 +1321,13 @@ SkipUp:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write("cmcsub" & tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write("cmcsub" & tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         AddStatus("Logon has been sent, waiting for password request")
         strMessage = modemAuto.ReadUntil(4000, "password?", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         strArray = Split("] to continue?|incorrect Password", "|")
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
         Select Case intChoice
@@ -1366,7 +1366,7 @@ SkipUp:
               Select Case fileTransfer.Protocol
                 Case TransferProtocol.Xmodem, TransferProtocol.XmodemCRC, TransferProtocol.Xmodem1k
                   modemAuto.Write("X" & vbCr)
-                  AddStatus("choosing Y modem protocol")
+                  AddStatus("choosing X modem protocol")
                 Case TransferProtocol.Ymodem
                   modemAuto.Write("Y" & vbCr)
                   AddStatus("choosing Y modem protocol")
@@ -1426,12 +1426,12 @@ SkipUp:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         strMessage = modemAuto.ReadUntil(3000, "Password:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         strArray = Split("Logoff|password:", "|")
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
         Select Case intChoice
@@ -1462,16 +1462,16 @@ SkipUp:
             ' A "password:" prompt after logon signals expiry here. The current password is typed
             ' twice before the new one is chosen.
             AddStatus("Password has expired, switching to alternate")
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             strMessage = modemAuto.ReadUntil(3000, "password:", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
-            RecordPasswordHistory(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString, gloCurrentCarrierAbbr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            RecordPasswordHistory(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString, gloCurrentCarrierAbbr)
             If sAltPw <> "" Then
               AddStatus("Password has expired, switching to next password")
-              tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW") = sAltPw
+              tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW") = sAltPw
               'Remove the next password from our list
               Using cmd As New SqlClient.SqlCommand("DELETE FROM FUTURE_PASSWORDS WHERE PASSWORD=@PW AND CARRIER=@CARRIER", cnSQL)
                 cmd.Parameters.AddWithValue("@PW", sAltPw)
@@ -1484,22 +1484,22 @@ SkipUp:
               End Using
             Else
               AddStatus("Password has expired, randomly creating new password")
-              tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW") = CreateRandomPassword()
+              tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW") = CreateRandomPassword()
             End If
             strMessage = modemAuto.ReadUntil(3000, "new password:", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             strMessage = modemAuto.ReadUntil(3000, "new password:", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             'Update the password
             Using cmd As New SqlClient.SqlCommand("UPDATE CARRIER_SETTINGS SET BBSUSERPW = @NEWPW  WHERE CAR_ABBR=@CARABBR", cnSQL)
-              cmd.Parameters.AddWithValue("@NEWPW", tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
-              cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
+              cmd.Parameters.AddWithValue("@NEWPW", tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString)
+              cmd.Parameters.AddWithValue("@CARABBR", tblModemCarriers.Rows(cboCarriers.SelectedIndex)("CAR_ABBR").ToString)
               Try
                 cmd.ExecuteNonQuery()
               Catch ex As Exception
@@ -1583,13 +1583,13 @@ SkipSend:
           GoTo MyError
         End If
         AddStatus("Sending Submitter ID")
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         strMessage = modemAuto.ReadUntil(3000, "Password:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
         AddStatus("Sending Password")
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         strMessage = modemAuto.ReadUntil(3000, "Logoff", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
@@ -1680,12 +1680,12 @@ SkipSend:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         strMessage = modemAuto.ReadUntil(3000, "Password:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
 
         strArray = Split("invalid login|Selection:", "|")
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
@@ -1696,12 +1696,12 @@ SkipSend:
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
             strMessage = modemAuto.ReadUntil(3000, "Password:", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
             End If
-            modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+            modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
             strArray = Split("invalid login|Selection:", "|")
             strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
 
@@ -1852,13 +1852,13 @@ SkipSend:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         AddStatus("Waiting for password request")
         strMessage = modemAuto.ReadUntil(3000, "PASSWORD:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         AddStatus("Password has been sent")
         ' An extra Enter follows the password without waiting for a prompt.
         modemAuto.Write(vbCr)
@@ -1998,14 +1998,14 @@ SkipBPsend:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERID").ToString & vbCr)
         AddStatus("Waiting for password request")
 
         strMessage = modemAuto.ReadUntil(3000, "password:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        modemAuto.Write(tblModemCarriers(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
+        modemAuto.Write(tblModemCarriers.Rows(cboCarriers.SelectedIndex)("BBSUSERPW").ToString & vbCr)
         AddStatus("Password has been sent")
 
         If gloXmitMode <> "R" Then
@@ -2027,7 +2027,7 @@ SkipBPsend:
                   GoTo MyError
                 End If
                 ' Unlike the "BS" group, only a TEST_PROD of exactly "T" picks test here.
-                If tblModemCarriers(cboCarriers.SelectedIndex)("TEST_PROD").ToString = "T" Then
+                If tblModemCarriers.Rows(cboCarriers.SelectedIndex)("TEST_PROD").ToString = "T" Then
                   'Send Test Claim
                   modemAuto.Write("T" & vbCr)
 

@@ -10,7 +10,7 @@ Imports Rebex.IO.Compression
 Imports TXTextControl
 Imports Newtonsoft.Json
 
-Module modClaims
+Partial Module modClaims
 
     ''' <summary>
     ''' Delimiters shared by every caller of GetFieldValue. Setting them changes how all later

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports System.Data.SqlClient
 Imports CDS
 
-Module modClaims
+Partial Module modClaims
 
 
     ''' <summary>
@@ -160,7 +160,7 @@ Module modClaims
         ' Saved so the matrix position can be restored when the segment has no match.
         iBookmark = iMxRow
         For rowIdx As Integer = 0 To tblCarrierMatrix.Rows.Count - 1
-            If tblCarrierMatrix(rowIdx).Item(MATRIX.SEGINDEX) = dvCarrierClaimData.Item(iRawDataRow).Item(CLAIMDATA.SEGINDEX) Then
+            If tblCarrierMatrix.Rows(rowIdx).Item(MATRIX.SEGINDEX) = dvCarrierClaimData.Item(iRawDataRow).Item(CLAIMDATA.SEGINDEX) Then
                 iMxRow = rowIdx
                 Exit For
             End If
@@ -169,7 +169,7 @@ Module modClaims
 
         ' When nothing matched, iMxRow still holds an older row, so this check fails and the
         ' earlier position is kept.
-        If tblCarrierMatrix(iMxRow).Item(MATRIX.SEGINDEX) <> dvCarrierClaimData(iRawDataRow).Item(CLAIMDATA.SEGINDEX) Then
+        If tblCarrierMatrix.Rows(iMxRow).Item(MATRIX.SEGINDEX) <> dvCarrierClaimData(iRawDataRow).Item(CLAIMDATA.SEGINDEX) Then
             MsgBox("No Match found for the following segment:" & dvCarrierClaimData(iRawDataRow).Item(CLAIMDATA.SEGINDEX))
             iMxRow = iBookmark
         End If
@@ -247,7 +247,7 @@ Module modClaims
         If strFileType = "P" Then 'ClaimData is the entire block of strings from the array fed from the file.
             strClaimData = ""
             For i As Long = 0 To tblClaimData.Rows.Count - 1
-                strClaimData &= tblClaimData(i)("RAWDATA").ToString
+                strClaimData &= tblClaimData.Rows(i)("RAWDATA").ToString
             Next i
         End If
 
@@ -294,7 +294,7 @@ Module modClaims
     Public Sub OutputClaimTableToFile(ByVal strOutputFileName As String)
         Dim strOutputContents As String = ""
         For r As Integer = 0 To tblClaimData.Rows.Count - 1
-            strOutputContents &= tblClaimData(r).Item(CLAIMDATA.Carrier).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.RCVHL).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.PRVHL).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.SBRHL).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.PATHL).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.CLAIM).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.DETAIL).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.SEGINDEX).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.RAWDATA).ToString & ", " & tblClaimData(r).Item(CLAIMDATA.EXCLUDED).ToString & vbCrLf
+            strOutputContents &= tblClaimData.Rows(r).Item(CLAIMDATA.Carrier).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.RCVHL).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.PRVHL).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.SBRHL).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.PATHL).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.CLAIM).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.DETAIL).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.SEGINDEX).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.RAWDATA).ToString & ", " & tblClaimData.Rows(r).Item(CLAIMDATA.EXCLUDED).ToString & vbCrLf
         Next
         If IO.File.Exists(strOutputFileName) Then IO.File.Delete(strOutputFileName)
         Dim outfile As New IO.StreamWriter(strOutputFileName)

@@ -11,6 +11,7 @@ Public Module modMain
     Public gloPracticeListDBName As String = ""
     Public gloPracticeListTableName As String = "Practice List"
     Public rSettings As DataRow
+    Public cnDbase As System.Data.OleDb.OleDbConnection
     Public tblSettings As DataTable
 
     ' Licensing, program mode and user
@@ -60,16 +61,71 @@ Public Module modMain
     Public igloMailBatchID As Integer = 0
     Public astrERACheckNumbers() As String = New String() {}
 
+    ''' <summary>
+    ''' The folder path with one trailing directory separator ("\" on Windows).
+    ''' </summary>
     Public Function EndingSlash(ByVal sPath As String) As String
-        Throw New NotImplementedException("Start-up: EndingSlash")
+        If sPath Is Nothing Then sPath = ""
+        If sPath.EndsWith("\") OrElse sPath.EndsWith(IO.Path.DirectorySeparatorChar) Then Return sPath
+        Return sPath & IO.Path.DirectorySeparatorChar
     End Function
 
+    ''' <summary>
+    ''' The path to hand to the file system. On Windows it is returned unchanged. Elsewhere (Mono)
+    ''' "C:\ProgramData" becomes the common application data folder (as on Windows), any other
+    ''' drive letter is dropped, and backslashes become slashes.
+    ''' </summary>
+    Public Function WinPath(ByVal sPath As String) As String
+        If sPath Is Nothing OrElse IO.Path.DirectorySeparatorChar = "\"c Then Return sPath
+        If sPath.Length >= 2 AndAlso sPath(1) = ":"c AndAlso Char.IsLetter(sPath(0)) Then
+            sPath = sPath.Substring(2)
+            If (sPath & "\").StartsWith("\ProgramData\", StringComparison.OrdinalIgnoreCase) Then
+                sPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData) & sPath.Substring(12)
+            End If
+        End If
+        Return sPath.Replace("\", "/")
+    End Function
+
+    ''' <summary>
+    ''' AES-256 (CBC) with a key made from SHA-256 of sPass; the output is Base64 of a fresh random
+    ''' IV followed by the cipher text.
+    ''' </summary>
     Public Function AES_Encrypt(ByVal sInput As String, ByVal sPass As String) As String
-        Throw New NotImplementedException("Start-up: database login (AES_Encrypt)")
+        Using oAES As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create()
+            Using oSHA As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
+                oAES.Key = oSHA.ComputeHash(System.Text.Encoding.UTF8.GetBytes(sPass))
+            End Using
+            oAES.GenerateIV()
+            Dim aPlain() As Byte = System.Text.Encoding.UTF8.GetBytes(sInput)
+            Using oEnc As System.Security.Cryptography.ICryptoTransform = oAES.CreateEncryptor()
+                Dim aCipher() As Byte = oEnc.TransformFinalBlock(aPlain, 0, aPlain.Length)
+                Return Convert.ToBase64String(oAES.IV.Concat(aCipher).ToArray())
+            End Using
+        End Using
     End Function
 
+    ''' <summary>
+    ''' Reverses AES_Encrypt (surrounding white space, such as a written line's ending, is
+    ''' ignored). Returns "" when the text cannot be decrypted with this key.
+    ''' </summary>
     Public Function AES_Decrypt(ByVal sInput As String, ByVal sPass As String) As String
-        Throw New NotImplementedException("Start-up: database login (AES_Decrypt)")
+        Try
+            Dim aData() As Byte = Convert.FromBase64String(sInput.Trim())
+            Using oAES As System.Security.Cryptography.Aes = System.Security.Cryptography.Aes.Create()
+                Using oSHA As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create()
+                    oAES.Key = oSHA.ComputeHash(System.Text.Encoding.UTF8.GetBytes(sPass))
+                End Using
+                Dim iIVLength As Integer = oAES.BlockSize \ 8
+                If aData.Length <= iIVLength Then Return ""
+                oAES.IV = aData.Take(iIVLength).ToArray()
+                Using oDec As System.Security.Cryptography.ICryptoTransform = oAES.CreateDecryptor()
+                    Dim aPlain() As Byte = oDec.TransformFinalBlock(aData, iIVLength, aData.Length - iIVLength)
+                    Return New System.Text.UTF8Encoding(False, True).GetString(aPlain)
+                End Using
+            End Using
+        Catch ex As Exception
+            Return ""
+        End Try
     End Function
 
     Public Function Julian2Gregorian(ByVal sJulian As String) As Date

@@ -1,0 +1,15 @@
+Public Class frmERAOptions
+
+    Private Sub frmERAOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Throw New NotImplementedException("ERA autopost: ERA options (ERA_OPTIONS)")
+    End Sub
+
+    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
+        Throw New NotImplementedException("ERA autopost: ERA options (ERA_OPTIONS)")
+    End Sub
+
+    Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
+        Me.Close()
+    End Sub
+
+End Class
