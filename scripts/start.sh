@@ -4,7 +4,6 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 exe=002_V6/src/bin/Debug/net48/V6.exe
 [ -f "$exe" ] || dotnet build 002_V6/src/V6.vbproj -nologo -v q
-export MONO_IOMAP=all
 if [ -n "${DISPLAY:-}" ]; then
     exec mono "$exe" "$@"
 else

@@ -15,7 +15,7 @@ dotnet build tests/V6.Tests/V6.Tests.vbproj -nologo -v q
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 log=$(mktemp)
 status=0
-MONO_IOMAP=all xvfb-run -a mono "$runner" \
+xvfb-run -a mono "$runner" \
     tests/TransferStudio.Tests/bin/Debug/net48/TransferStudio.Tests.dll \
     tests/V6.Tests/bin/Debug/net48/V6.Tests.dll -noshadow 2>&1 | tee "$log" || status=$?
 total=$(grep -oE 'Total: [0-9]+' "$log" | awk '{s+=$2} END {print s+0}')

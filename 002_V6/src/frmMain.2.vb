@@ -34,7 +34,7 @@ Partial Public Class frmMain
 
             If strFiles(f).EndsWith(".txt") Then
 
-                Dim strBaseFolder As String = Path.GetFullPath("C:\ProgramData\SELRABEX\V6\")
+                Dim strBaseFolder As String = Path.GetFullPath(WinPath("C:\ProgramData\SELRABEX\V6\"))
                 ' GetFullPath resolves any ".." segments before the test below, so the test
                 ' compares the real target location.
                 Dim strLocalPath As String = Path.GetFullPath(Path.Combine(strBaseFolder, strFiles(f)))
@@ -821,7 +821,7 @@ Partial Public Class frmMain
 
         End Using
 
-        ds.WriteXmlSchema("C:\Temp\ERADATA.xsd")
+        ds.WriteXmlSchema(WinPath("C:\Temp\ERADATA.xsd"))
 
     End Sub
 

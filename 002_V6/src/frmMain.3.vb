@@ -8,202 +8,6 @@ Partial Public Class frmMain
     Inherits Form
 
     ''' <summary>
-    ''' astrERAFileData and astrERAFileNames are read in parallel by the same index. The check text
-    ''' at index k is stored under the name at index k, so both arrays must have the same length.
-    ''' </summary>
-    Dim astrERAFileData() As String
-    Dim astrERAFileNames() As String
-
-    ' The same routine as frmMail's (Private there), filling this form's two arrays.
-    Private Sub SplitERAFileByCheckNumber(ByVal strERAText As String, ByVal strOriginalFileName As String)
-        Dim blnCheckFound As Boolean
-        Dim intCntr As Integer
-        Dim blnFound As Boolean
-        Dim lngCntr As Long
-        Dim lngCntr3 As Long
-        Dim lngCntr2 As Long
-        Dim intFile As Integer
-        Dim strTempData As String
-        Dim strCurCheckNumber As String
-        Dim strNewName As String
-        Dim astrReportText() As String
-        Dim strElementSeperator As String
-        Dim strSegementEndingCharacter As String
-        Dim strTransactionTypeIdentifier As String
-
-        'get segment ending character obtain with carriage line breaks.
-        If InStr(1, strERAText, vbCrLf) = 106 Then
-            strSegementEndingCharacter = "~"
-            strElementSeperator = Mid(strERAText, 104, 1)
-            strERAText = strERAText.Replace(vbCrLf, "~" & vbCrLf)
-        ElseIf InStr(1, strERAText, vbCr) = 106 Then
-            strSegementEndingCharacter = "~"
-            strElementSeperator = Mid(strERAText, 104, 1)
-            strERAText = strERAText.Replace(vbCr, "~" & vbCrLf)
-        ElseIf InStr(1, strERAText, vbLf) = 106 Then
-            strSegementEndingCharacter = "~"
-            strElementSeperator = Mid(strERAText, 104, 1)
-            strERAText = strERAText.Replace(vbLf, "~" & vbCrLf)
-        Else
-            ' Line breaks are stripped first, then the 106th character is read as the segment
-            ' terminator. The terminator is then followed by CRLF so the split below yields one
-            ' segment per entry.
-            strERAText = Replace(strERAText, vbCrLf, "")
-            strSegementEndingCharacter = Mid(strERAText, 106, 1)
-            strElementSeperator = Mid(strERAText, 104, 1)
-            strERAText = strERAText.Replace(strSegementEndingCharacter, strSegementEndingCharacter & vbCrLf)
-        End If
-
-        'NOTE: INSERT VB CRLF AT END OF EVERY SEGMENT IF NOT -- BECUASE YOU CANT ASSUME THIS FOR ALL
-        'A) OCURRANCES
-
-        astrReportText = Split(strERAText, vbCrLf)
-
-        ' Each call starts over with a single empty slot. With no check numbers the loop below
-        ' never runs, and that slot is all that remains.
-        ReDim astrERAFileData(0)
-        ReDim astrERAFileNames(0)
-        astrERAFileData(0) = ""
-        astrERAFileNames(0) = ""
-
-        For lngCntr = 0 To UBound(astrReportText)
-            ' Trimming lets the StartsWith tests match segments that had surrounding whitespace.
-            astrReportText(lngCntr) = astrReportText(lngCntr).Trim
-        Next lngCntr
-
-        ' There is one full pass over all segments per check number. astrERAFileData(i) and
-        ' astrERAFileNames(i) belong to astrERACheckNumbers(i).
-        For intCntr = 0 To UBound(astrERACheckNumbers)
-            ReDim Preserve astrERAFileData(intCntr)
-            ReDim Preserve astrERAFileNames(intCntr)
-
-            strTempData = ""
-
-            Dim strISA As String = ""
-            Dim strGS As String = ""
-            Dim strGE As String = ""
-            Dim strIEA As String = ""
-
-            strCurCheckNumber = astrERACheckNumbers(intCntr).ToString.Trim
-            strNewName = strOriginalFileName
-
-            ' For example, "remit" with check 12345 becomes "remit_12345.era".
-            strNewName = strNewName & "_" & strCurCheckNumber & ".era"
-            blnFound = False
-
-            Using cmdCheckFileNames As New SqlClient.SqlCommand("SELECT NAME FROM MAIL WHERE NAME=@NAME", cnSQL)
-                cmdCheckFileNames.Parameters.AddWithValue("@NAME", strNewName)
-                Try
-                    Using drCheckFileNames As SqlDataReader = cmdCheckFileNames.ExecuteReader()
-                        If drCheckFileNames.HasRows = True Then
-                            blnFound = True
-                        End If
-                    End Using
-                Catch ex As Exception
-                    MsgBox(ex.Message)
-                    ' A failed lookup stops the split. Entries already built for earlier check
-                    ' numbers stay in the arrays.
-                    Exit For
-                End Try
-            End Using
-
-            'Make sure we dont put the same name into here twice.. but if we do, change the file name again
-            If blnFound = True Then
-                For intFile = 1 To 999999
-                    blnFound = False
-                    ' The last four characters, ".era", are cut, so "a_5.era" becomes
-                    ' "a_5(1).era". Each retry builds on the previous candidate, so the second
-                    ' becomes "a_5(1)(2).era".
-                    strNewName = strNewName.Substring(0, strNewName.Length - 4) & "(" & intFile & ").era"
-                    Using cmdCheckFileNames As New SqlClient.SqlCommand("SELECT NAME FROM MAIL WHERE NAME=@NAME", cnSQL)
-                        cmdCheckFileNames.Parameters.AddWithValue("@NAME", strNewName)
-                        Try
-                            Using drCheckFileNames As SqlDataReader = cmdCheckFileNames.ExecuteReader()
-                                If drCheckFileNames.HasRows = True Then
-                                    blnFound = True
-                                End If
-                            End Using
-                        Catch ex As Exception
-                            MsgBox(ex.Message)
-                            Exit Sub
-                        End Try
-                    End Using
-
-                    If blnFound = False Then
-                        Exit For
-                    End If
-                Next intFile
-
-                If blnFound = True Then
-                    MsgBox("You have reached the limit of files by having a MILLION files with the same name. You will need to delete some to continue")
-                    Exit Sub
-                End If
-            End If
-            'pull the ST segment
-            For lngCntr = 0 To UBound(astrReportText)
-                ' The separator is part of each prefix so that STC, which also starts with "ST",
-                ' is not taken as a transaction start. If an envelope segment appears more than
-                ' once, the last one is kept.
-                If astrReportText(lngCntr).StartsWith("ISA" & strElementSeperator) Then
-                    strISA = astrReportText(lngCntr)
-                ElseIf astrReportText(lngCntr).StartsWith("GS" & strElementSeperator) Then
-                    strGS = astrReportText(lngCntr)
-                ElseIf astrReportText(lngCntr).StartsWith("GE" & strElementSeperator) Then
-                    strGE = astrReportText(lngCntr)
-                ElseIf astrReportText(lngCntr).StartsWith("IEA" & strElementSeperator) Then
-                    strIEA = astrReportText(lngCntr)
-                ElseIf astrReportText(lngCntr).StartsWith("ST" & strElementSeperator) Then
-                    blnCheckFound = False
-                    lngCntr2 = lngCntr
-
-                    'pull the item if the thing is TRN Segement
-                    Do While lngCntr <> UBound(astrReportText)
-                        If astrReportText(lngCntr).StartsWith("TRN") Then
-                            Dim astrElement() As String
-                            astrElement = Split(astrReportText(lngCntr), strElementSeperator)
-                            ' Element 0 is the segment ID, so index 2 is TRN02, the check or trace
-                            ' number. For example, "TRN*1*12345*X" yields "12345".
-                            If astrElement(2) = strCurCheckNumber Then
-                                ' On a match, ST through TRN is copied, and blnCheckFound keeps
-                                ' the copying going until the next ST.
-                                For lngCntr3 = lngCntr2 To lngCntr
-                                    strTempData = strTempData & astrReportText(lngCntr3)
-                                Next lngCntr3
-                                blnCheckFound = True
-                                Exit Do
-                            Else
-                                ' A transaction for another check leaves the flag False, so its
-                                ' segments up to the next ST are dropped.
-                                blnCheckFound = False
-                                Exit Do
-                            End If
-                        End If
-                        lngCntr = lngCntr + 1
-                    Loop
-                ElseIf astrReportText(lngCntr).StartsWith("N1" & strElementSeperator & "PE") Then
-                    Dim astrElement() As String
-                    astrElement = Split(astrReportText(lngCntr), strElementSeperator)
-                    strTransactionTypeIdentifier = astrElement(2)
-                    If blnCheckFound = True Then
-                        strTempData = strTempData & astrReportText(lngCntr)
-                    End If
-
-                Else
-                    If blnCheckFound = True Then
-                        strTempData = strTempData & astrReportText(lngCntr)
-                    End If
-                End If
-            Next lngCntr
-
-            ' Envelope segments are never copied inside the loop, so they wrap each output exactly
-            ' once. Each segment still ends with its terminator, so the concatenation stays
-            ' parseable. With no matching transaction, only the envelope remains.
-            astrERAFileData(intCntr) = strISA & strGS & strTempData.Trim & strGE & strIEA
-            astrERAFileNames(intCntr) = strNewName
-        Next intCntr
-    End Sub
-
-    ''' <summary>
     ''' Imports every file in the download folder, one row per report, or one row per check for a
     ''' split ERA. Then it moves each file to Imported_Reports. Eligibility (271) files go to
     ''' ELIGIBILITY_RESPONSES, and Process271Files runs once after the whole folder is done.
@@ -222,7 +26,7 @@ Partial Public Class frmMain
         ' If the configured folder is missing, the fixed folder is used and created. Only the
         ' configured path goes through EndingSlash.
         If Directory.Exists(strSourceDirectory) = False Then
-            strSourceDirectory = "C:\ProgramData\SELRABEX\V6\Downloads\"
+            strSourceDirectory = WinPath("C:\ProgramData\SELRABEX\V6\Downloads\")
             If Directory.Exists(strSourceDirectory) = False Then
                 Directory.CreateDirectory(strSourceDirectory)
             End If
@@ -232,8 +36,8 @@ Partial Public Class frmMain
 
         ' MoveTo at the end of each pass needs Imported_Reports to exist, so both folders are
         ' created before any file is read.
-        If Directory.Exists("C:\ProgramData\SELRABEX\V6\Imported_Reports") = False Then Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\Imported_Reports")
-        If Directory.Exists("C:\ProgramData\SELRABEX\V6\Unzipped_Reports") = False Then Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\Unzipped_Reports")
+        If Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports")) = False Then Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports"))
+        If Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports")) = False Then Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports"))
 
 
         Dim di As DirectoryInfo = New DirectoryInfo(strSourceDirectory)
@@ -264,7 +68,7 @@ Partial Public Class frmMain
                 Dim astrZipFiles(0) As String
                 Using zip As Ionic.Zip.ZipFile = Ionic.Zip.ZipFile.Read(fi.FullName)
                     Dim e As Ionic.Zip.ZipEntry
-                    Dim strUnzipBase As String = Path.GetFullPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\")
+                    Dim strUnzipBase As String = Path.GetFullPath(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"))
                     For Each e In zip
                         Dim strEntryPath As String = Path.GetFullPath(Path.Combine(strUnzipBase, e.FileName))
                         ' Entries whose full path resolves outside Unzipped_Reports, such as
@@ -278,12 +82,12 @@ Partial Public Class frmMain
                         astrZipFiles(UBound(astrZipFiles)) = "C:\ProgramData\SELRABEX\V6\Unzipped_Reports\" & e.FileName
                         ' A file with the same name left by an earlier zip in Unzipped_Reports is
                         ' replaced.
-                        e.Extract("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\", Ionic.Zip.ExtractExistingFileAction.OverwriteSilently) ' overwrite == true
+                        e.Extract(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"), Ionic.Zip.ExtractExistingFileAction.OverwriteSilently) ' overwrite == true
                     Next
                 End Using
 
                 For i = 1 To UBound(astrZipFiles)
-                    Dim ss As FileStream = New FileStream(astrZipFiles(i), FileMode.Open)
+                    Dim ss As FileStream = New FileStream(WinPath(astrZipFiles(i)), FileMode.Open)
                     Dim bbin As BinaryReader = New BinaryReader(ss)
                     aBytes = bbin.ReadBytes(ss.Length)
                     bbin.Close()
@@ -306,7 +110,7 @@ Partial Public Class frmMain
                             End Try
                             ' The extracted file is deleted whether the insert succeeded or only
                             ' showed the SQL error.
-                            File.Delete(astrZipFiles(i))
+                            File.Delete(WinPath(astrZipFiles(i)))
                         End Using
 
 
@@ -358,7 +162,7 @@ Partial Public Class frmMain
                                 End Try
                                 ' This runs once per check. File.Delete does not throw when the
                                 ' file is already gone, so the later calls do nothing.
-                                File.Delete(astrZipFiles(i))
+                                File.Delete(WinPath(astrZipFiles(i)))
                             End Using ' SQL_Command
                         Next
                     Else
@@ -380,7 +184,7 @@ Partial Public Class frmMain
                             SQL_Command.Parameters.AddWithValue("@ReportType", sgloMailFileType)
                             ' Unzipped non-ERA reports are dated by the extracted file's creation
                             ' time. Unzipped ERA checks use the zip file's creation time.
-                            SQL_Command.Parameters.AddWithValue("@ReportDate", File.GetCreationTime(astrZipFiles(i)))
+                            SQL_Command.Parameters.AddWithValue("@ReportDate", File.GetCreationTime(WinPath(astrZipFiles(i))))
                             SQL_Command.Parameters.AddWithValue("@RptType", sgloMailFileType)
                             SQL_Command.Parameters.AddWithValue("@globatchID", igloMailBatchID)
                             SQL_Command.Parameters.AddWithValue("@ERAPayer", sgloPayer)
@@ -407,7 +211,7 @@ Partial Public Class frmMain
                             Catch SQLex As SqlException
                                 MsgBox(SQLex.Message, MsgBoxStyle.OkOnly, "Import Compressed Mail Error 93")
                             End Try
-                            File.Delete(astrZipFiles(i))
+                            File.Delete(WinPath(astrZipFiles(i)))
                         End Using ' SQL_Command
                     End If
 
@@ -520,7 +324,7 @@ Partial Public Class frmMain
                     End Using 'SQL_Command
                 End If
             End If
-            If File.Exists("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fi.Name) = True Then
+            If File.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fi.Name)) = True Then
 
                 Dim fn As String
                 Dim fx As String
@@ -540,14 +344,14 @@ Partial Public Class frmMain
                 ' stays in the download folder for the next run.
                 For j = 0 To 100000
                     ' rename and move with incremental end number (1), (2), (3), etc...
-                    If File.Exists("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fn & "(" & j & ")" & fx) = False Then
-                        fi.MoveTo("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fn & "(" & j & ")" & fx)
+                    If File.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fn & "(" & j & ")" & fx)) = False Then
+                        fi.MoveTo(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fn & "(" & j & ")" & fx))
                         Exit For
                     End If
                 Next
             Else
                 ' MOVE
-                fi.MoveTo("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fi.Name)
+                fi.MoveTo(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fi.Name))
             End If
 
 

@@ -81,7 +81,7 @@ Partial Public Class frmMain
         ' one. File names are appended to it directly, so that slash is required.
         sDestinationFile = rSettings(1).ToString
         If Directory.Exists(sDestinationFile) = False Then
-            sDestinationFile = "C:\ProgramData\SELRABEX\V6\Downloads\"
+            sDestinationFile = WinPath("C:\ProgramData\SELRABEX\V6\Downloads\")
             If Directory.Exists(sDestinationFile) = False Then
                 Directory.CreateDirectory(sDestinationFile)
             End If

@@ -472,6 +472,7 @@ Partial Public Class frmMain
             If reg = False Then
                 If frmNewV6Setup.ShowDialog() <> Windows.Forms.DialogResult.OK Then
                     Me.Close()
+                    Exit Sub
                 End If
             End If
 
@@ -533,13 +534,22 @@ Partial Public Class frmMain
             End If
         End If
 
-        If gloProgramMode.Substring(conValidatorMode, 1) <> "" AndAlso rSettings.Item(5).ToString = "1" Then
+        If gloProgramMode.Substring(conValidatorMode, 1).Trim <> "" AndAlso rSettings.Item(5).ToString = "1" Then
             Me.tmrChecknew.Enabled = True
         End If
 
         If UBound(ArgString) > 0 Then
             Me.tmrAutoRunTasks.Enabled = True
         End If
+    End Sub
+
+    ' Under Mono, Me.Close() inside frmMain_Load disposes the form while Show is still making it
+    ' visible, so the program ends here as on Windows instead of failing on the disposed form.
+    Protected Overrides Sub SetVisibleCore(ByVal value As Boolean)
+        Try
+            MyBase.SetVisibleCore(value)
+        Catch ex As ObjectDisposedException When Me.IsDisposed
+        End Try
     End Sub
 
 End Class

@@ -25,7 +25,7 @@ Partial Public Class frmNewV6Setup
 
         ' The old files are read only when upgrading and CARRIER.DBF exists in the chosen folder.
         ' The item count check stops carriers from being added twice when this runs again.
-        If optUpgradeValidator.Checked And File.Exists(EndingSlash(txtValidatorFolder.Text) & "CARRIER.DBF") Then
+        If optUpgradeValidator.Checked And File.Exists(WinPath(EndingSlash(txtValidatorFolder.Text) & "CARRIER.DBF")) Then
             If lsvCarriers.Items.Count = 0 Then
 
                 ' For the dBASE driver the Data Source is the folder, and each DBF file in it is a

@@ -108,9 +108,9 @@ Partial Public Class frmNewV6Setup
         Dim oReg As RegistryKey
         ' The working folders are created on every load; CreateDirectory is only called when a
         ' folder is missing.
-        If Not IO.Directory.Exists("C:\ProgramData\SELRABEX\V6\") Then IO.Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\")
-        If Not IO.Directory.Exists("C:\ProgramData\SELRABEX\V6\Downloads") Then IO.Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\Downloads")
-        If Not IO.Directory.Exists("C:\ProgramData\SELRABEX\V6\ANSIFiles") Then IO.Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\ANSIFiles")
+        If Not IO.Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\")) Then IO.Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\"))
+        If Not IO.Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Downloads")) Then IO.Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\Downloads"))
+        If Not IO.Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\ANSIFiles")) Then IO.Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\ANSIFiles"))
         ' Both import start dates default to one year before today, e.g. loading on 15 March gives
         ' 15 March of the previous year.
         dtpClaimsFrom.Value = DateAdd(DateInterval.Year, -1, Today)
@@ -119,17 +119,17 @@ Partial Public Class frmNewV6Setup
         ' holding a carrier file wins and ends the search.
         optNoOtherValidator.Checked = True
         'check if default validator 5 install folder has dbf files
-        If IO.File.Exists("C:\Program Files\Validator5\Carrier.dbf") Then
+        If IO.File.Exists(WinPath("C:\Program Files\Validator5\Carrier.dbf")) Then
             optUpgradeValidator.Checked = True
             txtValidatorFolder.Text = "C:\Program Files\Validator5\"
             Exit Sub
         End If
-        If IO.File.Exists("C:\Program Files (x86)\Validator5\Carrier.dbf") Then
+        If IO.File.Exists(WinPath("C:\Program Files (x86)\Validator5\Carrier.dbf")) Then
             optUpgradeValidator.Checked = True
             txtValidatorFolder.Text = "C:\Program Files (x86)\Validator5\"
             Exit Sub
         End If
-        If IO.File.Exists("C:\Lytec\Validator5\Carrier.dbf") Then
+        If IO.File.Exists(WinPath("C:\Lytec\Validator5\Carrier.dbf")) Then
             optUpgradeValidator.Checked = True
             txtValidatorFolder.Text = "C:\Lytec\Validator5\"
             Exit Sub
@@ -150,8 +150,8 @@ Partial Public Class frmNewV6Setup
         ' is empty or absent. If that value is set but the folder has no CARRIER.DBF, no further
         ' location is tried.
         If sRegData <> "" Then
-            If IO.Directory.Exists(sRegData) Then
-                If IO.File.Exists(EndingSlash(sRegData) & "CARRIER.DBF") Then
+            If IO.Directory.Exists(WinPath(sRegData)) Then
+                If IO.File.Exists(WinPath(EndingSlash(sRegData) & "CARRIER.DBF")) Then
                     optUpgradeValidator.Checked = True
                     txtValidatorFolder.Text = EndingSlash(sRegData)
                     Exit Sub
@@ -171,8 +171,8 @@ Partial Public Class frmNewV6Setup
             End If
 
             If sRegData <> "" Then
-                If IO.Directory.Exists(sRegData) Then
-                    If IO.File.Exists(EndingSlash(sRegData) & "CARRIER.DBF") Then
+                If IO.Directory.Exists(WinPath(sRegData)) Then
+                    If IO.File.Exists(WinPath(EndingSlash(sRegData) & "CARRIER.DBF")) Then
                         optUpgradeValidator.Checked = True
                         txtValidatorFolder.Text = EndingSlash(sRegData)
                         Exit Sub
@@ -345,12 +345,12 @@ Partial Public Class frmNewV6Setup
                         MsgBox("You must specify a folder where your existing Validator is located in order to proceed", MsgBoxStyle.OkOnly, "Unable to continue")
                         Return False
                     Else
-                        If System.IO.Directory.Exists(txtValidatorFolder.Text) = False Then
+                        If System.IO.Directory.Exists(WinPath(txtValidatorFolder.Text)) = False Then
                             MsgBox("The folder you specified as your existing Validator folder cannot be located", MsgBoxStyle.OkOnly, "Unable to continue")
                             Return False
                         Else
                             sFldr = EndingSlash(txtValidatorFolder.Text)
-                            If System.IO.File.Exists(sFldr & "CARRIER.DBF") = False Then
+                            If System.IO.File.Exists(WinPath(sFldr & "CARRIER.DBF")) = False Then
                                 MsgBox("The folder you specified as your existing Validator folder does not contain any settings to import", MsgBoxStyle.OkOnly, "Unable to continue")
                                 Return False
                             End If

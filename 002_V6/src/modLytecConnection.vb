@@ -6,7 +6,7 @@ Module modLytecConnection
     ''' Shows each database name on the server in its own message box.
     ''' </summary>
     Public Sub ConnectToLytec()
-        If Dir(My.Application.Info.DirectoryPath & "\lytecdb.dat", FileAttribute.Normal) = "" Then
+        If Dir(WinPath(My.Application.Info.DirectoryPath & "\lytecdb.dat"), FileAttribute.Normal) = "" Then
 
         End If
 
