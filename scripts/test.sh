@@ -10,6 +10,7 @@ if [ ${#need[@]} -gt 0 ]; then
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null
 fi
+dotnet build stubs/SqlServer/SqlServer.csproj -nologo -v q
 dotnet build tests/TransferStudio.Tests/TransferStudio.Tests.csproj -nologo -v q
 dotnet build tests/V6.Tests/V6.Tests.vbproj -nologo -v q
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"

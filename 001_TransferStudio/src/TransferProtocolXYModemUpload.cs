@@ -52,6 +52,10 @@ namespace TransferStudio
 	internal class TransferProtocolXYModemUpload : TransferProtocolXYModemBase
 	{
 		private bool useCrc;
+		// YMODEM: after a file's EOT the receiver asks for the next header (or the empty one that
+		// ends the batch) with a fresh 'C'; it purges its input before asking, so nothing may be
+		// sent before that 'C' has arrived.
+		private bool awaitingNextHeaderRequest;
 		public TransferProtocolXYModemUpload(Transfer2 Transfer, TransferProtocol protocol) : base(Transfer, protocol)
 		{
 			this.useCrc = true;
@@ -66,6 +70,7 @@ namespace TransferStudio
 			
 			// Wait for an NAK or C before sending data
 			WaitForNAKorC();
+			awaitingNextHeaderRequest = false;
 		}
 		
 		public override void EndSession(bool success)
@@ -76,6 +81,8 @@ namespace TransferStudio
 				{
 					if (this.hasFileInfoSector)
 					{
+						if (awaitingNextHeaderRequest)
+							WaitForNAKorC();
 						// Write the null sector (indicating end of data)
 						byte[] fileSector = new byte[(128)];
 						fileSector.Initialize();
@@ -113,6 +120,9 @@ namespace TransferStudio
 				
 				firstSector.Initialize();
 				xb.CopyTo(firstSector, 0);
+
+				if (awaitingNextHeaderRequest)
+					WaitForNAKorC();
 					
 				// Write the first sector (containing the filename, size and date)
 				SendSector((byte)0, firstSector);
@@ -157,6 +167,7 @@ namespace TransferStudio
 						
 			// Send an end of transmission
 			SendEOT();
+			awaitingNextHeaderRequest = true;
 		}
 		
 		private void SendSectorWithoutConfirmation(byte sectorIndex, byte[] data)

@@ -33,7 +33,7 @@ Partial Public Class frmMail
 
         sFileData = ""
         docEncoding = New Text.UTF8Encoding()
-        strDownloadPath = rSettings(1).ToString()
+        strDownloadPath = WinPath(rSettings(1).ToString())
         instrData = False
 
         ' With no download folder there is nothing to import, and no other folder is created.
@@ -43,8 +43,8 @@ Partial Public Class frmMail
 
         ' Both working folders are created on demand, so this has to run before any extraction or
         ' move.
-        If Not Directory.Exists("C:\ProgramData\SELRABEX\V6\Imported_Reports") Then Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\Imported_Reports")
-        If Not Directory.Exists("C:\ProgramData\SELRABEX\V6\Unzipped_Reports") Then Directory.CreateDirectory("C:\ProgramData\SELRABEX\V6\Unzipped_Reports")
+        If Not Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports")) Then Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports"))
+        If Not Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports")) Then Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports"))
 
         dInfo = New DirectoryInfo(strDownloadPath)
 
@@ -83,22 +83,22 @@ Partial Public Class frmMail
                     ' before the original file is moved.
                     Using zip As ZipFile = ZipFile.Read(EndingSlash(strDownloadPath) & fInfo.Name)
                         For Each ZipEntry As ZipEntry In zip
-                            Dim strEntryFullPath As String = Path.GetFullPath(Path.Combine("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\", ZipEntry.FileName))
+                            Dim strEntryFullPath As String = Path.GetFullPath(Path.Combine(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"), ZipEntry.FileName))
                             ' An entry whose combined, resolved path falls outside
                             ' Unzipped_Reports is skipped, so it is neither extracted nor listed
                             ' for import.
-                            If Not strEntryFullPath.StartsWith("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\", StringComparison.OrdinalIgnoreCase) Then Continue For
+                            If Not strEntryFullPath.StartsWith(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"), StringComparison.OrdinalIgnoreCase) Then Continue For
 
                             ReDim Preserve astrZipEntries(UBound(astrZipEntries) + 1)
                             astrZipEntries(UBound(astrZipEntries)) = "C:\ProgramData\SELRABEX\V6\Unzipped_Reports\" & ZipEntry.FileName
                             ' Entries with the same name overwrite one another, and each is read
                             ' back right after the whole archive has been extracted.
-                            ZipEntry.Extract("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\", ExtractExistingFileAction.OverwriteSilently)
+                            ZipEntry.Extract(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"), ExtractExistingFileAction.OverwriteSilently)
                         Next
                     End Using
 
                     For x = 1 To UBound(astrZipEntries)
-                        str = New FileStream(astrZipEntries(x), FileMode.Open)
+                        str = New FileStream(WinPath(astrZipEntries(x)), FileMode.Open)
                         binReader = New BinaryReader(str)
                         bytes = binReader.ReadBytes(CInt(str.Length))
                         binReader.Close()
@@ -130,7 +130,7 @@ Partial Public Class frmMail
                                     MsgBox(ex.Message, , "Import Compressed Mail Error 93")
                                 End Try
                                 'Delete the unzipped file.
-                                System.IO.File.Delete(astrZipEntries(x))
+                                System.IO.File.Delete(WinPath(astrZipEntries(x)))
                             End Using
                         ElseIf sgloMailFileType = "ERA" And UBound(astrERACheckNumbers) > 0 And blnSplitERAs Then
                             ' Splitting happens only when astrERACheckNumbers has more than one
@@ -219,7 +219,7 @@ Partial Public Class frmMail
                                         End Try
 
                                         'Delete the unzipped file.
-                                        System.IO.File.Delete(astrZipEntries(x))
+                                        System.IO.File.Delete(WinPath(astrZipEntries(x)))
                                     End With
                                 End Using
                             Next
@@ -248,15 +248,15 @@ Partial Public Class frmMail
                                     ' Reports that are not split take their report date from the
                                     ' extracted file; a date outside 1800 to 9999 falls back to
                                     ' Today.
-                                    If IsDate(System.IO.File.GetCreationTime(astrZipEntries(x))) Then
-                                        If CDate(System.IO.File.GetCreationTime(astrZipEntries(x))) >= CDate("01/01/1800") And CDate(System.IO.File.GetCreationTime(astrZipEntries(x))) <= CDate("12/31/9999") Then
-                                            .AddWithValue("@ReportDate", System.IO.File.GetCreationTime(astrZipEntries(x)))
+                                    If IsDate(System.IO.File.GetCreationTime(WinPath(astrZipEntries(x)))) Then
+                                        If CDate(System.IO.File.GetCreationTime(WinPath(astrZipEntries(x)))) >= CDate("01/01/1800") And CDate(System.IO.File.GetCreationTime(WinPath(astrZipEntries(x)))) <= CDate("12/31/9999") Then
+                                            .AddWithValue("@ReportDate", System.IO.File.GetCreationTime(WinPath(astrZipEntries(x))))
                                         Else
                                             .AddWithValue("@ReportDate", Today)
                                         End If
-                                    ElseIf IsDate(System.IO.File.GetLastWriteTime(astrZipEntries(x))) Then
-                                        If CDate(System.IO.File.GetLastWriteTime(astrZipEntries(x))) >= CDate("01/01/1800") And CDate(System.IO.File.GetLastWriteTime(astrZipEntries(x))) <= CDate("12/31/9999") Then
-                                            .AddWithValue("@ReportDate", System.IO.File.GetLastWriteTime(astrZipEntries(x)))
+                                    ElseIf IsDate(System.IO.File.GetLastWriteTime(WinPath(astrZipEntries(x)))) Then
+                                        If CDate(System.IO.File.GetLastWriteTime(WinPath(astrZipEntries(x)))) >= CDate("01/01/1800") And CDate(System.IO.File.GetLastWriteTime(WinPath(astrZipEntries(x)))) <= CDate("12/31/9999") Then
+                                            .AddWithValue("@ReportDate", System.IO.File.GetLastWriteTime(WinPath(astrZipEntries(x))))
                                         Else
                                             .AddWithValue("@ReportDate", Today)
                                         End If
@@ -302,7 +302,7 @@ Partial Public Class frmMail
                                     End Try
 
                                     'Delete the unzipped file.
-                                    System.IO.File.Delete(astrZipEntries(x))
+                                    System.IO.File.Delete(WinPath(astrZipEntries(x)))
                                 End With
                             End Using
                         End If
@@ -474,7 +474,7 @@ Partial Public Class frmMail
                 End If
 
                 'Move the file to the "Imported_Reports" folder.
-                If File.Exists("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fInfo.Name) Then
+                If File.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fInfo.Name)) Then
                     ' The name is taken, so a counter in parentheses is added before the
                     ' extension.
                     Dim strFileNameNoExt As String
@@ -497,8 +497,8 @@ Partial Public Class frmMail
                     ' Names are tried from (0) up to (100000); if every one is taken, the loop
                     ' ends without moving the file, and it stays in the download folder.
                     Do
-                        If Not File.Exists("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & strFileNameNoExt & "(" & iCounter & ")" & strExtension) Then
-                            fInfo.MoveTo("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & strFileNameNoExt & "(" & iCounter & ")" & strExtension)
+                        If Not File.Exists(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & strFileNameNoExt & "(" & iCounter & ")" & strExtension)) Then
+                            fInfo.MoveTo(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & strFileNameNoExt & "(" & iCounter & ")" & strExtension))
                             Exit Do
                         End If
 
@@ -509,7 +509,7 @@ Partial Public Class frmMail
                 Else
                     ' For a zip, the archive itself is moved only after all of its entries have
                     ' been imported.
-                    fInfo.MoveTo("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fInfo.Name)
+                    fInfo.MoveTo(WinPath("C:\ProgramData\SELRABEX\V6\Imported_Reports\" & fInfo.Name))
                 End If
             End With
         Next

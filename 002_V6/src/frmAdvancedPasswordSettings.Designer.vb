@@ -26,6 +26,7 @@ Partial Class frmAdvancedPasswordSettings
         Me.gridFuturePasswords = New System.Windows.Forms.DataGridView()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
+        Me.colPassword = New System.Windows.Forms.DataGridViewTextBoxColumn()
         CType(Me.gridFuturePasswords, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -41,10 +42,18 @@ Partial Class frmAdvancedPasswordSettings
         'gridFuturePasswords
         '
         Me.gridFuturePasswords.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.gridFuturePasswords.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colPassword})
         Me.gridFuturePasswords.Location = New System.Drawing.Point(12, 25)
         Me.gridFuturePasswords.Name = "gridFuturePasswords"
         Me.gridFuturePasswords.Size = New System.Drawing.Size(376, 194)
         Me.gridFuturePasswords.TabIndex = 1
+        '
+        'colPassword
+        '
+        Me.colPassword.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.colPassword.HeaderText = "Password"
+        Me.colPassword.MaxInputLength = 20
+        Me.colPassword.Name = "colPassword"
         '
         'cmdOK
         '
@@ -91,4 +100,5 @@ Partial Class frmAdvancedPasswordSettings
     Friend WithEvents gridFuturePasswords As System.Windows.Forms.DataGridView
     Friend WithEvents cmdOK As System.Windows.Forms.Button
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents colPassword As System.Windows.Forms.DataGridViewTextBoxColumn
 End Class

@@ -102,12 +102,64 @@ Partial Public Class frmBackup
         ClearFields()
     End Sub
 
+    ''' <summary>
+    ''' Deletes the job on screen (row through DA.DeleteCommand, then its scheduled task). A job
+    ''' not yet saved is only dropped from the screen.
+    ''' </summary>
     Private Sub cmdDelete_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdDelete.Click
-        Throw New NotImplementedException("Backup: delete a job")
+        If lblID.Text <> "" Then
+            If MsgBox("Are you sure you would like to delete this backup job: " & txtDescription.Text & "?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Confirm Delete") <> MsgBoxResult.Yes Then Exit Sub
+            Try
+                tblData.Rows(iCurrentRow).Delete()
+                Me.DA.Update(tblData)
+            Catch ex As Exception
+                tblData.RejectChanges()
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
+            DeleteScheduledTask()
+            If iCurrentRow > tblData.Rows.Count - 1 Then iCurrentRow = tblData.Rows.Count - 1
+        End If
+
+        If tblData.Rows.Count > 0 Then
+            If iCurrentRow < 0 Then iCurrentRow = 0
+            FillFields()
+        Else
+            iCurrentRow = 0
+            ClearFields()
+            cmdSave.Enabled = False
+        End If
     End Sub
 
+    ''' <summary>
+    ''' Lists the jobs by description and shows the one picked (after the save prompt).
+    ''' </summary>
     Private Sub cmdLookup_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdLookup.Click
-        Throw New NotImplementedException("Backup: look up a job")
+        If tblData.Rows.Count = 0 Then Exit Sub
+        Using frmPick As New Form, lstPick As New ListBox, cmdPickOK As New Button
+            frmPick.Text = "Look Up Backup Job"
+            frmPick.FormBorderStyle = FormBorderStyle.FixedDialog
+            frmPick.MinimizeBox = False
+            frmPick.MaximizeBox = False
+            frmPick.StartPosition = FormStartPosition.CenterParent
+            frmPick.ClientSize = New Size(300, 260)
+            lstPick.SetBounds(8, 8, 284, 212)
+            For Each rJob As DataRow In tblData.Rows
+                lstPick.Items.Add(rJob.Item(conDescField).ToString)
+            Next
+            If iCurrentRow < lstPick.Items.Count Then lstPick.SelectedIndex = iCurrentRow
+            cmdPickOK.Text = "OK"
+            cmdPickOK.SetBounds(217, 228, 75, 23)
+            cmdPickOK.DialogResult = DialogResult.OK
+            AddHandler lstPick.DoubleClick, Sub() frmPick.DialogResult = DialogResult.OK
+            frmPick.Controls.Add(lstPick)
+            frmPick.Controls.Add(cmdPickOK)
+            frmPick.AcceptButton = cmdPickOK
+            If frmPick.ShowDialog(Me) <> DialogResult.OK OrElse lstPick.SelectedIndex < 0 Then Exit Sub
+            If Not OkToLeaveRecord() Then Exit Sub
+            iCurrentRow = tblData.Rows.IndexOf(tblData.Rows.Find(lstPick.SelectedItem.ToString))
+        End Using
+        FillFields()
     End Sub
 
     Private Sub frmBackup_Load(sender As System.Object, e As EventArgs) Handles MyBase.Load
@@ -381,7 +433,8 @@ Partial Public Class frmBackup
             txtSTPassword.Text = tblData.Rows(iCurrentRow).Item("Password").ToString
 
             txtTaskStartDate.Text = tblData.Rows(iCurrentRow).Item("TaskStart").ToString
-            tmStart.Text = tblData.Rows(iCurrentRow).Item("TaskStartTime").ToString
+            ' Set through Value: Mono's DateTimePicker parses Text in its display format only.
+            If IsDBNull(tblData.Rows(iCurrentRow).Item("TaskStartTime")) Then tmStart.Text = "" Else tmStart.Value = tblData.Rows(iCurrentRow).Item("TaskStartTime")
 
             txtTaskEndsOn.Text = tblData.Rows(iCurrentRow).Item("TaskEnd").ToString
 
@@ -527,8 +580,9 @@ Partial Public Class frmBackup
         ' A task made on another computer cannot be switched on or off here. The stored name is
         ' compared with the upper-case computer name, so it must be stored in upper case. An empty
         ' name leaves scheduling enabled.
-        If txtTaskCPUName.Text <> "" AndAlso txtTaskCPUName.Text <> My.Computer.Name.ToUpper Then
+        If tblData.Rows(iCurrentRow).Item("TaskCPU").ToString <> "" AndAlso tblData.Rows(iCurrentRow).Item("TaskCPU").ToString <> My.Computer.Name.ToUpper Then
             ckSchedule.Enabled = False
+            txtTaskCPUName.Text = tblData.Rows(iCurrentRow).Item("TaskCPU").ToString
         End If
 
         ' Both flags are reset only after every control is set, so the record starts out

@@ -187,6 +187,8 @@ Partial Public Class frmBackup
             tblData.Rows.Add(rAdd)
             ' The row is in tblData from Rows.Add, but only DA.Update writes it to the database.
             Me.DA.Update(tblData)
+            ' Reloaded so that UID (and the task's -B number) is the server's identity.
+            tblData.Clear() : Me.DA.Fill(tblData)
 
             'Now we have to get the ID from the newly added row to add to the recordset
             rFind = tblData.Rows.Find(txtDescription.Text)

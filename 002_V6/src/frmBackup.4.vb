@@ -58,6 +58,10 @@ Partial Public Class frmBackup
                         MsgBox("You indicated you would like us to compress your backup, but you did not indicate if we are to create one backup file or multiple. Please choose one of the two options.", vbOKOnly, "Failed Validation Check")
                         Return False
                     End If
+                    If ckCompressEncryptZipFile.Checked And txtCompressPassword.Text <> txtCompressPassword2.Text Then
+                        MsgBox("The zip file password and its confirmation do not match.", vbOKOnly, "Failed Validation Check")
+                        Return False
+                    End If
                 End If
             Case 4 'FTP - only check if FTP is checked
                 If ckFTP.Checked Then
@@ -530,11 +534,11 @@ Partial Public Class frmBackup
     End Sub
 
     Private Sub cboZipFilenameVariable1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName1.SelectedIndexChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFilenameVariable1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName1.TextChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameSep1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboZipName2.KeyPress
@@ -545,11 +549,11 @@ Partial Public Class frmBackup
     End Sub
 
     Private Sub cboZipFileNameSep1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName2.SelectedIndexChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameSep1_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName2.TextChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameVariable2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboZipName3.KeyPress
@@ -560,11 +564,11 @@ Partial Public Class frmBackup
     End Sub
 
     Private Sub cboZipFileNameVariable2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName3.SelectedIndexChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameVariable2_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName3.TextChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameSep2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboZipName4.KeyPress
@@ -575,11 +579,11 @@ Partial Public Class frmBackup
     End Sub
 
     Private Sub cboZipFileNameSep2_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName4.SelectedIndexChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameSep2_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName4.TextChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameVariable3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboZipName5.KeyPress
@@ -590,11 +594,11 @@ Partial Public Class frmBackup
     End Sub
 
     Private Sub cboZipFileNameVariable3_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName5.SelectedIndexChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameVariable3_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName5.TextChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameExtension_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cboZipName6.KeyPress
@@ -605,11 +609,11 @@ Partial Public Class frmBackup
     End Sub
 
     Private Sub cboZipFileNameExtension_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName6.SelectedIndexChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub cboZipFileNameExtension_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboZipName6.TextChanged
-        lblExampleZipFileName.Text = CalculateBackupFileName()
+        lblExampleZipFileName.Text = CalculateBackupFileName(cboZipName1.Text & cboZipName2.Text & cboZipName3.Text & cboZipName4.Text & cboZipName5.Text & "." & cboZipName6.Text.Replace(".", ""))
     End Sub
 
     Private Sub ckCompressEncryptZipFile_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ckCompressEncryptZipFile.CheckedChanged

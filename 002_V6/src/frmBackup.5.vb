@@ -77,7 +77,7 @@ Partial Public Class frmBackup
         If txtRemoteDir.Text <> "" Then
             ' The dialog is pre-pointed only at a folder that exists; otherwise it keeps whatever
             ' SelectedPath it already had.
-            If Directory.Exists(txtRemoteDir.Text) Then cdlRemoteFolder.SelectedPath = txtRemoteDir.Text
+            If Directory.Exists(modMain.WinPath(txtRemoteDir.Text)) Then cdlRemoteFolder.SelectedPath = modMain.WinPath(txtRemoteDir.Text)
         End If
         cdlRemoteFolder.ShowDialog()
         ' The dialog result is not read. The existence test alone decides whether the text box is
@@ -88,7 +88,7 @@ Partial Public Class frmBackup
     End Sub
     Private Sub cmdCopyFolderBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopyFolderBrowse.Click
         If txtCopyFolderName.Text <> "" Then
-            If Directory.Exists(txtCopyFolderName.Text) Then cdlLocalFolder.SelectedPath = txtCopyFolderName.Text
+            If Directory.Exists(modMain.WinPath(txtCopyFolderName.Text)) Then cdlLocalFolder.SelectedPath = modMain.WinPath(txtCopyFolderName.Text)
         End If
         cdlLocalFolder.ShowDialog()
 
@@ -630,8 +630,24 @@ Partial Public Class frmBackup
     Private Sub txtNotifyEmailsOnError_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtNotifyEmailsOnError.TextChanged
         cmdSave.Enabled = True
     End Sub
+    ''' <summary>
+    ''' A calendar for the start date (cmdPickDate1) or the end date (cmdPickDate2); the picked day
+    ''' goes into the box in its MM/dd/yyyy mask.
+    ''' </summary>
     Private Sub cmdPickDate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPickDate1.Click, cmdPickDate2.Click
-        Throw New NotImplementedException("Backup: pick a schedule date")
+        Dim txtTarget As MaskedTextBox = txtTaskStartDate
+        If sender Is cmdPickDate2 Then txtTarget = txtTaskEndsOn
+        Using frmPick As New Form, calPick As New MonthCalendar
+            calPick.MaxSelectionCount = 1
+            If IsDate(txtTarget.Text) Then calPick.SetDate(CDate(txtTarget.Text))
+            AddHandler calPick.DateSelected, Sub() frmPick.DialogResult = DialogResult.OK
+            frmPick.Text = "Pick a Date"
+            frmPick.FormBorderStyle = FormBorderStyle.FixedToolWindow
+            frmPick.StartPosition = FormStartPosition.CenterParent
+            frmPick.Controls.Add(calPick)
+            frmPick.ClientSize = calPick.Size
+            If frmPick.ShowDialog(Me) = DialogResult.OK Then txtTarget.Text = Format(calPick.SelectionStart, "MM/dd/yyyy")
+        End Using
     End Sub
     ''' <summary>
     ''' Sends one fixed test message. Every field is checked before any connection is opened, and

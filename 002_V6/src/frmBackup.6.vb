@@ -219,11 +219,11 @@ Partial Public Class frmBackup
             'loop thru the filenames
             For i = 0 To UBound(sFilenames)
                 'does it exist
-                If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString) Then
+                If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString)) Then
                     lstCurrentActivity.Items.Add("Removing Prior SQL Backup file: " & sFilenames(i).ToString)
                     lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
                     'yes, so delete it
-                    IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString)
+                    IO.File.Delete(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString))
                 End If
             Next
         End If
@@ -314,14 +314,14 @@ Partial Public Class frmBackup
                                 End If
                             End If
                             'add the files we created
-                            myZip.AddFile(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString, "")
-                            myZip.Save(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(i).ToString)
+                            myZip.AddFile(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString), "")
+                            myZip.Save(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(i).ToString))
                         End Using
                         'if we want to remove the original files, then lets do so
                         If dtPrimaryRow("ZipRemove") = 1 Then
                             lstCurrentActivity.Items.Add("Removing Backup File " & sFilenames(i).ToString)
                             lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
-                            IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString)
+                            IO.File.Delete(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString))
                         End If
                     Next
                 Else
@@ -337,13 +337,13 @@ Partial Public Class frmBackup
                             End If
                         End If
                         'add the files we created
-                        myZip.AddFile(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString(), "")
-                        myZip.Save(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(0).ToString)
+                        myZip.AddFile(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString()), "")
+                        myZip.Save(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(0).ToString))
                         'if we want to remove the original files, then lets do so
                         If dtPrimaryRow("ZipRemove") = 1 Then
                             lstCurrentActivity.Items.Add("Removing Backup File " & sFilenames(0).ToString)
                             lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
-                            IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString)
+                            IO.File.Delete(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString))
                         End If
                     End Using
                 End If
@@ -360,17 +360,17 @@ Partial Public Class frmBackup
             If dtPrimaryRow("CopyToAlternate") = 1 Then
                 If dtPrimaryRow("MultipleBackupFiles") = 1 Then
                     For i = 0 To UBound(sFilenames)
-                        If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString) Then
+                        If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString)) Then
                             lstCurrentActivity.Items.Add("Copying " & sFilenames(i).ToString & " from " & dtPrimaryRow("RemoteFolder").ToString & " to " & dtPrimaryRow("CopyLocalFolder").ToString)
                             lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
-                            IO.File.Copy(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString, modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sFilenames(i).ToString)
+                            IO.File.Copy(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(i).ToString), modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sFilenames(i).ToString))
                         End If
                     Next
                 Else
                     lstCurrentActivity.Items.Add("Copying " & sFilenames(0).ToString & " from " & dtPrimaryRow("RemoteFolder").ToString & " to " & dtPrimaryRow("CopyLocalFolder").ToString)
                     lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
-                    If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString) Then
-                        IO.File.Copy(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString, modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sFilenames(0).ToString)
+                    If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString)) Then
+                        IO.File.Copy(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sFilenames(0).ToString), modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sFilenames(0).ToString))
                     End If
                 End If
                 If dtPrimaryRow("COMPRESS") = 1 Then
@@ -378,15 +378,15 @@ Partial Public Class frmBackup
                         For i = 0 To UBound(sZipFileNames)
                             lstCurrentActivity.Items.Add("Copying " & sZipFileNames(i).ToString & " from " & dtPrimaryRow("RemoteFolder").ToString & " to " & dtPrimaryRow("CopyLocalFolder").ToString)
                             lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
-                            If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(i).ToString) Then
-                                IO.File.Copy(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(i).ToString, modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sZipFileNames(i).ToString)
+                            If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(i).ToString)) Then
+                                IO.File.Copy(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(i).ToString), modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sZipFileNames(i).ToString))
                             End If
                         Next
                     Else
                         lstCurrentActivity.Items.Add("Copying " & sZipFileNames(0).ToString & " from " & dtPrimaryRow("RemoteFolder").ToString & " to " & dtPrimaryRow("CopyLocalFolder").ToString)
                         lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
-                        If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(0).ToString) Then
-                            IO.File.Copy(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(0).ToString, modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sZipFileNames(0).ToString)
+                        If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(0).ToString)) Then
+                            IO.File.Copy(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sZipFileNames(0).ToString), modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & sZipFileNames(0).ToString))
                         End If
                     End If
                 End If
@@ -427,6 +427,11 @@ Partial Public Class frmBackup
                         'log onto the server with our username and password
                         SFTP.Login(dtPrimaryRow("FTPUser"), dtPrimaryRow("FTPPassword"))
                         If dtPrimaryRow("FTPUploadPath").ToString <> "" Then SFTP.ChangeDirectory(dtPrimaryRow("FTPUploadPath"))
+                        For Each sUpload As String In RunFileNames(dtPrimaryRow, sFilenames, sZipFileNames)
+                            lstCurrentActivity.Items.Add("Uploading " & sUpload)
+                            SFTP.PutFile(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sUpload), sUpload)
+                        Next
+                        SFTP.Disconnect()
                     Catch ex As Exception
                         lstCurrentActivity.Items.Add("Error With SFTP: " & ex.Message)
                         lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
@@ -445,9 +450,11 @@ Partial Public Class frmBackup
                         If dtPrimaryRow("FTPUploadPath").ToString <> "" Then FTPs.ChangeDirectory(dtPrimaryRow("FTPUploadPath"))
 
                         'now, we send the files we want, and the location we want them in
-                        For i = 0 To UBound(sFilenames)
-                            FTPs.PutFile(sFilenames(i), sFilenames(i))
+                        For Each sUpload As String In RunFileNames(dtPrimaryRow, sFilenames, sZipFileNames)
+                            lstCurrentActivity.Items.Add("Uploading " & sUpload)
+                            FTPs.PutFile(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sUpload), sUpload)
                         Next
+                        FTPs.Disconnect()
 
                     Catch ex As Exception
                         lstCurrentActivity.Items.Add("Error with FTPS: " & ex.Message)
@@ -463,7 +470,11 @@ Partial Public Class frmBackup
                         FTP.Connect(dtPrimaryRow("FTPAddress"), dtPrimaryRow("FTPPort"))
                         FTP.Login(dtPrimaryRow("FTPUser"), dtPrimaryRow("FTPPassword"))
                         If dtPrimaryRow("FTPUploadPath").ToString <> "" Then FTP.ChangeDirectory(dtPrimaryRow("FTPUploadPath"))
-
+                        For Each sUpload As String In RunFileNames(dtPrimaryRow, sFilenames, sZipFileNames)
+                            lstCurrentActivity.Items.Add("Uploading " & sUpload)
+                            FTP.PutFile(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & sUpload), sUpload)
+                        Next
+                        FTP.Disconnect()
                     Catch ex As Exception
                         lstCurrentActivity.Items.Add("Error with FTP" & ex.Message)
                         lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
@@ -568,14 +579,14 @@ Partial Public Class frmBackup
                                 While rdr.Read
                                     'remove each file from the remotefolder, and copylocalfolder if we have one
                                     If rdr("Backup_File_Name").ToString <> "" Then
-                                        If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString) Then
+                                        If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString)) Then
                                             'yes, so delete it
-                                            IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString)
+                                            IO.File.Delete(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString))
                                         End If
                                         If dtPrimaryRow("CopyLocalFolder").ToString <> "" Then
-                                            If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString) Then
+                                            If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString)) Then
                                                 'yes, so delete it
-                                                IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString)
+                                                IO.File.Delete(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString))
                                             End If
                                         End If
                                     End If
@@ -621,8 +632,10 @@ Partial Public Class frmBackup
                             End While
                         End Using
                     Catch ex As Exception
-                        MsgBox(ex.Message)
-                        Exit Function
+                        lstCurrentActivity.Items.Add("Error Counting Backup Runs: " & ex.Message)
+                        lstCurrentActivity.TopIndex = lstCurrentActivity.Items.Count - 1
+                        ReDim Preserve asBackupErrors(UBound(asBackupErrors) + 1)
+                        asBackupErrors(UBound(asBackupErrors)) = lstCurrentActivity.Items(lstCurrentActivity.Items.Count - 1)
                     End Try
                 End Using
 
@@ -646,14 +659,14 @@ Partial Public Class frmBackup
 
                                 While rdr.Read
                                     If rdr("Backup_File_Name").ToString <> "" Then
-                                        If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString) Then
+                                        If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString)) Then
                                             'yes, so delete it
-                                            IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString)
+                                            IO.File.Delete(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & rdr("Backup_File_Name").ToString))
                                         End If
                                         If dtPrimaryRow("CopyLocalFolder").ToString <> "" Then
-                                            If IO.File.Exists(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString) Then
+                                            If IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString)) Then
                                                 'yes, so delete it
-                                                IO.File.Delete(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString)
+                                                IO.File.Delete(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("CopyLocalFolder").ToString) & rdr("Backup_File_Name").ToString))
                                             End If
                                         End If
                                     End If
@@ -781,6 +794,21 @@ Partial Public Class frmBackup
 
         'return ok
         Return UBound(asBackupErrors)
+    End Function
+
+    ''' <summary>
+    ''' The files of this run that are in RemoteFolder for the upload: the backup files and, when
+    ''' compressed, the zips (only the first of each when the job writes a single file).
+    ''' </summary>
+    Private Function RunFileNames(ByVal dtPrimaryRow As DataRow, ByVal sFilenames() As String, ByVal sZipFileNames() As String) As List(Of String)
+        Dim lstNames As New List(Of String)
+        Dim iLast As Integer = UBound(sFilenames)
+        If dtPrimaryRow("MultipleBackupFiles") <> 1 Then iLast = 0
+        For i As Integer = 0 To iLast
+            lstNames.Add(sFilenames(i))
+            If dtPrimaryRow("COMPRESS") = 1 AndAlso i <= UBound(sZipFileNames) AndAlso sZipFileNames(i) <> "" Then lstNames.Add(sZipFileNames(i))
+        Next
+        Return lstNames.Where(Function(s) IO.File.Exists(modMain.WinPath(modMain.EndingSlash(dtPrimaryRow("RemoteFolder").ToString) & s))).ToList
     End Function
 
 End Class

@@ -128,6 +128,8 @@ Partial Public Class frmBackup
         tmrRunBackup.Enabled = False
         ' The timer is disabled first so the job starts only once per time the timer is enabled.
         RunBackup(gloBackupID, True)
+        ' A run that stopped early has not closed the program yet; an unattended run always ends it.
+        If Not Me.IsDisposed Then frmMain.Close() : Me.Close()
     End Sub
 
     ''' <summary>

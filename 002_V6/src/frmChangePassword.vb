@@ -35,8 +35,43 @@ Public Class frmChangePassword
             End If
             If frmEstablishSystemPassword.SaveSystemPassword(txtNewPassword.Text) Then Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
-            Throw New NotImplementedException("Start-up: change a user's own password (USERS)")
+            If Not UserPasswordIs(txtOldPassword.Text) Then
+                MsgBox("The current password you entered is not correct.", MsgBoxStyle.Exclamation, "Change Password")
+                txtOldPassword.Text = ""
+                txtOldPassword.Focus()
+                Exit Sub
+            End If
+            Using cmd As New SqlClient.SqlCommand("UPDATE USERS SET PASSWORD=@PASSWORD WHERE USER_CODE=@USER_CODE", cnSQL)
+                cmd.Parameters.AddWithValue("@PASSWORD", AES_Encrypt(txtNewPassword.Text, gloAESPassword))
+                cmd.Parameters.AddWithValue("@USER_CODE", gloCurrentUser)
+                Try
+                    cmd.ExecuteNonQuery()
+                Catch ex As SqlClient.SqlException
+                    MsgBox(ex.Message)
+                    Exit Sub
+                End Try
+            End Using
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
+
+    ''' <summary>
+    ''' Whether sPassword is the current user's password in USERS (none stored means "").
+    ''' </summary>
+    Private Function UserPasswordIs(ByVal sPassword As String) As Boolean
+        Using cmd As New SqlClient.SqlCommand("SELECT PASSWORD FROM USERS WHERE USER_CODE=@USER_CODE", cnSQL)
+            cmd.Parameters.AddWithValue("@USER_CODE", gloCurrentUser)
+            Try
+                Using rdr As SqlClient.SqlDataReader = cmd.ExecuteReader
+                    If Not rdr.Read Then Return False
+                    If IsDBNull(rdr(0)) OrElse rdr(0).ToString = "" Then Return sPassword = ""
+                    Return sPassword <> "" AndAlso AES_Decrypt(rdr(0).ToString, gloAESPassword) = sPassword
+                End Using
+            Catch ex As SqlClient.SqlException
+                MsgBox(ex.Message)
+                Return False
+            End Try
+        End Using
+    End Function
 
 End Class

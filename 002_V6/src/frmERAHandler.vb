@@ -4,7 +4,8 @@ Public Class frmERAHandler
     ' list of MAIL UIDs for frmMail to select after reloading.
 
     Private Sub frmERAHandler_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Throw New NotImplementedException("Mail: advanced ERA options (frmERAHandler)")
+        ' Cancel leaves no choice behind.
+        gloFormLoadModifier = ""
     End Sub
 
     Private Sub cmdEOB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEOB.Click

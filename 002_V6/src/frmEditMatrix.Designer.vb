@@ -25,6 +25,10 @@ Partial Class frmEditMatrix
         Me.lblInfo = New System.Windows.Forms.Label()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
+        Me.gridFields = New System.Windows.Forms.DataGridView()
+        Me.colField = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colValue = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        CType(Me.gridFields, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'lblInfo
@@ -35,9 +39,34 @@ Partial Class frmEditMatrix
         Me.lblInfo.TabIndex = 0
         Me.lblInfo.Text = ""
         '
+        'gridFields
+        '
+        Me.gridFields.AllowUserToAddRows = False
+        Me.gridFields.AllowUserToDeleteRows = False
+        Me.gridFields.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.gridFields.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colField, Me.colValue})
+        Me.gridFields.Location = New System.Drawing.Point(12, 34)
+        Me.gridFields.Name = "gridFields"
+        Me.gridFields.RowHeadersVisible = False
+        Me.gridFields.Size = New System.Drawing.Size(320, 260)
+        Me.gridFields.TabIndex = 3
+        '
+        'colField
+        '
+        Me.colField.HeaderText = "Field"
+        Me.colField.Name = "colField"
+        Me.colField.ReadOnly = True
+        Me.colField.Width = 110
+        '
+        'colValue
+        '
+        Me.colValue.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.colValue.HeaderText = "Value"
+        Me.colValue.Name = "colValue"
+        '
         'cmdOK
         '
-        Me.cmdOK.Location = New System.Drawing.Point(170, 49)
+        Me.cmdOK.Location = New System.Drawing.Point(170, 303)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Size = New System.Drawing.Size(75, 23)
         Me.cmdOK.TabIndex = 1
@@ -47,7 +76,7 @@ Partial Class frmEditMatrix
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(257, 49)
+        Me.cmdCancel.Location = New System.Drawing.Point(257, 303)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(75, 23)
         Me.cmdCancel.TabIndex = 2
@@ -60,7 +89,8 @@ Partial Class frmEditMatrix
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdCancel
-        Me.ClientSize = New System.Drawing.Size(344, 84)
+        Me.ClientSize = New System.Drawing.Size(344, 338)
+        Me.Controls.Add(Me.gridFields)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.cmdOK)
         Me.Controls.Add(Me.lblInfo)
@@ -71,6 +101,7 @@ Partial Class frmEditMatrix
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Edit Companion Guide Entry"
+        CType(Me.gridFields, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -78,4 +109,7 @@ Partial Class frmEditMatrix
     Friend WithEvents lblInfo As System.Windows.Forms.Label
     Friend WithEvents cmdOK As System.Windows.Forms.Button
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents gridFields As System.Windows.Forms.DataGridView
+    Friend WithEvents colField As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colValue As System.Windows.Forms.DataGridViewTextBoxColumn
 End Class

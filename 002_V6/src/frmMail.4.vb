@@ -274,8 +274,14 @@ Partial Public Class frmMail
                 cmd.ExecuteNonQuery()
             Catch ex As SqlException
                 MsgBox(ex.Message)
+                Exit Sub
             End Try
         End Using
+
+        ' The new folder is a Send-to target at once, numbered as LoadFolders numbers them.
+        ReDim Preserve astrMailFolderKeys(UBound(astrMailFolderKeys) + 1)
+        astrMailFolderKeys(UBound(astrMailFolderKeys)) = strKeyName
+        mnuSendToFolder.DropDownItems.Add(CStr(UBound(astrMailFolderKeys)) & " = " & tvwFolders.Nodes.Find(strKeyName, True)(0).FullPath, Nothing, AddressOf SendToFolder_OnClick)
     End Sub
 
     ''' <summary>
@@ -365,6 +371,7 @@ Partial Public Class frmMail
 
             ' Set the TreeView control's SelectedNode to the new node.
             Me.tvwFolders.SelectedNode = _Node
+            SaveFolderPlace(_Node)
 
         ElseIf (e.Data.GetDataPresent("System.Windows.Forms.DataGridViewSelectedRowCollection", True)) Then
             Dim strUpdate As String = ""
@@ -396,6 +403,33 @@ Partial Public Class frmMail
             End If
             LoadMail()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes a moved folder's new Parent and Node_Level, and its subfolders' levels, to
+    ''' Mailbox_Folders. The two fixed folders are never stored as moved.
+    ''' </summary>
+    Private Sub SaveFolderPlace(ByVal nodFolder As TreeNode)
+        Dim nodChild As TreeNode
+        If nodFolder.Name <> "ALL" AndAlso nodFolder.Name <> "UNREADMAIL" Then
+            Using cmd As New SqlCommand("UPDATE " & gloV6DBName & ".DBO.Mailbox_Folders SET Parent=@Parent, Node_Level=@NodeLevel WHERE Key_Name=@KeyName", cnSQL)
+                If nodFolder.Parent Is Nothing Then
+                    cmd.Parameters.AddWithValue("@Parent", DBNull.Value)
+                Else
+                    cmd.Parameters.AddWithValue("@Parent", nodFolder.Parent.Name)
+                End If
+                cmd.Parameters.AddWithValue("@NodeLevel", nodFolder.Level)
+                cmd.Parameters.AddWithValue("@KeyName", nodFolder.Name)
+                Try
+                    cmd.ExecuteNonQuery()
+                Catch ex As SqlException
+                    MsgBox(ex.Message)
+                End Try
+            End Using
+        End If
+        For Each nodChild In nodFolder.Nodes
+            SaveFolderPlace(nodChild)
+        Next
     End Sub
 
     Private Sub tvwFolders_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles tvwFolders.DragEnter

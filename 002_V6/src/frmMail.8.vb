@@ -130,12 +130,34 @@ Partial Public Class frmMail
         Call LoadMail()
     End Sub
 
+    ''' <summary>
+    ''' Enter was handled in KeyDown; this keeps it from reaching the text box as a beep.
+    ''' </summary>
+    Private Sub txtSearchFor_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtSearchFor.KeyPress
+        If e.KeyChar = ChrW(Keys.Enter) Then e.Handled = True
+    End Sub
+
+    ''' <summary>
+    ''' Typing restarts the search timer, so the list reloads once typing pauses.
+    ''' </summary>
+    Private Sub txtSearchFor_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSearchFor.TextChanged
+        tmrSearch.Enabled = False
+        ' Only typing counts: the code clears the box itself when a folder is selected.
+        If blnFlxMailBusy OrElse Not txtSearchFor.Focused Then Exit Sub
+        tmrSearch.Enabled = True
+    End Sub
+
+    Private Sub tmrSearch_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSearch.Tick
+        tmrSearch.Enabled = False
+        Call LoadMail()
+    End Sub
+
     Private Sub cmdDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDelete.Click, mnuDeleteMail.Click, mnuDeleteMail2.Click
-        Throw New NotImplementedException("Mail: delete mail")
+        DeleteMail()
     End Sub
 
     Private Sub cmdAddMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddMail.Click, mnuAddMail.Click, mnuAddMail2.Click
-        Throw New NotImplementedException("Mail: add mail")
+        AddMail()
     End Sub
 
     Private Sub mnuArchiveMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuArchiveMail.Click
@@ -247,6 +269,7 @@ Partial Public Class frmMail
     End Sub
 
     Private Sub cmdEditFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEditFolder.Click, mnuEditFolder.Click, mnuEditFolder2.Click
+        If tvwFolders.SelectedNode Is Nothing Then Exit Sub
         ProposedDialogToolStripMenuItem_Click(sender, e)
     End Sub
 
@@ -355,15 +378,17 @@ Partial Public Class frmMail
                 ' The name is only precise to the minute, so a second run in the same minute
                 ' reuses the name. The old file is deleted first.
                 strTempFileName = "C:\ProgramData\SELRABEX\V6\ERA_" & Format(Now, "yyMMddHHmm") & ".era"
-                If File.Exists(strTempFileName) Then
-                    File.Delete(strTempFileName)
+                If File.Exists(WinPath(strTempFileName)) Then
+                    File.Delete(WinPath(strTempFileName))
                 End If
-                Dim sw As New StreamWriter(strTempFileName)
+                Dim sw As New StreamWriter(WinPath(strTempFileName))
                 sw.Write(strReportData)
                 sw.Close()
 
                 'Call this after the EOB is created
                 gloFormLoadModifier = strTempFileName
+                ' The wizard marks this mail row posted through lblMailUID when it finishes.
+                frmERAAutopostWizard.lblMailUID.Text = Convert.ToString(flxMail.SelectedRows(0).Cells(colUID.Index).Value)
                 ' The wizard receives the file path through gloFormLoadModifier. Show is modeless,
                 ' so this method returns at once while the wizard still needs the file.
                 frmERAAutopostWizard.Show()

@@ -101,7 +101,9 @@ Partial Public Class frmMail
         ' done. The flag is cleared first so the next normal open stays open.
         If gloAutoMailCheck = "MAIL" Then
             gloAutoMailCheck = ""
-            Me.Close()
+            ' Closed once Show has finished: Mono cannot close a form (an MDI child above all)
+            ' from inside its own Load.
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         End If
 
         ' The menu is shown only when the report file sits beside the executable. Nothing here
@@ -140,16 +142,172 @@ Partial Public Class frmMail
         End With
     End Sub
 
+    ''' <summary>
+    ''' Shows the first selected mail in the preview pane (a 277 as its text translation, and as
+    ''' the ClaimStatus report when that report sits beside the executable) and marks the
+    ''' selection read.
+    ''' </summary>
     Private Sub ReadReport()
-        Throw New NotImplementedException("Mail: read or open a message (ReadReport)")
+        If flxMail.SelectedRows.Count = 0 Then Exit Sub
+        PreviewSplitPanel.Panel2Collapsed = False
+        mnuShowPreviewPane.Checked = True
+        If ShowPreview() = "277" AndAlso File.Exists(modMain.EndingSlash(My.Application.Info.DirectoryPath) & "ClaimStatus.rpt") Then
+            ReportTranslate277(strPreviewData)
+        End If
+        MarkMail(True)
     End Sub
 
+    ' The report text last put into the preview pane.
+    Private strPreviewData As String = ""
+
+    ''' <summary>
+    ''' Puts the first selected mail's REPORT_DATA into rtb and returns its REPORT_TYPE ("" when
+    ''' nothing is selected or the row is gone).
+    ''' </summary>
+    Private Function ShowPreview() As String
+        Dim strType As String = ""
+        strPreviewData = ""
+        If flxMail.SelectedRows.Count = 0 Then Return ""
+        Using cmdRead As New SqlCommand("SELECT REPORT_DATA, REPORT_TYPE FROM " & gloV6DBName & ".DBO.MAIL WHERE UID=@UID", cnSQL)
+            cmdRead.Parameters.AddWithValue("@UID", flxMail.SelectedRows(0).Cells(colUID.Index).Value)
+            Try
+                Using drRead As SqlDataReader = cmdRead.ExecuteReader()
+                    If drRead.Read() Then
+                        strPreviewData = drRead(0).ToString
+                        strType = drRead(1).ToString
+                    End If
+                End Using
+            Catch ex As SqlException
+                MsgBox(ex.Message)
+                Return ""
+            End Try
+        End Using
+        ' A 277 too short for its ISA header is shown as it is.
+        If strType = "277" AndAlso strPreviewData.Length > 106 Then
+            rtb.Text = TextTranslate277(strPreviewData)
+        Else
+            rtb.Text = strPreviewData
+        End If
+        Return strType
+    End Function
+
+    ''' <summary>
+    ''' Selecting a row previews it and, when blnMarkMailReadOnClick is on, marks it read.
+    ''' </summary>
+    Private Sub flxMail_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles flxMail.CellClick
+        If e.RowIndex < 0 OrElse blnFlxMailBusy Then Exit Sub
+        ShowPreview()
+        MarkMail()
+    End Sub
+
+    ''' <summary>
+    ''' Clears First_Viewed of the selected mail, so it counts as unread again and shows in bold.
+    ''' </summary>
     Private Sub UnMarkMail()
-        Throw New NotImplementedException("Mail: mark as unread (UnMarkMail)")
+        Dim i As Integer
+        Dim strUpdate As String = ""
+        Dim r As DataGridViewRow
+        Using cmd As New SqlCommand
+            For Each r In flxMail.SelectedRows
+                i += 1
+                strUpdate &= "UPDATE MAIL SET First_Viewed=NULL WHERE UID=@UID_" & i & ";" & vbNewLine
+                cmd.Parameters.AddWithValue("@UID_" & i, r.Cells(colUID.Index).Value)
+                r.Cells(colFirstViewed.Index).Value = Nothing
+                r.DefaultCellStyle.Font = New Font(flxMail.DefaultCellStyle.Font, FontStyle.Bold)
+            Next
+            If strUpdate = "" Then Exit Sub
+            cmd.CommandText = strUpdate
+            cmd.Connection = cnSQL
+            Try
+                cmd.ExecuteNonQuery()
+            Catch ex As SqlException
+                MsgBox(ex.Message)
+            End Try
+        End Using
     End Sub
 
+    ''' <summary>
+    ''' Fills both Check Mail menus with the claims carriers, as "ABBR = Contractor".
+    ''' </summary>
     Private Sub EnableAppropriateCarriersToCheckForMail()
-        Throw New NotImplementedException("Mail: check mail (EnableAppropriateCarriersToCheckForMail)")
+        mnuCheckMail.DropDownItems.Clear()
+        mnuCheckMail2.DropDownItems.Clear()
+        Using cmdCarriers As New SqlCommand("SELECT CAR_ABBR, CONTRACTOR FROM " & gloV6DBName & ".DBO.CARRIER_SETTINGS ORDER BY CAR_ABBR", cnSQL)
+            Try
+                Using drCarriers As SqlDataReader = cmdCarriers.ExecuteReader()
+                    While drCarriers.Read()
+                        mnuCheckMail.DropDownItems.Add(drCarriers(0).ToString & " = " & drCarriers(1).ToString, Nothing, AddressOf CheckMail_OnClick)
+                        mnuCheckMail2.DropDownItems.Add(drCarriers(0).ToString & " = " & drCarriers(1).ToString, Nothing, AddressOf CheckMail_OnClick)
+                    End While
+                End Using
+            Catch ex As SqlException
+                MsgBox(ex.Message)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Downloads one carrier's mail through the terminal in receive mode; tmrImportNewReports
+    ''' imports what arrives when the session ends.
+    ''' </summary>
+    Private Sub CheckMail_OnClick(ByVal sender As Object, ByVal e As EventArgs)
+        Dim intPos As Integer = sender.ToString.IndexOf(" = ")
+        If intPos < 1 Then Exit Sub
+        gloCurrentCarrierAbbr = sender.ToString.Substring(0, intPos)
+        gloCurrentCarrierName = sender.ToString.Substring(intPos + 3)
+        gloXmitMode = "R"
+        frmTerminal.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Deletes the selected mail after a Yes.
+    ''' </summary>
+    Private Sub DeleteMail()
+        Dim i As Integer
+        Dim strDelete As String = ""
+        Dim r As DataGridViewRow
+        If flxMail.SelectedRows.Count = 0 Then Exit Sub
+        If MsgBox("Are you sure you wish to delete the " & flxMail.SelectedRows.Count & " selected mail item(s)?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Delete Mail") <> MsgBoxResult.Yes Then Exit Sub
+        Using cmd As New SqlCommand
+            For Each r In flxMail.SelectedRows
+                i += 1
+                strDelete &= "DELETE FROM " & gloV6DBName & ".DBO.MAIL WHERE UID=@UID_" & i & ";" & vbNewLine
+                cmd.Parameters.AddWithValue("@UID_" & i, r.Cells(colUID.Index).Value)
+            Next
+            cmd.CommandText = strDelete
+            cmd.Connection = cnSQL
+            Try
+                cmd.ExecuteNonQuery()
+            Catch ex As SqlException
+                MsgBox(ex.Message)
+            End Try
+        End Using
+        rtb.Text = ""
+        LoadMail()
+    End Sub
+
+    ''' <summary>
+    ''' Imports files the user picks: each is copied into the download folder and the import runs,
+    ''' so it is classified, split and stored like any downloaded report.
+    ''' </summary>
+    Private Sub AddMail()
+        Dim strFile As String
+        Dim strDownloadPath As String = WinPath(rSettings(1).ToString())
+        If Not Directory.Exists(strDownloadPath) Then
+            MsgBox("The download folder " & rSettings(1).ToString() & " does not exist. Please set it in the program options.", MsgBoxStyle.Exclamation, "Add Mail")
+            Exit Sub
+        End If
+        With cdlOpenFile
+            .FileName = ""
+            .Multiselect = True
+            .Title = "Add Mail"
+            If .ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+            For Each strFile In .FileNames
+                File.Copy(strFile, modMain.EndingSlash(strDownloadPath) & Path.GetFileName(strFile), True)
+            Next
+        End With
+        ImportReportsFromDownloadFolder()
+        LoadMail()
     End Sub
 
 End Class

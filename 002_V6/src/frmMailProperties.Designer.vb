@@ -23,21 +23,39 @@ Partial Class frmMailProperties
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.lblInfo = New System.Windows.Forms.Label()
+        Me.lblName = New System.Windows.Forms.Label()
+        Me.txtName = New System.Windows.Forms.TextBox()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'lblInfo
         '
-        Me.lblInfo.Location = New System.Drawing.Point(12, 15)
+        Me.lblInfo.Location = New System.Drawing.Point(12, 41)
         Me.lblInfo.Name = "lblInfo"
-        Me.lblInfo.Size = New System.Drawing.Size(360, 13)
+        Me.lblInfo.Size = New System.Drawing.Size(360, 208)
         Me.lblInfo.TabIndex = 0
         Me.lblInfo.Text = ""
         '
+        'lblName
+        '
+        Me.lblName.AutoSize = True
+        Me.lblName.Location = New System.Drawing.Point(12, 15)
+        Me.lblName.Name = "lblName"
+        Me.lblName.Size = New System.Drawing.Size(38, 13)
+        Me.lblName.TabIndex = 3
+        Me.lblName.Text = "Name:"
+        '
+        'txtName
+        '
+        Me.txtName.Location = New System.Drawing.Point(60, 12)
+        Me.txtName.Name = "txtName"
+        Me.txtName.Size = New System.Drawing.Size(312, 20)
+        Me.txtName.TabIndex = 4
+        '
         'cmdOK
         '
-        Me.cmdOK.Location = New System.Drawing.Point(210, 49)
+        Me.cmdOK.Location = New System.Drawing.Point(210, 259)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Size = New System.Drawing.Size(75, 23)
         Me.cmdOK.TabIndex = 1
@@ -47,7 +65,7 @@ Partial Class frmMailProperties
         'cmdCancel
         '
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.cmdCancel.Location = New System.Drawing.Point(297, 49)
+        Me.cmdCancel.Location = New System.Drawing.Point(297, 259)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(75, 23)
         Me.cmdCancel.TabIndex = 2
@@ -60,10 +78,12 @@ Partial Class frmMailProperties
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdCancel
-        Me.ClientSize = New System.Drawing.Size(384, 84)
+        Me.ClientSize = New System.Drawing.Size(384, 294)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.cmdOK)
         Me.Controls.Add(Me.lblInfo)
+        Me.Controls.Add(Me.txtName)
+        Me.Controls.Add(Me.lblName)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
@@ -76,6 +96,8 @@ Partial Class frmMailProperties
 
     End Sub
     Friend WithEvents lblInfo As System.Windows.Forms.Label
+    Friend WithEvents lblName As System.Windows.Forms.Label
+    Friend WithEvents txtName As System.Windows.Forms.TextBox
     Friend WithEvents cmdOK As System.Windows.Forms.Button
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
 End Class

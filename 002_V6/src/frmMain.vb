@@ -154,6 +154,12 @@ Partial Public Class frmMain
                     If File.Exists(WinPath(gloSharedDataFolder & "dblogin.dat")) Then
                         Kill(WinPath(gloSharedDataFolder & "dblogin.dat"))
                     End If
+                    ' The loop reads the stored login (dblogin.udl) first, so it goes too and frmDbLogin asks again.
+                    If File.Exists(WinPath(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl")) Then
+                        Kill(WinPath(EndingSlash(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)) & "SELRABEX\V6\dblogin.udl"))
+                    End If
+                    clientLogin = ""
+                    dbLogin = ""
                     Continue Do
                 Else
                     Me.Close()

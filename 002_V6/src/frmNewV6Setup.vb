@@ -323,7 +323,15 @@ Partial Public Class frmNewV6Setup
         lsvCarriers.Items(iCarToSave).SubItems(6).Text = txtFirstName.Text
         lsvCarriers.Items(iCarToSave).SubItems(5).Text = txtLastName.Text
         lsvCarriers.Items(iCarToSave).SubItems(11).Text = cboTestProd.SelectedIndex
-        lsvCarriers.Items(iCarToSave).SubItems(13).Text = txtAddressOrPhone.Text
+        ' The address goes back to the subitem ShowCarrierData reads for the chosen method.
+        Select Case cboXmitMethod.SelectedIndex
+            Case 0
+                lsvCarriers.Items(iCarToSave).SubItems(27).Text = txtAddressOrPhone.Text
+            Case 1
+                lsvCarriers.Items(iCarToSave).SubItems(33).Text = txtAddressOrPhone.Text
+            Case Else
+                lsvCarriers.Items(iCarToSave).SubItems(13).Text = txtAddressOrPhone.Text
+        End Select
         lsvCarriers.Items(iCarToSave).SubItems(14).Text = txtBBSLogin.Text
         lsvCarriers.Items(iCarToSave).SubItems(12).Text = cboXmitMethod.SelectedIndex
         lsvCarriers.Items(iCarToSave).SubItems(15).Text = txtBBSPass.Text
@@ -368,8 +376,106 @@ Partial Public Class frmNewV6Setup
         Return True
     End Function
 
+    ''' <summary>
+    ''' Writes each chosen carrier to CARRIER_SETTINGS (replacing a row of the same abbreviation),
+    ''' showing progress, then turns Finish into OK.
+    ''' </summary>
     Private Sub SetupNewValidator()
-        Throw New NotImplementedException("Start-up: first-run setup (SetupNewValidator)")
+        Dim sSQL As String
+        Dim sAddress As String
+
+        cmdNext.Enabled = False
+        cmdBack.Enabled = False
+        progBar.Minimum = 0
+        progBar.Maximum = lsvCarriers.Items.Count
+        progBar.Value = 0
+        progBar.Visible = True
+
+        sSQL = "DELETE FROM CARRIER_SETTINGS WHERE CAR_ABBR=@CAR_ABBR;" & vbCrLf &
+            "INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, AVAIL_FOR, CONTRACTOR, CONTACT_NM, EMAIL, CONTACT_PH, SUB_ID, SUB_FSNM, SUB_LSNM, TEST_PROD, X_METHOD, " &
+            "CAR_PHONE, PASSWORD, MODEM_NAME, PORTSPEED, BBSPHONE, BBSUSERID, BBSUSERPW, BBSPW2, SCRIPT, PROTOCOL, EMULATION, FTP_TYPE, SFTP_ALGO, FTP_ADDR, FTP_PORT, " &
+            "FTP_USER, FTP_PASS, FTP_UPPATH, FTP_DOWNPATH, WEB_ADDR, WEB_USER, WEB_PASS, SEGMENT, ELEMENT, SUBEL, UNWRAP, BLOCK, ZIP, ENCRYPT, RENAME, ALL_PAYERS, ACTKEY) " &
+            "VALUES (@CAR_ABBR, @CAR_NAME, @AVAIL_FOR, @CONTRACTOR, @CONTACT_NM, @EMAIL, @CONTACT_PH, @SUB_ID, @SUB_FSNM, @SUB_LSNM, @TEST_PROD, @X_METHOD, " &
+            "@CAR_PHONE, @PASSWORD, @MODEM_NAME, @PORTSPEED, @BBSPHONE, @BBSUSERID, @BBSUSERPW, @BBSPW2, @SCRIPT, @PROTOCOL, @EMULATION, @FTP_TYPE, @SFTP_ALGO, @FTP_ADDR, @FTP_PORT, " &
+            "@FTP_USER, @FTP_PASS, @FTP_UPPATH, @FTP_DOWNPATH, @WEB_ADDR, @WEB_USER, @WEB_PASS, @SEGMENT, @ELEMENT, @SUBEL, @UNWRAP, @BLOCK, @ZIP, @ENCRYPT, @RENAME, 0, @ACTKEY)"
+
+        For Each lsv As ListViewItem In lsvCarriers.Items
+            lstStatus.Items.Add("Setting up carrier " & lsv.SubItems(0).Text & " (" & lsv.SubItems(1).Text & ")")
+            lstStatus.SelectedIndex = lstStatus.Items.Count - 1
+            lstStatus.Refresh()
+
+            ' A dial-up carrier's edited number is in subitem 13, next to the board phone of 20.
+            sAddress = If(lsv.SubItems(12).Text = "2" AndAlso lsv.SubItems(13).Text <> "", lsv.SubItems(13).Text, lsv.SubItems(20).Text)
+            Using cmd As New SqlClient.SqlCommand(sSQL, cnSQL)
+                With cmd.Parameters
+                    .AddWithValue("@CAR_ABBR", lsv.SubItems(0).Text)
+                    .AddWithValue("@CAR_NAME", lsv.SubItems(1).Text)
+                    .AddWithValue("@AVAIL_FOR", lsv.SubItems(2).Text)
+                    .AddWithValue("@SUB_ID", lsv.SubItems(3).Text)
+                    .AddWithValue("@CONTRACTOR", lsv.SubItems(4).Text)
+                    .AddWithValue("@SUB_LSNM", lsv.SubItems(5).Text)
+                    .AddWithValue("@SUB_FSNM", lsv.SubItems(6).Text)
+                    .AddWithValue("@CONTACT_NM", lsv.SubItems(7).Text)
+                    .AddWithValue("@CONTACT_PH", lsv.SubItems(8).Text)
+                    .AddWithValue("@EMAIL", lsv.SubItems(9).Text)
+                    .AddWithValue("@ACTKEY", lsv.SubItems(10).Text)
+                    .AddWithValue("@TEST_PROD", If(lsv.SubItems(11).Text = "1", "P", "T"))
+                    .AddWithValue("@X_METHOD", NumberOrNull(lsv.SubItems(12).Text))
+                    .AddWithValue("@BBSUSERID", lsv.SubItems(14).Text)
+                    .AddWithValue("@BBSUSERPW", lsv.SubItems(15).Text)
+                    .AddWithValue("@CAR_PHONE", lsv.SubItems(16).Text)
+                    .AddWithValue("@PASSWORD", lsv.SubItems(17).Text)
+                    .AddWithValue("@MODEM_NAME", lsv.SubItems(18).Text)
+                    .AddWithValue("@PORTSPEED", NumberOrNull(lsv.SubItems(19).Text))
+                    .AddWithValue("@BBSPHONE", sAddress)
+                    .AddWithValue("@BBSPW2", lsv.SubItems(21).Text)
+                    .AddWithValue("@SCRIPT", lsv.SubItems(22).Text)
+                    .AddWithValue("@PROTOCOL", NumberOrNull(lsv.SubItems(23).Text))
+                    .AddWithValue("@EMULATION", NumberOrNull(lsv.SubItems(24).Text))
+                    .AddWithValue("@FTP_TYPE", If(IsNumeric(lsv.SubItems(25).Text), CInt(lsv.SubItems(25).Text), 0))
+                    .AddWithValue("@SFTP_ALGO", NumberOrNull(lsv.SubItems(26).Text))
+                    .AddWithValue("@FTP_ADDR", lsv.SubItems(27).Text)
+                    .AddWithValue("@FTP_PORT", lsv.SubItems(28).Text)
+                    .AddWithValue("@FTP_USER", lsv.SubItems(29).Text)
+                    .AddWithValue("@FTP_PASS", lsv.SubItems(30).Text)
+                    .AddWithValue("@FTP_UPPATH", lsv.SubItems(31).Text)
+                    .AddWithValue("@FTP_DOWNPATH", lsv.SubItems(32).Text)
+                    .AddWithValue("@WEB_ADDR", lsv.SubItems(33).Text)
+                    .AddWithValue("@WEB_USER", lsv.SubItems(34).Text)
+                    .AddWithValue("@WEB_PASS", lsv.SubItems(35).Text)
+                    .AddWithValue("@SEGMENT", NumberOrNull(lsv.SubItems(36).Text))
+                    .AddWithValue("@ELEMENT", NumberOrNull(lsv.SubItems(37).Text))
+                    .AddWithValue("@SUBEL", NumberOrNull(lsv.SubItems(38).Text))
+                    .AddWithValue("@UNWRAP", NumberOrNull(lsv.SubItems(39).Text))
+                    .AddWithValue("@BLOCK", NumberOrNull(lsv.SubItems(40).Text))
+                    ' The master list's zip, encryption and rename profiles (FillCarrierListBoxes).
+                    .AddWithValue("@ZIP", lsv.SubItems(41).Text)
+                    .AddWithValue("@ENCRYPT", lsv.SubItems(42).Text)
+                    .AddWithValue("@RENAME", lsv.SubItems(43).Text)
+                End With
+                Try
+                    cmd.ExecuteNonQuery()
+                Catch ex As SqlClient.SqlException
+                    MsgBox(ex.Message)
+                    lstStatus.Items.Add("Carrier " & lsv.SubItems(0).Text & " was not set up.")
+                End Try
+            End Using
+            progBar.Value += 1
+        Next
+
+        If optUpgradeValidator.Checked AndAlso (ckImportClaims.Checked OrElse ckImportReports.Checked) Then
+            Throw New NotImplementedException("Start-up: first-run setup (import claims and reports from the older Validator)")
+        End If
+
+        lstStatus.Items.Add("Setup is complete. Click OK to start using the program.")
+        lstStatus.SelectedIndex = lstStatus.Items.Count - 1
+        cmdNext.Text = "&OK"
+        cmdNext.Enabled = True
     End Sub
+
+    Private Function NumberOrNull(ByVal sValue As String) As Object
+        If IsNumeric(sValue) Then Return CInt(sValue)
+        Return DBNull.Value
+    End Function
 
 End Class

@@ -26,6 +26,7 @@ Partial Class frmPassword
         Me.txtPassword = New System.Windows.Forms.TextBox()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
+        Me.lblWrongPassword = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
         'lblPassword
@@ -64,6 +65,17 @@ Partial Class frmPassword
         Me.cmdCancel.Text = "Cancel"
         Me.cmdCancel.UseVisualStyleBackColor = True
         '
+        'lblWrongPassword
+        '
+        Me.lblWrongPassword.AutoSize = True
+        Me.lblWrongPassword.ForeColor = System.Drawing.Color.Red
+        Me.lblWrongPassword.Location = New System.Drawing.Point(12, 54)
+        Me.lblWrongPassword.Name = "lblWrongPassword"
+        Me.lblWrongPassword.Size = New System.Drawing.Size(94, 13)
+        Me.lblWrongPassword.TabIndex = 4
+        Me.lblWrongPassword.Text = "Wrong password."
+        Me.lblWrongPassword.Visible = False
+        '
         'frmPassword
         '
         Me.AcceptButton = Me.cmdOK
@@ -71,6 +83,7 @@ Partial Class frmPassword
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(294, 84)
+        Me.Controls.Add(Me.lblWrongPassword)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.cmdOK)
         Me.Controls.Add(Me.txtPassword)
@@ -90,4 +103,5 @@ Partial Class frmPassword
     Friend WithEvents txtPassword As System.Windows.Forms.TextBox
     Friend WithEvents cmdOK As System.Windows.Forms.Button
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents lblWrongPassword As System.Windows.Forms.Label
 End Class

@@ -25,6 +25,9 @@ Partial Class frmReportsProAdmin
         Me.gridReports = New System.Windows.Forms.DataGridView()
         Me.cmdSave = New System.Windows.Forms.Button()
         Me.cmdClose = New System.Windows.Forms.Button()
+        Me.colFile = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colTitle = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colSQL = New System.Windows.Forms.DataGridViewTextBoxColumn()
         CType(Me.gridReports, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -34,10 +37,29 @@ Partial Class frmReportsProAdmin
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.gridReports.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.gridReports.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colFile, Me.colTitle, Me.colSQL})
         Me.gridReports.Location = New System.Drawing.Point(12, 12)
         Me.gridReports.Name = "gridReports"
         Me.gridReports.Size = New System.Drawing.Size(576, 347)
         Me.gridReports.TabIndex = 0
+        '
+        'colFile
+        '
+        Me.colFile.HeaderText = "Report File"
+        Me.colFile.Name = "colFile"
+        Me.colFile.Width = 130
+        '
+        'colTitle
+        '
+        Me.colTitle.HeaderText = "Title"
+        Me.colTitle.Name = "colTitle"
+        Me.colTitle.Width = 160
+        '
+        'colSQL
+        '
+        Me.colSQL.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill
+        Me.colSQL.HeaderText = "Query (SQL)"
+        Me.colSQL.Name = "colSQL"
         '
         'cmdSave
         '
@@ -79,4 +101,7 @@ Partial Class frmReportsProAdmin
     Friend WithEvents gridReports As System.Windows.Forms.DataGridView
     Friend WithEvents cmdSave As System.Windows.Forms.Button
     Friend WithEvents cmdClose As System.Windows.Forms.Button
+    Friend WithEvents colFile As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colTitle As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colSQL As System.Windows.Forms.DataGridViewTextBoxColumn
 End Class

@@ -35,7 +35,7 @@ Partial Public Class frmTerminal
         End If
     End Sub
 
-    Private Sub modem_Opened(sender As Object, e As EventArgs)
+    Private Sub modem_Opened(sender As Object, e As EventArgs) Handles modemAuto.Opened
         cmdConnect.Text = "Hang Up"
         cmdSendReceive.Text = "Send"
         cmdReceive.Text = "Receive"

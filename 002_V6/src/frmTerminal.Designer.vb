@@ -38,6 +38,7 @@ Partial Class frmTerminal
         Me.txtComm = New System.Windows.Forms.TextBox()
         Me.lstStatus = New System.Windows.Forms.ListBox()
         Me.tmrAutoRun = New System.Windows.Forms.Timer(Me.components)
+        Me.tmrReadComm = New System.Windows.Forms.Timer(Me.components)
         Me.modemAuto = New CommStudio.Connections.ModemConnection()
         Me.fileTransfer = New TransferStudio.Transfer2(Me.components)
         Me.tbrTerminal.SuspendLayout()
@@ -129,6 +130,10 @@ Partial Class frmTerminal
         '
         Me.tmrAutoRun.Interval = 1000
         '
+        'tmrReadComm
+        '
+        Me.tmrReadComm.Interval = 100
+        '
         'frmTerminal
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -154,4 +159,5 @@ Partial Class frmTerminal
     Friend WithEvents txtComm As System.Windows.Forms.TextBox
     Friend WithEvents modemAuto As CommStudio.Connections.ModemConnection
     Friend WithEvents fileTransfer As TransferStudio.Transfer2
+    Friend WithEvents tmrReadComm As System.Windows.Forms.Timer
 End Class

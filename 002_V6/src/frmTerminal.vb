@@ -66,7 +66,7 @@ Partial Public Class frmTerminal
     Else
       AddStatus("Connected")
       ' The log is ended at StepQuit on every path after a successful connection.
-      modemAuto.BeginLog("C:\ProgramData\SELRABEX\V6\commlog.txt")
+      modemAuto.BeginLog(WinPath("C:\ProgramData\SELRABEX\V6\commlog.txt"))
       ' Transfers run over the same open modem connection as the scripted prompts.
       fileTransfer.Connection = modemAuto
 
@@ -76,12 +76,12 @@ Partial Public Class frmTerminal
       If Not rSettings(1).ToString = "" Then
         ' Only an existing folder replaces the default. EndingSlash lets file names be appended
         ' straight onto fileTransfer.Path.
-        If IO.Directory.Exists(rSettings(1).ToString) Then
+        If IO.Directory.Exists(WinPath(rSettings(1).ToString)) Then
           strReportPath = EndingSlash(rSettings(1).ToString)
         End If
       End If
 
-      fileTransfer.Path = strReportPath
+      fileTransfer.Path = WinPath(strReportPath)
 
       ' Setup the timeout value
       AddStatus("Setting up Wait Timeout")

@@ -23,21 +23,33 @@ Partial Class frmUserGroups
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.gridUserGroups = New System.Windows.Forms.DataGridView()
+        Me.gridPermissions = New System.Windows.Forms.DataGridView()
         Me.cmdSave = New System.Windows.Forms.Button()
         Me.cmdClose = New System.Windows.Forms.Button()
         CType(Me.gridUserGroups, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.gridPermissions, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'gridUserGroups
         '
-        Me.gridUserGroups.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
+        Me.gridUserGroups.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.gridUserGroups.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.gridUserGroups.Location = New System.Drawing.Point(12, 12)
         Me.gridUserGroups.Name = "gridUserGroups"
-        Me.gridUserGroups.Size = New System.Drawing.Size(576, 347)
+        Me.gridUserGroups.Size = New System.Drawing.Size(576, 160)
         Me.gridUserGroups.TabIndex = 0
+        '
+        'gridPermissions
+        '
+        Me.gridPermissions.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.gridPermissions.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.gridPermissions.Location = New System.Drawing.Point(12, 180)
+        Me.gridPermissions.Name = "gridPermissions"
+        Me.gridPermissions.Size = New System.Drawing.Size(576, 179)
+        Me.gridPermissions.TabIndex = 3
         '
         'cmdSave
         '
@@ -67,16 +79,19 @@ Partial Class frmUserGroups
         Me.ClientSize = New System.Drawing.Size(600, 400)
         Me.Controls.Add(Me.cmdClose)
         Me.Controls.Add(Me.cmdSave)
+        Me.Controls.Add(Me.gridPermissions)
         Me.Controls.Add(Me.gridUserGroups)
         Me.Name = "frmUserGroups"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "User Groups"
         CType(Me.gridUserGroups, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.gridPermissions, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
     Friend WithEvents gridUserGroups As System.Windows.Forms.DataGridView
+    Friend WithEvents gridPermissions As System.Windows.Forms.DataGridView
     Friend WithEvents cmdSave As System.Windows.Forms.Button
     Friend WithEvents cmdClose As System.Windows.Forms.Button
 End Class

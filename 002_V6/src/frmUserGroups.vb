@@ -1,11 +1,52 @@
+Imports System.Data.SqlClient
+
 Public Class frmUserGroups
 
+    Private tblGroups As DataTable
+    Private tblPermissions As DataTable
+
+    ''' <summary>
+    ''' The groups (USER_GROUPS) above, the permissions of users and groups (USER_PERMISSIONS:
+    ''' USER_CODE, PERMISSION_NAME, PERMISSION_TYPE) below.
+    ''' </summary>
     Private Sub frmUserGroups_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Throw New NotImplementedException("Main window: edit the user groups and their permissions (USER_PERMISSIONS)")
+        tblGroups = LoadTable("SELECT * FROM USER_GROUPS ORDER BY GROUP_NAME")
+        tblPermissions = LoadTable("SELECT * FROM USER_PERMISSIONS ORDER BY USER_CODE, PERMISSION_TYPE, PERMISSION_NAME")
+        gridUserGroups.DataSource = tblGroups
+        gridPermissions.DataSource = tblPermissions
     End Sub
 
+    Private Function LoadTable(ByVal sSQL As String) As DataTable
+        Dim tblData As New DataTable
+        Using cmd As New SqlCommand(sSQL, cnSQL)
+            Try
+                Using rdr As SqlDataReader = cmd.ExecuteReader
+                    tblData.Load(rdr)
+                End Using
+            Catch ex As SqlException
+                MsgBox(ex.Message)
+            End Try
+        End Using
+        For Each oColumn As DataColumn In tblData.Columns
+            oColumn.ReadOnly = False
+            oColumn.AllowDBNull = True
+        Next
+        Return tblData
+    End Function
+
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        Throw New NotImplementedException("Main window: edit the user groups and their permissions (USER_PERMISSIONS)")
+        gridUserGroups.EndEdit()
+        gridPermissions.EndEdit()
+        For Each rGroup As DataRow In tblGroups.Rows
+            If rGroup.RowState <> DataRowState.Deleted AndAlso rGroup("GROUP_NAME").ToString.Trim = "" Then
+                MsgBox("Every group needs a name.", MsgBoxStyle.Exclamation, "User Groups")
+                Exit Sub
+            End If
+        Next
+        If frmUsers.SaveTable(tblGroups, "USER_GROUPS") AndAlso frmUsers.SaveTable(tblPermissions, "USER_PERMISSIONS") Then
+            tblGroups.AcceptChanges()
+            tblPermissions.AcceptChanges()
+        End If
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click

@@ -128,8 +128,23 @@ Public Module modMain
         End Try
     End Function
 
+    ''' <summary>
+    ''' The date a Julian (ordinal) date text stands for: the year followed by the three-digit day
+    ''' of that year ("2026349" or "26349" is 15 December 2026; a two-digit year is in 2000-2099).
+    ''' Text of another form gives Date.MinValue, which matches no activation date.
+    ''' </summary>
     Public Function Julian2Gregorian(ByVal sJulian As String) As Date
-        Throw New NotImplementedException("Start-up: licence wizard (Julian2Gregorian)")
+        Dim iYear As Integer
+        Dim iDay As Integer
+
+        If sJulian Is Nothing Then Return Date.MinValue
+        sJulian = sJulian.Trim
+        If (sJulian.Length <> 5 AndAlso sJulian.Length <> 7) OrElse Not sJulian.All(Function(c) Char.IsDigit(c)) Then Return Date.MinValue
+        iYear = CInt(sJulian.Substring(0, sJulian.Length - 3))
+        If iYear < 100 Then iYear = 2000 + iYear
+        iDay = CInt(sJulian.Substring(sJulian.Length - 3))
+        If iYear < 1 OrElse iDay < 1 OrElse iDay > If(Date.IsLeapYear(iYear), 366, 365) Then Return Date.MinValue
+        Return New Date(iYear, 1, 1).AddDays(iDay - 1)
     End Function
 
     ' The activation-key check cannot be derived from the program's files: it refuses every key.
@@ -137,12 +152,111 @@ Public Module modMain
         Return False
     End Function
 
+    ''' <summary>
+    ''' Sets gloRegisteredName to the registered name the licence wizard stored with the licences
+    ''' (LICENSING.REGISTERED_NAME of the program's database); "" when there is none.
+    ''' </summary>
     Public Sub GetRegisteredNameAndVersion()
-        Throw New NotImplementedException("Start-up: licence wizard (GetRegisteredNameAndVersion)")
+        gloRegisteredName = ""
+        Using cmd As New SqlCommand("SELECT TOP 1 REGISTERED_NAME FROM [" & gloV6DBName & "].DBO.LICENSING WHERE REGISTERED_NAME <> ''", cnSQL)
+            Try
+                Using rdr As SqlDataReader = cmd.ExecuteReader
+                    If rdr.Read Then gloRegisteredName = rdr(0).ToString.Trim
+                End Using
+            Catch ex As SqlException
+                MsgBox(ex.Message)
+            End Try
+        End Using
     End Sub
 
+    ''' <summary>
+    ''' Classifies one report's text and sets the globals the importers read right after: a zip
+    ''' ("PK" local or empty header) gives "ZIP"; an X12 interchange gives "ERA" for an 835 and
+    ''' otherwise its first ST01 ("271", "277", "999" ...), with the ISA13 control number as
+    ''' igloMailBatchID; anything else is "TEXT". For an ERA the first transaction gives payer
+    ''' and payee (N1*PR / N1*PE name and N104 identifier), check number (TRN02), amount (BPR02),
+    ''' pay type (BPR04) and check date (BPR16, as MM/dd/yyyy), and astrERACheckNumbers gets
+    ''' every distinct TRN02 in file order. Every value is reset first.
+    ''' </summary>
     Public Sub GetFileData(ByVal sFileText As String)
-        Throw New NotImplementedException("Mail: import downloaded reports (GetFileData)")
+        Dim sText As String
+        Dim sElement As String
+        Dim sSegEnd As String
+        Dim astrSegments() As String
+        Dim astrEl() As String
+        Dim lstChecks As New List(Of String)
+        Dim blnFirstDone As Boolean = False
+        Dim dCheck As Date
+        Dim i As Integer
+
+        sgloMailFileType = "TEXT"
+        sgloPayer = "" : sgloPayee = "" : sgloCheckNumber = "" : sgloPayType = ""
+        sgloPayeeNPI = "" : sgloPayerNPI = "" : sgloERACheckDate = ""
+        igloMailAmount = 0 : igloMailBatchID = 0
+        astrERACheckNumbers = New String() {}
+        If sFileText Is Nothing Then Exit Sub
+
+        If sFileText.StartsWith("PK" & Chr(3) & Chr(4)) OrElse sFileText.StartsWith("PK" & Chr(5) & Chr(6)) Then
+            sgloMailFileType = "ZIP"
+            Exit Sub
+        End If
+
+        ' The ISA segment is fixed-width: the element separator follows "ISA" and the segment
+        ' terminator is its 106th character (a line break when segments stand one to a line).
+        sText = sFileText.TrimStart()
+        If sText.Length < 106 OrElse Not sText.StartsWith("ISA") Then Exit Sub
+        sElement = sText.Substring(3, 1)
+        sSegEnd = sText.Substring(105, 1)
+        If sSegEnd = vbCr OrElse sSegEnd = vbLf Then
+            astrSegments = sText.Split(New String() {vbCrLf, vbCr, vbLf}, StringSplitOptions.None)
+        Else
+            astrSegments = sText.Split(CChar(sSegEnd))
+        End If
+
+        For i = 0 To UBound(astrSegments)
+            astrEl = astrSegments(i).Trim(" "c, CChar(vbCr), CChar(vbLf)).Split(CChar(sElement))
+            Select Case astrEl(0)
+                Case "ISA"
+                    If UBound(astrEl) >= 13 Then Integer.TryParse(astrEl(13).Trim, igloMailBatchID)
+                Case "ST"
+                    If sgloMailFileType = "TEXT" AndAlso UBound(astrEl) >= 1 AndAlso astrEl(1).Trim <> "" Then
+                        sgloMailFileType = astrEl(1).Trim
+                        If sgloMailFileType = "835" Then sgloMailFileType = "ERA"
+                    End If
+                Case "SE"
+                    If sgloMailFileType <> "TEXT" Then blnFirstDone = True
+            End Select
+
+            If sgloMailFileType = "ERA" Then
+                Select Case astrEl(0)
+                    Case "TRN"
+                        If UBound(astrEl) >= 2 AndAlso astrEl(2).Trim <> "" Then
+                            If Not lstChecks.Contains(astrEl(2).Trim) Then lstChecks.Add(astrEl(2).Trim)
+                            If Not blnFirstDone AndAlso sgloCheckNumber = "" Then sgloCheckNumber = astrEl(2).Trim
+                        End If
+                    Case "BPR"
+                        If Not blnFirstDone Then
+                            If UBound(astrEl) >= 2 Then Decimal.TryParse(astrEl(2).Trim, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, igloMailAmount)
+                            If UBound(astrEl) >= 4 Then sgloPayType = astrEl(4).Trim
+                            If UBound(astrEl) >= 16 AndAlso Date.TryParseExact(astrEl(16).Trim, "yyyyMMdd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dCheck) Then
+                                sgloERACheckDate = dCheck.ToString("MM'/'dd'/'yyyy", Globalization.CultureInfo.InvariantCulture)
+                            End If
+                        End If
+                    Case "N1"
+                        If Not blnFirstDone AndAlso UBound(astrEl) >= 2 Then
+                            If astrEl(1).Trim = "PR" AndAlso sgloPayer = "" Then
+                                sgloPayer = astrEl(2).Trim
+                                If UBound(astrEl) >= 4 Then sgloPayerNPI = astrEl(4).Trim
+                            ElseIf astrEl(1).Trim = "PE" AndAlso sgloPayee = "" Then
+                                sgloPayee = astrEl(2).Trim
+                                If UBound(astrEl) >= 4 Then sgloPayeeNPI = astrEl(4).Trim
+                            End If
+                        End If
+                End Select
+            End If
+        Next i
+
+        astrERACheckNumbers = lstChecks.ToArray()
     End Sub
 
     Public Sub Process271Files()
@@ -173,12 +287,47 @@ Public Module modMain
         Throw New NotImplementedException("ERA autopost: GetDBNameFromUID")
     End Function
 
+    ''' <summary>
+    ''' A new BBS password when none is queued in FUTURE_PASSWORDS: 8 characters (the carrier
+    ''' tables' width), letters and digits from a cryptographic source, starting with a letter and
+    ''' ending with a digit. Look-alike characters (0/O, 1/I/L) are left out.
+    ''' </summary>
     Public Function CreateRandomPassword() As String
-        Throw New NotImplementedException("Carrier options, terminal: CreateRandomPassword")
+        Const strLetters As String = "ABCDEFGHJKMNPQRSTUVWXYZ"
+        Const strDigits As String = "23456789"
+        Dim abytRandom(7) As Byte
+        Dim achrPw(7) As Char
+        Dim i As Integer
+        Using rng As New System.Security.Cryptography.RNGCryptoServiceProvider
+            rng.GetBytes(abytRandom)
+        End Using
+        For i = 0 To 7
+            If i = 7 Then
+                achrPw(i) = strDigits(abytRandom(i) Mod strDigits.Length)
+            ElseIf i = 0 Then
+                achrPw(i) = strLetters(abytRandom(i) Mod strLetters.Length)
+            Else
+                achrPw(i) = (strLetters & strDigits)(abytRandom(i) Mod (strLetters.Length + strDigits.Length))
+            End If
+        Next
+        Return New String(achrPw)
     End Function
 
+    ''' <summary>
+    ''' Keeps a carrier's expired BBS password in PASSWORD_HISTORY (CARRIER, PASSWORD, DATE_CHANGED)
+    ''' before the terminal replaces it. A failure is shown and the session goes on.
+    ''' </summary>
     Public Sub RecordPasswordHistory(ByVal sPassword As String, ByVal sCarrierAbbr As String)
-        Throw New NotImplementedException("Carrier options, terminal: RecordPasswordHistory")
+        Using cmd As New SqlCommand("INSERT INTO PASSWORD_HISTORY (CARRIER, PASSWORD, DATE_CHANGED) VALUES (@CARRIER, @PASSWORD, @DATE_CHANGED)", cnSQL)
+            cmd.Parameters.AddWithValue("@CARRIER", sCarrierAbbr)
+            cmd.Parameters.AddWithValue("@PASSWORD", sPassword)
+            cmd.Parameters.AddWithValue("@DATE_CHANGED", Now)
+            Try
+                cmd.ExecuteNonQuery()
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
+        End Using
     End Sub
 
     Public Function StringToIntegerConverter(ByVal s As String) As Integer

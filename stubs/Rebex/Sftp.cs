@@ -170,6 +170,12 @@ namespace Rebex.Net
 
         public void DeleteFile(string remotePath) { Client.DeleteFile(remotePath); }
 
+        /// <summary>Uploads a local file, replacing a remote file of that name.</summary>
+        public void PutFile(string localPath, string remotePath)
+        {
+            using (var stream = File.OpenRead(localPath)) { Client.UploadFile(stream, remotePath, true); }
+        }
+
         public SftpItemCollection GetList(string remotePath)
         {
             var items = new SftpItemCollection();

@@ -1,0 +1,201 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Threading;
+using System.Threading.Tasks;
+using CommStudio.Connections;
+using TransferStudio;
+using Xunit;
+
+namespace TransferStudio.Tests
+{
+    /// <summary>
+    /// Protocol rules of Transfer2 against a far side the test controls: another Transfer2, raw
+    /// bytes on the line, or Debian's lrzsz (sz/rz) behind a socket.
+    /// </summary>
+    public class TransferProtocolTests
+    {
+        private static readonly byte[] data = Enumerable.Range(0, 2500).Select(i => (byte)(i * 13)).ToArray();
+
+        /// <summary>XMODEM with the one-byte checksum: 128-byte blocks, padded with CTRL-Z.</summary>
+        [Fact]
+        public void XmodemChecksum_UploadDownload()
+        {
+            byte[] got = Pair(TransferProtocol.Xmodem, (sender, receiver) =>
+            {
+                MemoryStream received = new MemoryStream();
+                Run(() => receiver.Download(received), () => sender.Upload(new MemoryStream(data), "claims.txt"));
+                return received.ToArray();
+            });
+            Assert.Equal(2560, got.Length);
+            Assert.Equal(data, got.Take(data.Length).ToArray());
+        }
+
+        /// <summary>The YMODEM batch header carries name and length: Download() writes the file as sent.</summary>
+        [Fact]
+        public void Ymodem_BatchKeepsNameAndLength()
+        {
+            string folder = NewFolder();
+            Pair<object>(TransferProtocol.Ymodem, (sender, receiver) =>
+            {
+                receiver.Path = folder;
+                Run(() => receiver.Download(), () => sender.Upload(new MemoryStream(data), "REPORT.TXT"));
+                return null;
+            });
+            Assert.Equal(data, File.ReadAllBytes(Path.Combine(folder, "report.txt")));
+        }
+
+        /// <summary>ZMODEM against lrzsz: sz sends a report to Download(), Upload() sends to rz.</summary>
+        [Fact]
+        public void Zmodem_WithLrzsz()
+        {
+            if (!File.Exists("/usr/bin/sz") || !File.Exists("/usr/bin/rz"))
+                return;
+            string remote = NewFolder();
+            string local = NewFolder();
+            File.WriteAllBytes(Path.Combine(remote, "report.txt"), data);
+
+            FarSide("sz -q report.txt", remote, (conn, transfer) =>
+            {
+                transfer.Path = local;
+                transfer.Download();
+            });
+            Assert.Equal(data, File.ReadAllBytes(Path.Combine(local, "report.txt")));
+
+            FarSide("rz -q -y", remote, (conn, transfer) => transfer.Upload(new MemoryStream(data), "claims.837"));
+            Assert.Equal(data, File.ReadAllBytes(Path.Combine(remote, "claims.837")));
+        }
+
+        /// <summary>Line noise and no block: the receiver gives up with "Too many errors." (no files waiting).</summary>
+        [Fact]
+        public void Xmodem_NothingSent_TooManyErrors()
+        {
+            TransferException ex = Raw(TransferProtocol.XmodemCrc, far => { while (true) far.WriteByte((byte)'x'); },
+                transfer => Assert.Throws<TransferException>(() => transfer.Download(new MemoryStream())));
+            Assert.Contains("Too many errors", ex.Message);
+        }
+
+        [Fact]
+        public void Ymodem_RemoteCancel()
+        {
+            Raw(TransferProtocol.Ymodem, far => { while (true) far.WriteByte(24); },
+                transfer => Assert.Throws<TransferRemoteCanceledException>(() => transfer.Download()));
+        }
+
+        /// <summary>A receiver that never asks for data: the sender gives up after its ten waits.</summary>
+        [Fact]
+        public void Xmodem_SilentReceiver_GivesUp()
+        {
+            TransferException ex = Raw(TransferProtocol.XmodemCrc, far => Thread.Sleep(Timeout.Infinite),
+                transfer => Assert.ThrowsAny<TransferException>(() => transfer.Upload(new MemoryStream(data), "claims.837")));
+            Assert.Contains("NAK or C", ex.Message);
+        }
+
+        private static string NewFolder()
+        {
+            string folder = Path.Combine(Path.GetTempPath(), "ts-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(folder);
+            return folder;
+        }
+
+        /// <summary>Runs a receiver and a sender at once; either one's failure fails the test.</summary>
+        private static void Run(Action receive, Action send)
+        {
+            Task download = Task.Run(receive);
+            send();
+            Assert.True(download.Wait(30000), "The receiver did not finish.");
+        }
+
+        /// <summary>Two modem connections joined back to back through a loopback relay.</summary>
+        private static T Pair<T>(TransferProtocol protocol, Func<Transfer2, Transfer2, T> body)
+        {
+            TcpListener listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            Environment.SetEnvironmentVariable("COMMSTUDIO_MODEM", "127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port);
+            try
+            {
+                using (ModemConnection sending = new ModemConnection())
+                using (ModemConnection receiving = new ModemConnection())
+                {
+                    sending.Open();
+                    TcpClient a = listener.AcceptTcpClient();
+                    receiving.Open();
+                    TcpClient b = listener.AcceptTcpClient();
+                    Task.Run(() => { try { a.GetStream().CopyTo(b.GetStream()); } catch (IOException) { } });
+                    Task.Run(() => { try { b.GetStream().CopyTo(a.GetStream()); } catch (IOException) { } });
+                    Transfer2 sender = new Transfer2 { Connection = sending, Protocol = protocol, AutoShowStatusDialog = false };
+                    Transfer2 receiver = new Transfer2 { Connection = receiving, Protocol = protocol, AutoShowStatusDialog = false };
+                    return body(sender, receiver);
+                }
+            }
+            finally
+            {
+                listener.Stop();
+            }
+        }
+
+        /// <summary>One modem connection whose far side is the test's own socket.</summary>
+        private static T Raw<T>(TransferProtocol protocol, Action<NetworkStream> far, Func<Transfer2, T> body)
+        {
+            TcpListener listener = new TcpListener(IPAddress.Loopback, 0);
+            listener.Start();
+            Environment.SetEnvironmentVariable("COMMSTUDIO_MODEM", "127.0.0.1:" + ((IPEndPoint)listener.LocalEndpoint).Port);
+            try
+            {
+                using (ModemConnection conn = new ModemConnection())
+                {
+                    conn.Open();
+                    using (TcpClient client = listener.AcceptTcpClient())
+                    {
+                        Task.Run(() => { try { far(client.GetStream()); } catch (Exception) { } });
+                        return body(new Transfer2 { Connection = conn, Protocol = protocol, AutoShowStatusDialog = false });
+                    }
+                }
+            }
+            finally
+            {
+                listener.Stop();
+            }
+        }
+
+        /// <summary>lrzsz as the far side: socat runs the command on the connection, in folder.</summary>
+        private static void FarSide(string command, string folder, Action<ModemConnection, Transfer2> body)
+        {
+            int port;
+            TcpListener probe = new TcpListener(IPAddress.Loopback, 0);
+            probe.Start();
+            port = ((IPEndPoint)probe.LocalEndpoint).Port;
+            probe.Stop();
+            ProcessStartInfo psi = new ProcessStartInfo("socat", "TCP-LISTEN:" + port + ",bind=127.0.0.1,reuseaddr \"SYSTEM:" + command + " 2>/dev/null\"")
+            {
+                WorkingDirectory = folder,
+                UseShellExecute = false
+            };
+            using (Process socat = Process.Start(psi))
+            {
+                Environment.SetEnvironmentVariable("COMMSTUDIO_MODEM", "127.0.0.1:" + port);
+                try
+                {
+                    using (ModemConnection conn = new ModemConnection())
+                    {
+                        for (int i = 0; !conn.IsOpen; i++)
+                        {
+                            try { conn.Open(); }
+                            catch (SocketException) { if (i > 50) throw; Thread.Sleep(100); }
+                        }
+                        body(conn, new Transfer2 { Connection = conn, Protocol = TransferProtocol.Zmodem, AutoShowStatusDialog = false });
+                    }
+                    Assert.True(socat.WaitForExit(10000), "lrzsz did not finish.");
+                }
+                finally
+                {
+                    if (!socat.HasExited)
+                        socat.Kill();
+                }
+            }
+        }
+    }
+}
