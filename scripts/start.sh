@@ -18,7 +18,13 @@ until (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; do
     kill -0 "$sqlpid" 2>/dev/null || { echo "start.sh: the SQL Server stand-in did not start" >&2; exit 1; }
     sleep 0.2
 done
-printf '127.0.0.1,%s|sa|standin|Practice List' "$port" > "$(dirname "$exe")/dblogin.dat"
+# The login the program finds beside its exe (frmMain reads dblogin.dat when it has no stored login).
+# V6_ASK_LOGIN=1 leaves it out, so that frmDbLogin asks (server 127.0.0.1,PORT, user sa, any password).
+if [ -n "${V6_ASK_LOGIN:-}" ]; then
+    rm -f "$(dirname "$exe")/dblogin.dat"
+else
+    printf '127.0.0.1,%s|sa|standin|Practice List' "$port" > "$(dirname "$exe")/dblogin.dat"
+fi
 if [ -n "${DISPLAY:-}" ]; then
     mono "$exe" "$@"
 else

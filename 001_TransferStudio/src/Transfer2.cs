@@ -248,7 +248,7 @@ namespace TransferStudio
 					logger.LogCall(logId, "Upload", new object[] { "localFilename", localFilename, "destinationFilename", destinationFilename });
 				}
 				BeforeUpload();
-				FileInfo remoteFile = new FileInfo(destinationFilename);
+				FileInfo remoteFile = new FileInfo(System.IO.Path.Combine(path == null ? "" : path,localFilename));
 				if (remoteFile.Exists)
 				{
 					string localFileFullname = System.IO.Path.Combine(path == null ? "" : path,localFilename);
@@ -259,7 +259,7 @@ namespace TransferStudio
 				}
 				else
 				{
-					throw new IOException(String.Format("{0} does not exist.", destinationFilename));
+					throw new IOException(String.Format("{0} does not exist.", localFilename));
 				}
 				AfterUpload(null);
 			}

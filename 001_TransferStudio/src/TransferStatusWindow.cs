@@ -514,7 +514,7 @@ namespace TransferStudio
 			StringBuilder sb = new StringBuilder();
 
 			if (span.TotalHours > 1)
-				sb.Append($"{span.TotalHours:0} hr ");
+				sb.Append($"{(int)span.TotalHours} hr ");
 
 			if (span.TotalMinutes > 1)
 				sb.Append($"{span.Minutes:0} min ");

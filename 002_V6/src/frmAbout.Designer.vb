@@ -25,6 +25,7 @@ Partial Class frmAbout
         Me.lblTitle = New System.Windows.Forms.Label()
         Me.lblVersion = New System.Windows.Forms.Label()
         Me.lblCopyright = New System.Windows.Forms.Label()
+        Me.lblRegisteredName = New System.Windows.Forms.Label()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
@@ -55,12 +56,21 @@ Partial Class frmAbout
         Me.lblCopyright.TabIndex = 2
         Me.lblCopyright.Text = ""
         '
+        'lblRegisteredName
+        '
+        Me.lblRegisteredName.AutoSize = True
+        Me.lblRegisteredName.Location = New System.Drawing.Point(12, 90)
+        Me.lblRegisteredName.Name = "lblRegisteredName"
+        Me.lblRegisteredName.Size = New System.Drawing.Size(4, 13)
+        Me.lblRegisteredName.TabIndex = 3
+        Me.lblRegisteredName.Text = ""
+        '
         'cmdOK
         '
-        Me.cmdOK.Location = New System.Drawing.Point(273, 78)
+        Me.cmdOK.Location = New System.Drawing.Point(273, 110)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Size = New System.Drawing.Size(75, 23)
-        Me.cmdOK.TabIndex = 3
+        Me.cmdOK.TabIndex = 4
         Me.cmdOK.Text = "OK"
         Me.cmdOK.UseVisualStyleBackColor = True
         '
@@ -70,8 +80,9 @@ Partial Class frmAbout
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdOK
-        Me.ClientSize = New System.Drawing.Size(360, 110)
+        Me.ClientSize = New System.Drawing.Size(360, 142)
         Me.Controls.Add(Me.cmdOK)
+        Me.Controls.Add(Me.lblRegisteredName)
         Me.Controls.Add(Me.lblCopyright)
         Me.Controls.Add(Me.lblVersion)
         Me.Controls.Add(Me.lblTitle)
@@ -89,5 +100,6 @@ Partial Class frmAbout
     Friend WithEvents lblTitle As System.Windows.Forms.Label
     Friend WithEvents lblVersion As System.Windows.Forms.Label
     Friend WithEvents lblCopyright As System.Windows.Forms.Label
+    Friend WithEvents lblRegisteredName As System.Windows.Forms.Label
     Friend WithEvents cmdOK As System.Windows.Forms.Button
 End Class

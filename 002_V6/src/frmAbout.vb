@@ -7,6 +7,7 @@ Public Class frmAbout
         lblTitle.Text = strTitle
         lblVersion.Text = "Version " & My.Application.Info.Version.ToString
         lblCopyright.Text = My.Application.Info.Copyright
+        lblRegisteredName.Text = "Registered to: " & gloRegisteredName
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click

@@ -631,22 +631,27 @@ Partial Public Class frmBackup
         cmdSave.Enabled = True
     End Sub
     ''' <summary>
-    ''' A calendar for the start date (cmdPickDate1) or the end date (cmdPickDate2); the picked day
+    ''' A date picker for the start date (cmdPickDate1) or the end date (cmdPickDate2); the picked day
     ''' goes into the box in its MM/dd/yyyy mask.
     ''' </summary>
     Private Sub cmdPickDate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPickDate1.Click, cmdPickDate2.Click
         Dim txtTarget As MaskedTextBox = txtTaskStartDate
         If sender Is cmdPickDate2 Then txtTarget = txtTaskEndsOn
-        Using frmPick As New Form, calPick As New MonthCalendar
-            calPick.MaxSelectionCount = 1
-            If IsDate(txtTarget.Text) Then calPick.SetDate(CDate(txtTarget.Text))
-            AddHandler calPick.DateSelected, Sub() frmPick.DialogResult = DialogResult.OK
+        Using frmPick As New Form, dtpPick As New DateTimePicker, cmdPickOK As New Button
+            dtpPick.Format = DateTimePickerFormat.Short
+            If IsDate(txtTarget.Text) Then dtpPick.Value = CDate(txtTarget.Text)
+            dtpPick.SetBounds(8, 8, 150, 20)
+            cmdPickOK.Text = "OK"
+            cmdPickOK.SetBounds(166, 7, 60, 23)
+            cmdPickOK.DialogResult = DialogResult.OK
             frmPick.Text = "Pick a Date"
             frmPick.FormBorderStyle = FormBorderStyle.FixedToolWindow
             frmPick.StartPosition = FormStartPosition.CenterParent
-            frmPick.Controls.Add(calPick)
-            frmPick.ClientSize = calPick.Size
-            If frmPick.ShowDialog(Me) = DialogResult.OK Then txtTarget.Text = Format(calPick.SelectionStart, "MM/dd/yyyy")
+            frmPick.ClientSize = New Size(234, 38)
+            frmPick.Controls.Add(dtpPick)
+            frmPick.Controls.Add(cmdPickOK)
+            frmPick.AcceptButton = cmdPickOK
+            If frmPick.ShowDialog(Me) = DialogResult.OK Then txtTarget.Text = Format(dtpPick.Value, "MM/dd/yyyy")
         End Using
     End Sub
     ''' <summary>

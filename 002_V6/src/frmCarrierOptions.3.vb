@@ -3,12 +3,6 @@ Imports System.Data.SqlClient
 Partial Public Class frmCarrierOptions
     Inherits System.Windows.Forms.Form
 
-    ' Columns of CARRIER_SETTINGS in this database: the institutional rename options
-    ' (RENAME_I, ZIP_I, ENCRYPT_I), TRADING_PARTNER_ID and OUTBOUND_PAYER_ID are kept only where
-    ' the table has them. blnFTPDownloads: the FTP_DOWNLOADS table exists.
-    Private astrColumns As New List(Of String)
-    Private blnFTPDownloads As Boolean
-
     ''' <summary>
     ''' Fills the option lists (delimiters, modems, BBS scripts), then the carrier list, and
     ''' opens on the first carrier with the advanced settings behind their warning.
@@ -55,28 +49,6 @@ Partial Public Class frmCarrierOptions
         If gloProgramMode.Length > conValidatorMode AndAlso gloProgramMode.Substring(conValidatorMode, 1).ToUpper = "D" Then
             cmdAddRemove.Enabled = False
         End If
-
-        astrColumns.Clear()
-        Using cmd As New SqlCommand("SELECT * FROM CARRIER_SETTINGS WHERE CAR_ABBR IS NULL", cnSQL)
-            Try
-                Using dr As SqlDataReader = cmd.ExecuteReader
-                    For i = 0 To dr.FieldCount - 1
-                        astrColumns.Add(dr.GetName(i).ToUpper)
-                    Next
-                End Using
-            Catch ex As Exception
-                MsgBox(ex.Message)
-            End Try
-        End Using
-        Using cmd As New SqlCommand("SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME=@TABLE", cnSQL)
-            cmd.Parameters.AddWithValue("@TABLE", "FTP_DOWNLOADS")
-            Try
-                blnFTPDownloads = (CInt(cmd.ExecuteScalar) > 0)
-            Catch ex As Exception
-                blnFTPDownloads = False
-            End Try
-        End Using
-        gridFTPDownloadPaths.Enabled = blnFTPDownloads
 
         pnlAdvancedSettings.Left = -1333
         pnlAdvancedSettingsWarning.Left = 0
@@ -177,19 +149,6 @@ Partial Public Class frmCarrierOptions
         Return CInt(objValue)
     End Function
 
-    ''' <summary>The column's value, or DBNull where this database's table lacks the column.</summary>
-    Private Function ColValue(ByVal rdr As SqlDataReader, ByVal strColumn As String) As Object
-        If astrColumns.Contains(strColumn.ToUpper) Then Return rdr(strColumn)
-        Return DBNull.Value
-    End Function
-
-    ''' <summary>Adds "COLUMN=@COLUMN, " and its value to an UPDATE where the table has the column.</summary>
-    Private Sub SetColumn(ByVal cmd As SqlCommand, ByRef sUpd As String, ByVal strColumn As String, ByVal objValue As Object)
-        If Not astrColumns.Contains(strColumn.ToUpper) Then Exit Sub
-        sUpd &= strColumn & "=@" & strColumn & ", "
-        cmd.Parameters.AddWithValue("@" & strColumn, objValue)
-    End Sub
-
     ''' <summary>
     ''' Loads one carrier's CARRIER_SETTINGS row into every tab, then its companion guide, FTP
     ''' download paths, payer IDs and destinations. Apply starts disabled.
@@ -215,7 +174,7 @@ Partial Public Class frmCarrierOptions
                     txtPassword.Text = thisData("PASSWORD").ToString
                     txtSubmitterFirstName.Text = thisData("SUB_FSNM").ToString
                     txtSubmitterID.Text = thisData("SUB_ID").ToString
-                    txtTPID.Text = ColValue(thisData, "TRADING_PARTNER_ID").ToString
+                    txtTPID.Text = thisData("TRADING_PARTNER_ID").ToString
                     txtSubmitterLastName.Text = thisData("SUB_LSNM").ToString
                     ' "T" and the legacy "0" mean Test; everything else Prod.
                     If thisData("TEST_PROD").ToString = "T" Or thisData("TEST_PROD").ToString = "0" Then
@@ -259,11 +218,11 @@ Partial Public Class frmCarrierOptions
                     ckCompressP.Checked = (txtCompressP.Text <> "")
                     txtEncryptP.Text = thisData("ENCRYPT").ToString
                     ckEncryptP.Checked = (txtEncryptP.Text <> "")
-                    txtRenameI.Text = ColValue(thisData, "RENAME_I").ToString
+                    txtRenameI.Text = thisData("RENAME_I").ToString
                     ckRenameI.Checked = (txtRenameI.Text <> "")
-                    txtCompressI.Text = ColValue(thisData, "ZIP_I").ToString
+                    txtCompressI.Text = thisData("ZIP_I").ToString
                     ckCompressI.Checked = (txtCompressI.Text <> "")
-                    txtEncryptI.Text = ColValue(thisData, "ENCRYPT_I").ToString
+                    txtEncryptI.Text = thisData("ENCRYPT_I").ToString
                     ckEncryptI.Checked = (txtEncryptI.Text <> "")
                     txtRenameP.Enabled = ckRenameP.Checked
                     txtCompressP.Enabled = ckCompressP.Checked
@@ -295,7 +254,7 @@ Partial Public Class frmCarrierOptions
                     Else
                         optSelectedPayers.Checked = True
                     End If
-                    txtOutboundPayerID.Text = ColValue(thisData, "OUTBOUND_PAYER_ID").ToString
+                    txtOutboundPayerID.Text = thisData("OUTBOUND_PAYER_ID").ToString
 
                     lblCarAbbr.Text = thisData("CAR_ABBR").ToString
                     lblCompanionGuideFor.Text = "for " & lblCarAbbr.Text
@@ -342,7 +301,7 @@ Partial Public Class frmCarrierOptions
 
     Private Sub FillFTPDownloadPaths()
         gridFTPDownloadPaths.Rows.Clear()
-        If lblCarAbbr.Text.Length < 2 Or Not blnFTPDownloads Then Exit Sub
+        If lblCarAbbr.Text.Length < 2 Then Exit Sub
         Using cmd As New SqlCommand("SELECT * FROM FTP_DOWNLOADS WHERE CARRIER=@CAR ORDER BY SEQUENCE", cnSQL)
             cmd.Parameters.AddWithValue("@CAR", lblCarAbbr.Text)
             Try
@@ -370,7 +329,7 @@ Partial Public Class frmCarrierOptions
     Private Sub SaveFTPDownloadPaths()
         Dim sSQL As String = "DELETE FROM FTP_DOWNLOADS WHERE CARRIER=@CARABBR;" & vbCrLf
         Dim iSeq As Integer = 0
-        If lblCarAbbr.Text.Length < 2 Or Not blnFTPDownloads Then Exit Sub
+        If lblCarAbbr.Text.Length < 2 Then Exit Sub
         Using cmd As New SqlCommand
             cmd.Parameters.AddWithValue("@CARABBR", lblCarAbbr.Text)
             For i As Integer = 0 To gridFTPDownloadPaths.RowCount - 1
@@ -423,7 +382,7 @@ Partial Public Class frmCarrierOptions
 
         Using cmd As New SqlCommand
             sUpd = "CONTACT_NM=@CONTACT_NM, CAR_PHONE=@CAR_PHONE, CAR_NAME=@CAR_NAME, CONTRACTOR=@CONTRACTOR, EMAIL=@EMAIL, CONTACT_PH=@CONTACT_PH, PASSWORD=@PASSWORD, "
-            sUpd &= "SUB_FSNM=@SUB_FSNM, SUB_ID=@SUB_ID, SUB_LSNM=@SUB_LSNM, TEST_PROD=@TEST_PROD, "
+            sUpd &= "SUB_FSNM=@SUB_FSNM, SUB_ID=@SUB_ID, TRADING_PARTNER_ID=@TRADING_PARTNER_ID, SUB_LSNM=@SUB_LSNM, TEST_PROD=@TEST_PROD, "
             cmd.Parameters.AddWithValue("@CONTACT_NM", txtBillingContact.Text)
             cmd.Parameters.AddWithValue("@CAR_PHONE", txtCarrierContactNumber.Text)
             cmd.Parameters.AddWithValue("@CAR_NAME", txtCarrierName.Text)
@@ -433,7 +392,7 @@ Partial Public Class frmCarrierOptions
             cmd.Parameters.AddWithValue("@PASSWORD", txtPassword.Text)
             cmd.Parameters.AddWithValue("@SUB_FSNM", txtSubmitterFirstName.Text)
             cmd.Parameters.AddWithValue("@SUB_ID", txtSubmitterID.Text)
-            SetColumn(cmd, sUpd, "TRADING_PARTNER_ID", txtTPID.Text)
+            cmd.Parameters.AddWithValue("@TRADING_PARTNER_ID", txtTPID.Text)
             cmd.Parameters.AddWithValue("@SUB_LSNM", txtSubmitterLastName.Text)
             cmd.Parameters.AddWithValue("@TEST_PROD", If(cboTestProd.SelectedIndex = 1, "P", "T"))
 
@@ -463,14 +422,14 @@ Partial Public Class frmCarrierOptions
             cmd.Parameters.AddWithValue("@WEB_USER", txtWebUserName.Text)
 
             ' An unticked box stores "" whatever its text box holds.
-            sUpd &= "RENAME=@RENAME, ZIP=@ZIP, ENCRYPT=@ENCRYPT, "
+            sUpd &= "RENAME=@RENAME, ZIP=@ZIP, ENCRYPT=@ENCRYPT, RENAME_I=@RENAME_I, ZIP_I=@ZIP_I, ENCRYPT_I=@ENCRYPT_I, OUTBOUND_PAYER_ID=@OUTBOUND_PAYER_ID, "
             cmd.Parameters.AddWithValue("@RENAME", If(ckRenameP.Checked, txtRenameP.Text, ""))
             cmd.Parameters.AddWithValue("@ZIP", If(ckCompressP.Checked, txtCompressP.Text, ""))
             cmd.Parameters.AddWithValue("@ENCRYPT", If(ckEncryptP.Checked, txtEncryptP.Text, ""))
-            SetColumn(cmd, sUpd, "RENAME_I", If(ckRenameI.Checked, txtRenameI.Text, ""))
-            SetColumn(cmd, sUpd, "ZIP_I", If(ckCompressI.Checked, txtCompressI.Text, ""))
-            SetColumn(cmd, sUpd, "ENCRYPT_I", If(ckEncryptI.Checked, txtEncryptI.Text, ""))
-            SetColumn(cmd, sUpd, "OUTBOUND_PAYER_ID", txtOutboundPayerID.Text)
+            cmd.Parameters.AddWithValue("@RENAME_I", If(ckRenameI.Checked, txtRenameI.Text, ""))
+            cmd.Parameters.AddWithValue("@ZIP_I", If(ckCompressI.Checked, txtCompressI.Text, ""))
+            cmd.Parameters.AddWithValue("@ENCRYPT_I", If(ckEncryptI.Checked, txtEncryptI.Text, ""))
+            cmd.Parameters.AddWithValue("@OUTBOUND_PAYER_ID", txtOutboundPayerID.Text)
 
             sUpd &= "SEGMENT=@SEGMENT, ELEMENT=@ELEMENT, SUBEL=@SUBEL, BLOCK=@BLOCK, ALL_PAYERS=@ALL_PAYERS"
             cmd.Parameters.AddWithValue("@SEGMENT", If(cboSeg.SelectedIndex > -1, cboSeg.SelectedIndex, 126))
@@ -507,8 +466,8 @@ Partial Public Class frmCarrierOptions
 
     ''' <summary>
     ''' Adds a CARRIER_SETTINGS row for strAbbr/strName. Columns the table shares with rowFrom
-    ''' (a master carrier or the carrier being copied) are taken from it; FTP_TYPE starts at 0
-    ''' (FTP), as the screen cannot show a carrier without one. Returns False when it failed.
+    ''' (a master carrier or the carrier being copied) are taken from it; FTP_TYPE (FTP) and
+    ''' ALL_PAYERS start at 0 when it has none. Returns False when it failed.
     ''' </summary>
     Private Function InsertCarrier(ByVal strAbbr As String, ByVal strName As String, ByVal rowFrom As DataRow) As Boolean
         Dim tblSchema As New DataTable
@@ -542,8 +501,8 @@ Partial Public Class frmCarrierOptions
                             strCols &= ", [" & col.ColumnName & "]"
                             strVals &= ", @V" & i
                             cmd.Parameters.AddWithValue("@V" & i, rowFrom(col.ColumnName))
-                        ElseIf col.ColumnName.ToUpper = "FTP_TYPE" Then
-                            strCols &= ", FTP_TYPE"
+                        ElseIf col.ColumnName.ToUpper = "FTP_TYPE" Or col.ColumnName.ToUpper = "ALL_PAYERS" Then
+                            strCols &= ", " & col.ColumnName
                             strVals &= ", 0"
                         End If
                 End Select

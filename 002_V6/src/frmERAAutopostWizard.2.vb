@@ -278,7 +278,7 @@ Partial Public Class frmERAAutopostWizard
         ' A path in gloFormLoadModifier opens that file straight away, using the same steps as the
         ' browse button. A path that doesn't exist is ignored.
         If gloFormLoadModifier <> "" Then
-            If System.IO.File.Exists(gloFormLoadModifier) Then
+            If System.IO.File.Exists(WinPath(gloFormLoadModifier)) Then
                 txtERAFile.Text = gloFormLoadModifier
 
                 Dim iNumChecks As Integer = CountCheckNumbers()
@@ -454,7 +454,7 @@ Partial Public Class frmERAAutopostWizard
             txtERAFile.Text = cdlOpen.FileName
             ' This keeps the folder without its trailing backslash. For example, with
             ' "C:\ERA\in\a.835", InStrRev gives 10 and Substring(0, 9) gives "C:\ERA\in".
-            strERABrowsePath = cdlOpen.FileName.Substring(0, InStrRev(cdlOpen.FileName, "\") - 1)
+            strERABrowsePath = Path.GetDirectoryName(cdlOpen.FileName)
 
             Dim iNumChecks As Integer = CountCheckNumbers()
 

@@ -923,7 +923,7 @@ Partial Public Class frmERAAutopostWizard
             If lngInsertUID > -1 Then
                 Using cmdInsertMailUpdate As New SqlClient.SqlCommand("UPDATE [" & gloV6DBName & "].[dbo].[MAIL] SET " & _
                                                                                        "[EOB_PostedOn] = @PostedOn " & _
-                                                                                       ",[EOB_PostedBy] = @PostedBy WHERE UID=@UID", cnSQL)
+                                                                                       ",[EOB_PostedBy] = @PostedBy, [EOB_Payer] = @EOBPayer, [EOB_Payee] = @EOBPayee WHERE UID=@UID", cnSQL)
                     cmdInsertMailUpdate.Parameters.AddWithValue("@PostedOn", Now)
                     cmdInsertMailUpdate.Parameters.AddWithValue("@PostedBy", cboUserCode.Text)
                     cmdInsertMailUpdate.Parameters.AddWithValue("@EOBPayer", strPayerN1)
@@ -967,8 +967,8 @@ Partial Public Class frmERAAutopostWizard
         ' included. Example: "C:\in\a.835" gives "C:\in\". A name with no folder leaves the path
         ' empty and skips archiving.
         If strERAArchivePath = "" Then
-            If strERAFileForArchive.Contains("\") Then
-                strERAArchivePath = strERAFileForArchive.Substring(0, InStrRev(strERAFileForArchive, "\"))
+            If WinPath(strERAFileForArchive).Contains(Path.DirectorySeparatorChar) Then
+                strERAArchivePath = EndingSlash(Path.GetDirectoryName(WinPath(strERAFileForArchive)))
             End If
         End If
 
@@ -977,13 +977,13 @@ Partial Public Class frmERAAutopostWizard
         End If
 
         If strERAArchivePath <> "" Then
-            If Directory.Exists(strERAArchivePath) Then
+            If Directory.Exists(WinPath(strERAArchivePath)) Then
                 If blnDebugMode = True Then
                     MsgBox("ERA Archive Path Exists: " & strERAArchivePath)
                 End If
                 ' InStrRev is 1-based, so used as a 0-based start it skips the backslash. Example:
                 ' "C:\in\a.835" gives "a.835".
-                strERAFileForArchive = EndingSlash(strERAArchivePath) & txtERAFile.Text.Substring(InStrRev(txtERAFile.Text, "\"))
+                strERAFileForArchive = EndingSlash(strERAArchivePath) & Path.GetFileName(WinPath(txtERAFile.Text))
                 If blnDebugMode = True Then
                     MsgBox("New ERA file Name: " & strERAFileForArchive)
                 End If
@@ -1010,11 +1010,11 @@ Partial Public Class frmERAAutopostWizard
                 ' An existing target gets a counter before the extension, the first free of (0) to
                 ' (10000). Example: "a.arc" taken gives "a(0).arc". If all are taken, the name is
                 ' left as is and File.Move throws into the handler below.
-                If File.Exists(strERAFileForArchive) Then
+                If File.Exists(WinPath(strERAFileForArchive)) Then
                     Dim strFileNameOnly As String = strERAFileForArchive.Substring(0, InStrRev(strERAFileForArchive, ".") - 1)
                     Dim strFileExtOnly As String = strERAFileForArchive.Substring(InStrRev(strERAFileForArchive, ".") - 1)
                     For lngLoop1 = 0 To 10000
-                        If File.Exists(strFileNameOnly & "(" & CStr(lngLoop1) & ")" & strFileExtOnly) = False Then
+                        If File.Exists(WinPath(strFileNameOnly & "(" & CStr(lngLoop1) & ")" & strFileExtOnly)) = False Then
                             strERAFileForArchive = strFileNameOnly & "(" & CStr(lngLoop1) & ")" & strFileExtOnly
                             Exit For
                         End If
@@ -1027,7 +1027,7 @@ Partial Public Class frmERAAutopostWizard
                 Try
                     ' The form then points at the archived file. A failed move is only reported,
                     ' because the postings are already committed.
-                    File.Move(txtERAFile.Text, strERAFileForArchive)
+                    File.Move(WinPath(txtERAFile.Text), WinPath(strERAFileForArchive))
                     txtERAFile.Text = strERAFileForArchive
                 Catch ex As Exception
                     MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error Archiving ERA File")

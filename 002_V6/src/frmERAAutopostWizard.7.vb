@@ -245,7 +245,7 @@ Partial Public Class frmERAAutopostWizard
                 Exit Sub
             End If
 
-            If Dir(txtERAFile.Text) = "" Then
+            If Dir(WinPath(txtERAFile.Text)) = "" Then
                 MsgBox("The ERA file you specified could not be located.", MsgBoxStyle.OkOnly, "Missing ERA file")
                 Exit Sub
             End If
@@ -384,6 +384,7 @@ Partial Public Class frmERAAutopostWizard
 
                 Try
                     cmdInsertNewDefaults.ExecuteNonQuery()
+                    blnDefaultCodesExist = True
                 Catch exError As Exception
                     MsgBox(exError.ToString, MsgBoxStyle.Exclamation, "Error on line " & Err.Erl)
                     ' If saving the defaults fails, the wizard stays on the first step.
@@ -510,7 +511,7 @@ Partial Public Class frmERAAutopostWizard
         Dim strERAText As String
         ' The whole ERA file is read into memory. PrepareTablesForEOB loads the report tables from
         ' the unfiltered text.
-        Dim stReader As System.IO.StreamReader = System.IO.File.OpenText(txtERAFile.Text)
+        Dim stReader As System.IO.StreamReader = System.IO.File.OpenText(WinPath(txtERAFile.Text))
         strERAText = stReader.ReadToEnd
         stReader.Close()
 
@@ -704,7 +705,7 @@ Partial Public Class frmERAAutopostWizard
         'This code handles the printing of the CMS EOB's for the checked secondary claims.
 
         Dim strERAText As String
-        Dim stReader As System.IO.StreamReader = System.IO.File.OpenText(txtERAFile.Text)
+        Dim stReader As System.IO.StreamReader = System.IO.File.OpenText(WinPath(txtERAFile.Text))
         strERAText = stReader.ReadToEnd
         stReader.Close()
 

@@ -115,11 +115,11 @@ Partial Public Class frmEligibility
         End Using
 
 
-        'load pending response
-        LoadPending()
-
         'Process any files 
         Process271Files()
+
+        'load pending response
+        LoadPending()
 
         'For agent jobs
         If gloAutoELGCheck > -1 Then
@@ -218,7 +218,7 @@ Partial Public Class frmEligibility
 
 
         'Add the difference between today and the next day. In some cases this does nothing On other cases it could move the next date days ahead.                   
-        dtNextRun = dtNextRun.AddDays(DateDiff(DateInterval.Day, Date.Today, dtNextRun))
+        dtNextRun = dtNextRun.AddDays(DateDiff(DateInterval.Day, dtNextRun, Date.Today))
         ' Frequency 1 adds one day, 2 picks the next listed weekday, and 3 (month) leaves the date
         ' as computed above. Any other value, including the -1 kept when no job row was read,
         ' makes no change.

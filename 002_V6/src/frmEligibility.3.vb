@@ -302,7 +302,7 @@ Partial Public Class frmEligibility
                             ' The statement is only saved here and run after the reader is closed,
                             ' because a connection without MARS cannot run a second command while
                             ' a reader is open.
-                            strSQLToExecuteIfDefaultMissing = "UPDATE ELIGIBILITY_DEFAULTS SET Service_Type=0 WHERE DATABASE_NAME=@DNAME AND PROVIDER_CODE=@PVCODE"
+                            strSQLToExecuteIfDefaultMissing = "IF NOT EXISTS (SELECT * FROM ELIGIBILITY_DEFAULTS WHERE DATABASE_NAME=@DNAME AND PROVIDER_CODE=@PVCODE) INSERT INTO ELIGIBILITY_DEFAULTS (DATABASE_NAME, PROVIDER_CODE, Service_Type) VALUES (@DNAME, @PVCODE, 0)"
                             cboServiceType.SelectedIndex = 0
                         End If
                     End With

@@ -139,14 +139,14 @@ Partial Public Class frmEligibility
 
                 'make sure at least one criteria is set for the ages of the patients being searched for or disregarded
                 If IsNumeric(txtAgeFrom.Text) = True And Not IsNumeric(txtAgeTo.Text) Then
-                    strWhere &= " AND DATEDIFF(year, GetDate(), [Patient].[Birth Date]) >= " & txtAgeFrom.Text
+                    strWhere &= " AND DATEDIFF(year, [Patient].[Birth Date], GetDate()) >= " & txtAgeFrom.Text
                 ElseIf Not IsNumeric(txtAgeFrom.Text) And IsNumeric(txtAgeTo.Text) = True Then
-                    strWhere &= " AND DATEDIFF(year, GetDate(), [Patient].[Birth Date]) <= " & txtAgeTo.Text
+                    strWhere &= " AND DATEDIFF(year, [Patient].[Birth Date], GetDate()) <= " & txtAgeTo.Text
                 ElseIf IsNumeric(txtAgeFrom.Text) = True And IsNumeric(txtAgeTo.Text) = True Then
                     If txtAgeFrom.Text = txtAgeTo.Text Then
-                        strWhere &= " AND DATEDIFF(year, GetDate(), [Patient].[Birth Date]) = " & txtAgeTo.Text
+                        strWhere &= " AND DATEDIFF(year, [Patient].[Birth Date], GetDate()) = " & txtAgeTo.Text
                     Else
-                        strWhere &= " AND (DATEDIFF(year, GetDate(), [Patient].[Birth Date]) >= " & txtAgeFrom.Text & " AND DATEDIFF(year, GetDate(), [Patient].[Birth Date]) <= " & txtAgeTo.Text & ")"
+                        strWhere &= " AND (DATEDIFF(year, [Patient].[Birth Date], GetDate()) >= " & txtAgeFrom.Text & " AND DATEDIFF(year, [Patient].[Birth Date], GetDate()) <= " & txtAgeTo.Text & ")"
                     End If
                 End If
 
@@ -262,9 +262,9 @@ Partial Public Class frmEligibility
                                     strANSI &= "1"
                                 End If
                                 strANSI &= "*" & arrProvider(7).ToString & "*" & arrProvider(6).ToString & "*" & arrProvider(8).ToString & "***XX*" & arrProvider(10).ToString & "~" & vbNewLine
-                                If arrInsurance(12).ToString <> "" Then
+                                If arrProvider(12).ToString <> "" Then
                                     strANSI &= "700" & ChrW(30) & "REF*TJ*" & arrProvider(12).ToString & "~" & vbNewLine
-                                ElseIf arrInsurance(11).ToString <> "" Then
+                                ElseIf arrProvider(11).ToString <> "" Then
                                     strANSI &= "800" & ChrW(30) & "REF*SY*" & arrProvider(11).ToString & "~" & vbNewLine
                                 End If
                                 strANSI &= "800" & ChrW(30) & "N3*" & arrProvider(1).ToString
@@ -325,7 +325,7 @@ Partial Public Class frmEligibility
                                     Else
                                         objNewRow.Cells(colJobSex.Index).Value = "M"
                                     End If
-                                    objNewRow.Cells(colJobSubscriber.Index).Value = arrGuarantor(11).ToString
+                                    objNewRow.Cells(colJobSubscriber.Index).Value = arrGuarantor(7).ToString & ", " & arrGuarantor(6).ToString
                                     'Subscriber ANSI Data
                                     'put in LOOP ID 2010BA (Subscriber Name)
                                     strANSI = "1100" & ChrW(30) & "HL*3*2*22*1~" & vbNewLine
@@ -348,7 +348,7 @@ Partial Public Class frmEligibility
                                     'put in LOOP ID 2010CA (Patient Name)
                                     strANSI = "2900" & ChrW(30) & "HL*4*3*23*0~" & vbNewLine
                                     strANSI &= "3000" & ChrW(30) & "TRN*1*" & iPracticeUIDs(cboPractices.SelectedIndex) & "-" & dtPatients.Rows(iI)("ApptID").ToString & "-" & arrPatient(0).ToString & "*9V6E000000~" & vbNewLine
-                                    If Not txtPtM.Text = "" Then
+                                    If Not arrPatient(7).ToString = "" Then
                                         strANSI &= "3100" & ChrW(30) & "NM1*03*1*" & arrPatient(6).ToString & "*" & arrPatient(5).ToString & "*" & arrPatient(7).ToString & "~" & vbNewLine
                                     Else
                                         strANSI &= "3100" & ChrW(30) & "NM1*03*1*" & arrPatient(6).ToString & "*" & arrPatient(5).ToString & "~" & vbNewLine
@@ -369,14 +369,14 @@ Partial Public Class frmEligibility
                                         If IsReallyDate(arrPatient(20).ToString) = True Then strANSI &= "4100" & ChrW(30) & "DTP*291*D8*" & arrPatient(20).ToString.Substring(6) & arrPatient(20).ToString.Substring(0, 2) & arrPatient(20).ToString.Substring(3, 2) & "~" & vbNewLine
                                     End If
                                     If lstJobSpecialties.Items.Count = 0 Then
-                                        strANSI &= "2200" & ChrW(30) & "EQ*" & cboJobSpecialties.Text.Substring(0, cboJobSpecialties.Text.IndexOf(" ")) & "~"
+                                        strANSI &= "4200" & ChrW(30) & "EQ*" & cboJobSpecialties.Text.Substring(0, cboJobSpecialties.Text.IndexOf(" ")) & "~"
                                     Else
                                         strSpecs = ""
                                         For iJ = 0 To lstJobSpecialties.Items.Count - 1
                                             strSpecs &= "^" & lstJobSpecialties.Items.Item(iJ).ToString.Substring(0, lstJobSpecialties.Items.Item(iJ).ToString.IndexOf(" ")).Trim
                                         Next
                                         strSpecs = strSpecs.Substring(1).Trim
-                                        strANSI &= "2200" & ChrW(30) & "EQ*" & strSpecs & "~"
+                                        strANSI &= "4200" & ChrW(30) & "EQ*" & strSpecs & "~"
                                     End If
                                     objNewRow.Cells(colJobPatientANSI.Index).Value = strANSI
                                 End If

@@ -135,13 +135,14 @@ Partial Public Class frmEligibility
     ''' <summary>
     ''' The timer is stopped first so it cannot tick again while the forms are closing.
     ''' </summary>
-    Private Sub tmrAutoClose_Tick(sender As Object, e As EventArgs)
+    Private Sub tmrAutoClose_Tick(sender As Object, e As EventArgs) Handles tmrAutoClose.Tick
+        tmrAutoClose.Enabled = False
         tmrAutoClose.Enabled = False
         frmMain.Close()
         Me.Close()
     End Sub
 
-    Private Sub cmdDeleteJob_Click(sender As Object, e As EventArgs)
+    Private Sub cmdDeleteJob_Click(sender As Object, e As EventArgs) Handles cmdDeleteJob.Click
         ' The job row is deleted first. If that fails, the sub exits before the agent job is
         ' touched and before the list is reloaded.
         Using cmdDelJob As New SqlClient.SqlCommand("DELETE FROM [" & gloV6DBName & "].[dbo].[ELIGIBILITY_JOBS] WHERE UID=@UID", cnSQL)
@@ -177,7 +178,7 @@ Partial Public Class frmEligibility
         End If
     End Sub
 
-    Private Sub cboJobWhen_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboJobWhen_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboJobWhen.SelectedIndexChanged
         ' Saving requires a practice and a job name. Copying also requires a job that already has
         ' an ID.
         If cboJobPractice.SelectedIndex > -1 And txtJobName.Text <> "" Then
@@ -189,7 +190,7 @@ Partial Public Class frmEligibility
         End If
     End Sub
 
-    Private Sub tmJobScheduledFor_ValueChanged(sender As Object, e As EventArgs)
+    Private Sub tmJobScheduledFor_ValueChanged(sender As Object, e As EventArgs) Handles tmJobScheduledFor.ValueChanged
         ' Same enabling rule as cboJobWhen, re-checked when the scheduled time changes.
         If cboJobPractice.SelectedIndex > -1 And txtJobName.Text <> "" Then
             cmdJobSave.Enabled = True
@@ -236,7 +237,7 @@ Partial Public Class frmEligibility
     End Sub
 
     Private Sub flxCPT_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles flxCPT.CellContentClick
-        If e.RowIndex > -1 And e.ColumnIndex = colDxDelete.Index Then
+        If e.RowIndex > -1 And e.ColumnIndex = colCPTDelete.Index Then
             With flxCPT
                 ' A numeric UID means the row is stored in ELIGIBILITY_CPT. The grid row is
                 ' removed even if the delete fails.
@@ -392,7 +393,7 @@ Partial Public Class frmEligibility
         End If
     End Sub
 
-    Private Sub mnuCheckForResults_Click(sender As Object, e As EventArgs)
+    Private Sub mnuCheckForResults_Click(sender As Object, e As EventArgs) Handles mnuCheckForResults.Click
 
     End Sub
 
@@ -477,7 +478,7 @@ Partial Public Class frmEligibility
         If blnAgentSettingsExist Then
             ' There is no WHERE clause, so every row in AGENT_SETTINGS gets the same interval and
             ' log level.
-            Using cmdSaveAS As New SqlCommand("UPDATE " & gloV6DBName & ".DBO.[AGENT_SETTINGS] SET INTERVAL=@INTERVAL, LOGGING_LEVEL=@LOG", cnSQL)
+            Using cmdSaveAS As New SqlCommand("UPDATE V6.DBO.[AGENT_SETTINGS] SET INTERVAL=@INTERVAL, LOGGING_LEVEL=@LOG", cnSQL)
                 cmdSaveAS.Parameters.AddWithValue("@INTERVAL", udInterval.Value)
                 cmdSaveAS.Parameters.AddWithValue("@LOG", udLogLevel.Value)
                 Try
@@ -489,9 +490,8 @@ Partial Public Class frmEligibility
                 End Try
             End Using
         Else    ' insert the new agent settings
-            ' The table name has no database prefix, so the row goes into the connection's current
-            ' database. LAST_CHECK and CPU start as NULL.
-            Using cmdSaveAS As New SqlCommand("INSERT INTO [AGENT_SETTINGS] ([PROGRAM_FOLDER],[INTERVAL],[LOGGING_LEVEL],[LAST_CHECK],[CPU]) VALUES (@PROGRAM_FOLDER,@INTERVAL,@LOGGING_LEVEL,@LAST_CHECK,@CPU)", cnSQL)
+            ' LAST_CHECK and CPU start as NULL.
+            Using cmdSaveAS As New SqlCommand("INSERT INTO V6.DBO.[AGENT_SETTINGS] ([PROGRAM_FOLDER],[INTERVAL],[LOGGING_LEVEL],[LAST_CHECK],[CPU]) VALUES (@PROGRAM_FOLDER,@INTERVAL,@LOGGING_LEVEL,@LAST_CHECK,@CPU)", cnSQL)
                 ' PROGRAM_FOLDER is always stored with a trailing backslash.
                 If (Application.StartupPath).EndsWith("\") Then
                     cmdSaveAS.Parameters.AddWithValue("@PROGRAM_FOLDER", Application.StartupPath)

@@ -174,7 +174,7 @@ Partial Public Class frmEligibility
     End Sub
 
 
-    Private Sub flxJobs_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub flxJobs_CellContentClick(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles flxJobs.CellContentClick
 
     End Sub
 

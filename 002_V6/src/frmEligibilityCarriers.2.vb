@@ -83,7 +83,7 @@ Partial Public Class frmEligibilityCarriers
     ''' Panels are hidden by moving them off-screen to -1333 and shown at 6. Index 0 shows FTP and 1
     ''' shows web. Any higher index shows dial-up, and -1 hides all three.
     ''' </summary>
-    Private Sub cboXmitMethod_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboXmitMethod_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboXmitMethod.SelectedIndexChanged
         Select Case cboXmitMethod.SelectedIndex
             Case -1
                 pnlDialup.Left = -1333
@@ -196,11 +196,11 @@ Partial Public Class frmEligibilityCarriers
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub txtRenameP_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtRenameP_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtRenameP.TextChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub txtCompressP_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtCompressP_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtCompressP.TextChanged
         cmdApply.Enabled = True
     End Sub
 
@@ -261,27 +261,27 @@ Partial Public Class frmEligibilityCarriers
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub cboKeyAlgorithm_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboKeyAlgorithm_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboKeyAlgorithm.SelectedIndexChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub txtFTPAddress_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtFTPAddress_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFTPAddress.TextChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub txtPort_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtPort_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPort.TextChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub txtFTPUser_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtFTPUser_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFTPUser.TextChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub txtFTPPassword_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtFTPPassword_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFTPPassword.TextChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub txtFTPUploadPath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtFTPUploadPath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFTPUploadPath.TextChanged
         cmdApply.Enabled = True
     End Sub
 
@@ -589,7 +589,7 @@ Partial Public Class frmEligibilityCarriers
 
     End Sub
 
-    Private Sub cmdApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdApply.Click
         SaveFields()
     End Sub
 
@@ -597,14 +597,14 @@ Partial Public Class frmEligibilityCarriers
     ''' The form closes only if the save got through its checks. Otherwise it stays open with the
     ''' edits in place.
     ''' </summary>
-    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         SaveFields()
         If cmdApply.Enabled = False Then
             Me.Close()
         End If
     End Sub
 
-    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
 
@@ -627,7 +627,7 @@ Partial Public Class frmEligibilityCarriers
         loadcarriers()
     End Sub
 
-    Private Sub cboFTPType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboFTPType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFTPType.SelectedIndexChanged
         ' Index 0 needs no key algorithm. Every other FTP type shows the selector.
         If cboFTPType.SelectedIndex = 0 Then
             lblKeyAlgorithm.Visible = False
@@ -639,21 +639,21 @@ Partial Public Class frmEligibilityCarriers
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub gridFTPDownloadPaths_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gridFTPDownloadPaths_CellEndEdit(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridFTPDownloadPaths.CellEndEdit
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub cmdAddCustomCarrier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAddCustomCarrier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddCustomCarrier.Click
         frmAddNewCustomEligibilityCarrier.ShowDialog()
         loadcarriers()
     End Sub
 
-    Private Sub gridPayerIDs_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs)
+    Private Sub gridPayerIDs_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles gridPayerIDs.CellBeginEdit
         ' The edited row is remembered so that RowLeave can tell an edit from a plain row change.
         iRowEdited = gridPayerIDs.CurrentRow.Index
     End Sub
 
-    Private Sub gridPayerIDs_RowLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub gridPayerIDs_RowLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles gridPayerIDs.RowLeave
         If iRowEdited > -1 Then
             ' Leaving a row that was edited starts tmrUpdatePayerIDs.
             tmrUpdatePayerIDs.Enabled = True

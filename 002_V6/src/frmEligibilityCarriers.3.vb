@@ -7,14 +7,14 @@ Partial Public Class frmEligibilityCarriers
     Friend WithEvents lblCarAbbr As System.Windows.Forms.Label
     Friend WithEvents cmdApply As System.Windows.Forms.Button
 
-    Dim iRowEdited As Integer
+    Dim iRowEdited As Integer = -1
 
     ''' <summary>
     ''' Counts matches in Payer_IDs. A SqlException is shown to the user and the function falls
     ''' through to False, so a failed lookup is treated as "not found".
     ''' </summary>
     Private Function PayerIDExists(ByVal strPayerID As String) As Boolean
-        Using cmdTemp As New SqlClient.SqlCommand("Select Count(Payer_ID) from Payer_IDs WHERE Payer_ID=@PayerID", cnSQL)
+        Using cmdTemp As New SqlClient.SqlCommand("Select Count(Payer_ID) from ELIGIBILITY_IDS WHERE Payer_ID=@PayerID", cnSQL)
             cmdTemp.Parameters.AddWithValue("@PayerID", strPayerID)
             Try
                 Using dt As SqlClient.SqlDataReader = cmdTemp.ExecuteReader()
@@ -35,7 +35,7 @@ Partial Public Class frmEligibilityCarriers
     ''' Every cell starts as "" so the saving code can call ToString on it. An empty column 5 also
     ''' marks the row as not yet saved.
     ''' </summary>
-    Private Sub gridPayerIDs_DefaultValuesNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs)
+    Private Sub gridPayerIDs_DefaultValuesNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles gridPayerIDs.DefaultValuesNeeded
         With e.Row
             .Cells(0).Value = ""
             .Cells(1).Value = ""
@@ -52,6 +52,7 @@ Partial Public Class frmEligibilityCarriers
     ''' </summary>
     Private Sub tmrUpdatePayerIDs_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrUpdatePayerIDs.Tick
         tmrUpdatePayerIDs.Enabled = False
+        If iRowEdited < 0 OrElse iRowEdited >= gridPayerIDs.Rows.Count Then Exit Sub
 
         Dim bExecuteCode As Boolean = True
         Dim iRowDeleted As Integer = -1
@@ -116,7 +117,7 @@ Partial Public Class frmEligibilityCarriers
 
         ' Copying the saved ID into column 5 makes the next edit of this row compare against what
         ' is now stored.
-        If Not gridPayerIDs(1, iRowEdited).Value Is Nothing Then
+        If Not gridPayerIDs(0, iRowEdited).Value Is Nothing Then
             gridPayerIDs(5, iRowEdited).Value = gridPayerIDs(0, iRowEdited).Value.ToString
         End If
         ' iRowEdited is cleared before any removal, so a later tick cannot act on an index that
@@ -131,31 +132,31 @@ Partial Public Class frmEligibilityCarriers
     ''' <summary>
     ''' Any change to a transfer option enables Apply. Nothing in this form disables it again.
     ''' </summary>
-    Private Sub optDoNotAddCRLF_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optDoNotAddCRLF_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optDoNotAddCRLF.CheckedChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub optAddCRLF_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optAddCRLF_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optAddCRLF.CheckedChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub optAddCRLFEveryXCharacters_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub optAddCRLFEveryXCharacters_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optAddCRLFEveryXCharacters.CheckedChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub udAddCRLFEveryX_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub udAddCRLFEveryX_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udAddCRLFEveryX.ValueChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub cboEl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboEl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboEl.SelectedIndexChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub cboSeg_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboSeg_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboSeg.SelectedIndexChanged
         cmdApply.Enabled = True
     End Sub
 
-    Private Sub cboSubEl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cboSubEl_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboSubEl.SelectedIndexChanged
         cmdApply.Enabled = True
     End Sub
 

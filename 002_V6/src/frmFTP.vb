@@ -216,23 +216,16 @@ Public Class frmFTP
         IO.Directory.CreateDirectory(WinPath(strLocal))
         Using cmd As New SqlCommand("SELECT * FROM " & strDownloadsTable & " WHERE CARRIER=@CAR ORDER BY SEQUENCE", cnSQL)
             cmd.Parameters.AddWithValue("@CAR", rCarrier("CAR_ABBR").ToString)
-            Try
-                Using dr As SqlDataReader = cmd.ExecuteReader
-                    tblPaths.Load(dr)
-                End Using
-            Catch ex As SqlException
-                ' A database without the download-path table: the carrier's FTP_DOWNPATH below.
-                AddLog(ex.Message)
-            End Try
+            Using dr As SqlDataReader = cmd.ExecuteReader
+                tblPaths.Load(dr)
+            End Using
         End Using
         If tblPaths.Rows.Count = 0 AndAlso rCarrier.Table.Columns.Contains("FTP_DOWNPATH") AndAlso rCarrier("FTP_DOWNPATH").ToString <> "" Then
-            ' One path, every file, nothing deleted.
-            If tblPaths.Columns.Count = 0 Then
-                tblPaths.Columns.Add("REMOTE_PATH")
-                tblPaths.Columns.Add("REMOTE_PATTERN")
-                tblPaths.Columns.Add("DELETE_FILE")
-            End If
+            ' No download paths listed: the carrier's FTP_DOWNPATH (from the master list), every
+            ' file, nothing deleted.
             Dim rPathRow As DataRow = tblPaths.NewRow
+            rPathRow("CARRIER") = rCarrier("CAR_ABBR").ToString
+            rPathRow("SEQUENCE") = 1
             rPathRow("REMOTE_PATH") = rCarrier("FTP_DOWNPATH").ToString
             rPathRow("REMOTE_PATTERN") = ""
             rPathRow("DELETE_FILE") = 0

@@ -2,6 +2,8 @@ Imports System.Data.SqlClient
 
 Public Class frmLicenseWizard
 
+    ' Creates the program's database when it is missing (CREATE DATABASE, then the tables and
+    ' preload rows of the shipped .dat files through frmUpgradeDatabaseVersion).
     ' Records the serial number and activation key the user enters (LICENSING) and leaves the
     ' verdict to frmMain's own checks (CheckAK). It starts no trial and makes no key.
     ' gloFormLoadModifier is "LICENSING" when frmMain opens it for a missing or refused licence.

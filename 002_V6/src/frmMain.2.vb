@@ -13,12 +13,15 @@ Partial Public Class frmMain
     ''' ending in ".txt" (case-sensitive) is downloaded, into the program data folder, replacing any
     ''' local file of that name.
     ''' </summary>
-    Private Sub CheckForUpdates()
+    Friend Sub CheckForUpdates()
 
         Dim objFTP As New Rebex.Net.Ftp
+        ' The update server's address is a setting of the start command's environment,
+        ' V6_UPDATE_SERVER=host[:port] (a try points it at 127.0.0.1); unset, the shipped one.
+        Dim strServer() As String = Split(If(Environment.GetEnvironmentVariable("V6_UPDATE_SERVER"), "ftp.updates.example:21"), ":")
 
         Try
-            objFTP.Connect("ftp.updates.example", 21)
+            objFTP.Connect(strServer(0), If(UBound(strServer) > 0, CInt(Val(strServer(1))), 21))
         Catch ex As Exception
             Exit Sub
         End Try
@@ -222,7 +225,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub cmdHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentsToolStripMenuItem.Click
         Windows.Forms.Help.ShowHelp(Me, "V6.chm", HelpNavigator.TableOfContents)
 
     End Sub
@@ -251,7 +254,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        If Not Directory.Exists(rSettings("New_Claims_Data_Path").ToString) Then
+        If Not Directory.Exists(WinPath(rSettings("New_Claims_Data_Path").ToString)) Then
             MsgBox("The data path specified for Validator to look for new files created by Lytec does not exist on this machine. You must first go into Settings\Program Options and specify the folder where Validator can expect to find claim files from Lytec. If Validator is being used on more than one workstation, you should specify a path that is the same for all computers, such as a mapped shared drive letter, or a shared folder on the server.", vbOKOnly, "Invalid Claims Path Specified")
             Exit Sub
         End If
@@ -264,7 +267,7 @@ Partial Public Class frmMain
         Dim strPath As DirectoryInfo
         Dim aryFiles() As FileInfo
 
-        strPath = New DirectoryInfo(rSettings("New_Claims_Data_Path").ToString)
+        strPath = New DirectoryInfo(WinPath(rSettings("New_Claims_Data_Path").ToString))
 
 
         ' The configured file name is used as a search pattern, so wildcards may match several
@@ -380,7 +383,7 @@ Partial Public Class frmMain
     ''' "0006.0002.0009". Parts longer than four digits are left as they are and break that
     ''' ordering. The result is always joined with ".", whatever separator was passed in.
     ''' </summary>
-    Private Function ExeVersionToStringForSorting(ByVal strVersion As String, ByVal strSeparator As String) As String
+    Friend Function ExeVersionToStringForSorting(ByVal strVersion As String, ByVal strSeparator As String) As String
 
         Dim strArrVersion() As String = Split(strVersion, strSeparator)
 
@@ -407,7 +410,7 @@ Partial Public Class frmMain
     ''' as ".exe", are cut off, so "xxxxx6.2.15.exe" gives "0006.0002.0015". Shorter names give "0",
     ''' which sorts before any padded version.
     ''' </summary>
-    Private Function GetStringVersion(ByVal strFileName As String) As String
+    Friend Function GetStringVersion(ByVal strFileName As String) As String
         'Checked format of the file
         If Len(strFileName) > 10 Then
             Dim strResult As String = strFileName.Substring(5)
@@ -716,7 +719,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        If Not Directory.Exists(rSettings("New_Claims_Data_Path").ToString) Then
+        If Not Directory.Exists(WinPath(rSettings("New_Claims_Data_Path").ToString)) Then
             Exit Sub
         End If
 
@@ -727,7 +730,7 @@ Partial Public Class frmMain
         Dim strPath As DirectoryInfo
         Dim aryFiles() As FileInfo
 
-        strPath = New DirectoryInfo(rSettings("New_Claims_Data_Path").ToString)
+        strPath = New DirectoryInfo(WinPath(rSettings("New_Claims_Data_Path").ToString))
 
 
         aryFiles = strPath.GetFiles(rSettings("New_Claims_Data_Filename").ToString)

@@ -49,6 +49,71 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' Runs, once, the task the command line names: -B&lt;jobID&gt; (frmBackup runs the backup job and
+    ''' closes the program), -CKMAIL (frmMail imports the mail and closes), -CKELG&lt;scheduleID&gt;
+    ''' (frmEligibility runs the schedule and closes the program), -CKELR (eligibility responses
+    ''' from the carriers' FTP sites) and -CKDOWNLOADS (the reports in the download folder).
+    ''' DBNAME= was read in Load; -UPDAL is only recognised there (it skips the login) and runs
+    ''' nothing. After a mail check and after the tasks this form runs itself, tmrAutoClose closes
+    ''' the program; so does a job or schedule ID that is not a number.
+    ''' </summary>
+    Private Sub tmrAutoRunTasks_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAutoRunTasks.Tick
+        tmrAutoRunTasks.Enabled = False
+        RunAutoTasks(Environment.GetCommandLineArgs)
+    End Sub
+
+    ''' <summary>
+    ''' The tasks of tmrAutoRunTasks_Tick for the given command line (element 0 is the program).
+    ''' </summary>
+    Private Sub RunAutoTasks(ByVal ArgString() As String)
+        Dim iID As Integer
+        Dim blnAutoClose As Boolean = False
+
+        For i As Integer = 1 To UBound(ArgString)
+            Dim strArg As String = ArgString(i).ToUpper()
+            If strArg.StartsWith("-B") Then
+                If Integer.TryParse(ArgString(i).Substring(2), iID) Then
+                    WriteToAgentLog("Starting backup job " & iID, 4)
+                    gloBackupID = iID
+                    frmBackup.Show()
+                Else
+                    WriteToAgentLog("Invalid backup job ID in " & ArgString(i), 0)
+                    blnAutoClose = True
+                End If
+            ElseIf strArg.StartsWith("-CKMAIL") Then
+                WriteToAgentLog("Checking mail", 4)
+                gloAutoMailCheck = "MAIL"
+                frmMail.Show()
+                blnAutoClose = True
+            ElseIf strArg.StartsWith("-CKELG") Then
+                If Integer.TryParse(ArgString(i).Substring(6), iID) Then
+                    WriteToAgentLog("Starting eligibility schedule " & iID, 4)
+                    gloAutoELGCheck = iID
+                    frmEligibility.Show()
+                Else
+                    WriteToAgentLog("Invalid eligibility schedule ID in " & ArgString(i), 0)
+                    blnAutoClose = True
+                End If
+            ElseIf strArg.StartsWith("-CKELR") Then
+                WriteToAgentLog("Checking eligibility responses", 4)
+                ftpClient = New Rebex.Net.Ftp
+                sftpClient = New Rebex.Net.Sftp
+                CheckEligibilityResponses()
+                blnAutoClose = True
+            ElseIf strArg.StartsWith("-CKDOWNLOADS") Then
+                WriteToAgentLog("Importing Reports From Download Folder", 4)
+                ImportReportsFromDownloadFolder()
+                blnAutoClose = True
+            End If
+        Next
+
+        If blnAutoClose Then
+            iAutoCloseMinutes = 0
+            tmrAutoClose.Enabled = True
+        End If
+    End Sub
+
+    ''' <summary>
     ''' For each carrier: connect, log in, download matching files from each configured remote path,
     ''' optionally delete them, then disconnect. One failing carrier is logged and skipped, and the
     ''' next carrier still runs.

@@ -23,6 +23,10 @@ Partial Class frmPractices
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.gridPractices = New System.Windows.Forms.DataGridView()
+        Me.colUse = New System.Windows.Forms.DataGridViewCheckBoxColumn()
+        Me.colPracticeName = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colDBName = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colPracticeUID = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.cmdSave = New System.Windows.Forms.Button()
         Me.cmdClose = New System.Windows.Forms.Button()
         CType(Me.gridPractices, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -33,11 +37,41 @@ Partial Class frmPractices
         Me.gridPractices.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
             Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.gridPractices.AllowUserToAddRows = False
+        Me.gridPractices.AllowUserToDeleteRows = False
         Me.gridPractices.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.gridPractices.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colUse, Me.colPracticeName, Me.colDBName, Me.colPracticeUID})
         Me.gridPractices.Location = New System.Drawing.Point(12, 12)
         Me.gridPractices.Name = "gridPractices"
         Me.gridPractices.Size = New System.Drawing.Size(576, 347)
         Me.gridPractices.TabIndex = 0
+        '
+        'colUse
+        '
+        Me.colUse.HeaderText = "Post ERAs"
+        Me.colUse.Name = "colUse"
+        Me.colUse.Width = 70
+        '
+        'colPracticeName
+        '
+        Me.colPracticeName.HeaderText = "Practice"
+        Me.colPracticeName.Name = "colPracticeName"
+        Me.colPracticeName.ReadOnly = True
+        Me.colPracticeName.Width = 250
+        '
+        'colDBName
+        '
+        Me.colDBName.HeaderText = "Database"
+        Me.colDBName.Name = "colDBName"
+        Me.colDBName.ReadOnly = True
+        Me.colDBName.Width = 150
+        '
+        'colPracticeUID
+        '
+        Me.colPracticeUID.HeaderText = "ID"
+        Me.colPracticeUID.Name = "colPracticeUID"
+        Me.colPracticeUID.ReadOnly = True
+        Me.colPracticeUID.Width = 50
         '
         'cmdSave
         '
@@ -77,6 +111,10 @@ Partial Class frmPractices
 
     End Sub
     Friend WithEvents gridPractices As System.Windows.Forms.DataGridView
+    Friend WithEvents colUse As System.Windows.Forms.DataGridViewCheckBoxColumn
+    Friend WithEvents colPracticeName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDBName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colPracticeUID As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents cmdSave As System.Windows.Forms.Button
     Friend WithEvents cmdClose As System.Windows.Forms.Button
 End Class

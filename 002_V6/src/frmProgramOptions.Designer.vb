@@ -31,8 +31,15 @@ Partial Class frmProgramOptions
         Me.chkCheckNewClaims = New System.Windows.Forms.CheckBox()
         Me.chkSplitERAs = New System.Windows.Forms.CheckBox()
         Me.chkMarkReadOnClick = New System.Windows.Forms.CheckBox()
+        Me.chkFixForward = New System.Windows.Forms.CheckBox()
+        Me.chkSuppressExclusionMessage = New System.Windows.Forms.CheckBox()
+        Me.lblModemTimeout = New System.Windows.Forms.Label()
+        Me.udModemTimeout = New System.Windows.Forms.NumericUpDown()
+        Me.lblDefaultMailFolder = New System.Windows.Forms.Label()
+        Me.cboDefaultMailFolder = New System.Windows.Forms.ComboBox()
         Me.cmdOK = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
+        CType(Me.udModemTimeout, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'lblNewClaimsPath
@@ -113,21 +120,76 @@ Partial Class frmProgramOptions
         Me.chkMarkReadOnClick.Text = "Mark mail read when it is clicked"
         Me.chkMarkReadOnClick.UseVisualStyleBackColor = True
         '
+        'chkFixForward
+        '
+        Me.chkFixForward.AutoSize = True
+        Me.chkFixForward.Location = New System.Drawing.Point(15, 171)
+        Me.chkFixForward.Name = "chkFixForward"
+        Me.chkFixForward.Size = New System.Drawing.Size(300, 17)
+        Me.chkFixForward.TabIndex = 9
+        Me.chkFixForward.Text = "Fix forward (check the claim again after a correction)"
+        Me.chkFixForward.UseVisualStyleBackColor = True
+        '
+        'chkSuppressExclusionMessage
+        '
+        Me.chkSuppressExclusionMessage.AutoSize = True
+        Me.chkSuppressExclusionMessage.Location = New System.Drawing.Point(15, 197)
+        Me.chkSuppressExclusionMessage.Name = "chkSuppressExclusionMessage"
+        Me.chkSuppressExclusionMessage.Size = New System.Drawing.Size(300, 17)
+        Me.chkSuppressExclusionMessage.TabIndex = 10
+        Me.chkSuppressExclusionMessage.Text = "Do not report claims excluded along with another"
+        Me.chkSuppressExclusionMessage.UseVisualStyleBackColor = True
+        '
+        'lblModemTimeout
+        '
+        Me.lblModemTimeout.AutoSize = True
+        Me.lblModemTimeout.Location = New System.Drawing.Point(12, 226)
+        Me.lblModemTimeout.Name = "lblModemTimeout"
+        Me.lblModemTimeout.Size = New System.Drawing.Size(130, 13)
+        Me.lblModemTimeout.TabIndex = 11
+        Me.lblModemTimeout.Text = "Modem timeout (seconds):"
+        '
+        'udModemTimeout
+        '
+        Me.udModemTimeout.Location = New System.Drawing.Point(150, 224)
+        Me.udModemTimeout.Maximum = New Decimal(New Integer() {3600, 0, 0, 0})
+        Me.udModemTimeout.Name = "udModemTimeout"
+        Me.udModemTimeout.Size = New System.Drawing.Size(60, 20)
+        Me.udModemTimeout.TabIndex = 12
+        '
+        'lblDefaultMailFolder
+        '
+        Me.lblDefaultMailFolder.AutoSize = True
+        Me.lblDefaultMailFolder.Location = New System.Drawing.Point(12, 253)
+        Me.lblDefaultMailFolder.Name = "lblDefaultMailFolder"
+        Me.lblDefaultMailFolder.Size = New System.Drawing.Size(100, 13)
+        Me.lblDefaultMailFolder.TabIndex = 13
+        Me.lblDefaultMailFolder.Text = "Default mail folder:"
+        '
+        'cboDefaultMailFolder
+        '
+        Me.cboDefaultMailFolder.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboDefaultMailFolder.FormattingEnabled = True
+        Me.cboDefaultMailFolder.Location = New System.Drawing.Point(150, 250)
+        Me.cboDefaultMailFolder.Name = "cboDefaultMailFolder"
+        Me.cboDefaultMailFolder.Size = New System.Drawing.Size(200, 21)
+        Me.cboDefaultMailFolder.TabIndex = 14
+        '
         'cmdOK
         '
-        Me.cmdOK.Location = New System.Drawing.Point(292, 195)
+        Me.cmdOK.Location = New System.Drawing.Point(292, 285)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Size = New System.Drawing.Size(75, 23)
-        Me.cmdOK.TabIndex = 9
+        Me.cmdOK.TabIndex = 15
         Me.cmdOK.Text = "OK"
         Me.cmdOK.UseVisualStyleBackColor = True
         '
         'cmdCancel
         '
-        Me.cmdCancel.Location = New System.Drawing.Point(373, 195)
+        Me.cmdCancel.Location = New System.Drawing.Point(373, 285)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(75, 23)
-        Me.cmdCancel.TabIndex = 10
+        Me.cmdCancel.TabIndex = 16
         Me.cmdCancel.Text = "Cancel"
         Me.cmdCancel.UseVisualStyleBackColor = True
         '
@@ -137,9 +199,15 @@ Partial Class frmProgramOptions
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdCancel
-        Me.ClientSize = New System.Drawing.Size(460, 230)
+        Me.ClientSize = New System.Drawing.Size(460, 320)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.cmdOK)
+        Me.Controls.Add(Me.cboDefaultMailFolder)
+        Me.Controls.Add(Me.lblDefaultMailFolder)
+        Me.Controls.Add(Me.udModemTimeout)
+        Me.Controls.Add(Me.lblModemTimeout)
+        Me.Controls.Add(Me.chkSuppressExclusionMessage)
+        Me.Controls.Add(Me.chkFixForward)
         Me.Controls.Add(Me.chkMarkReadOnClick)
         Me.Controls.Add(Me.chkSplitERAs)
         Me.Controls.Add(Me.chkCheckNewClaims)
@@ -156,6 +224,7 @@ Partial Class frmProgramOptions
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Program Options"
+        CType(Me.udModemTimeout, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -169,6 +238,12 @@ Partial Class frmProgramOptions
     Friend WithEvents chkCheckNewClaims As System.Windows.Forms.CheckBox
     Friend WithEvents chkSplitERAs As System.Windows.Forms.CheckBox
     Friend WithEvents chkMarkReadOnClick As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFixForward As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSuppressExclusionMessage As System.Windows.Forms.CheckBox
+    Friend WithEvents lblModemTimeout As System.Windows.Forms.Label
+    Friend WithEvents udModemTimeout As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblDefaultMailFolder As System.Windows.Forms.Label
+    Friend WithEvents cboDefaultMailFolder As System.Windows.Forms.ComboBox
     Friend WithEvents cmdOK As System.Windows.Forms.Button
     Friend WithEvents cmdCancel As System.Windows.Forms.Button
 End Class

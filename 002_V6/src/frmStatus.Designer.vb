@@ -32,6 +32,7 @@ Partial Class frmStatus
         Me.colStatusUID = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.colCarAbbr = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
         Me.cmdClose = New System.Windows.Forms.Button()
+        Me.cmdSend = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'lsvReadyFiles
@@ -87,6 +88,15 @@ Partial Class frmStatus
         Me.colCarAbbr.Text = "Abbr"
         Me.colCarAbbr.Width = 40
         '
+        'cmdSend
+        '
+        Me.cmdSend.Location = New System.Drawing.Point(456, 257)
+        Me.cmdSend.Name = "cmdSend"
+        Me.cmdSend.Size = New System.Drawing.Size(75, 23)
+        Me.cmdSend.TabIndex = 2
+        Me.cmdSend.Text = "Send"
+        Me.cmdSend.UseVisualStyleBackColor = True
+        '
         'cmdClose
         '
         Me.cmdClose.Location = New System.Drawing.Point(537, 257)
@@ -102,6 +112,7 @@ Partial Class frmStatus
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdClose
         Me.ClientSize = New System.Drawing.Size(624, 290)
+        Me.Controls.Add(Me.cmdSend)
         Me.Controls.Add(Me.cmdClose)
         Me.Controls.Add(Me.lsvReadyFiles)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
@@ -122,4 +133,5 @@ Partial Class frmStatus
     Friend WithEvents colStatusUID As System.Windows.Forms.ColumnHeader
     Friend WithEvents colCarAbbr As System.Windows.Forms.ColumnHeader
     Friend WithEvents cmdClose As System.Windows.Forms.Button
+    Friend WithEvents cmdSend As System.Windows.Forms.Button
 End Class

@@ -37,13 +37,9 @@ Public Class frmUserGroups
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         gridUserGroups.EndEdit()
         gridPermissions.EndEdit()
-        For Each rGroup As DataRow In tblGroups.Rows
-            If rGroup.RowState <> DataRowState.Deleted AndAlso rGroup("GROUP_NAME").ToString.Trim = "" Then
-                MsgBox("Every group needs a name.", MsgBoxStyle.Exclamation, "User Groups")
-                Exit Sub
-            End If
-        Next
-        If frmUsers.SaveTable(tblGroups, "USER_GROUPS") AndAlso frmUsers.SaveTable(tblPermissions, "USER_PERMISSIONS") Then
+        Me.BindingContext(tblGroups).EndCurrentEdit()
+        Me.BindingContext(tblPermissions).EndCurrentEdit()
+        If frmUsers.SaveTable(tblGroups, "USER_GROUPS", "GROUP_NAME") AndAlso frmUsers.SaveTable(tblPermissions, "USER_PERMISSIONS", "USER_CODE") Then
             tblGroups.AcceptChanges()
             tblPermissions.AcceptChanges()
         End If

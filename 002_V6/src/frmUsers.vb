@@ -32,10 +32,13 @@ Public Class frmUsers
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
         gridUsers.EndEdit()
+        ' A row typed into the grid's new line joins the table when its edit ends.
+        Me.BindingContext(tblUsers).EndCurrentEdit()
         For Each rUser As DataRow In tblUsers.Rows
-            If rUser.RowState = DataRowState.Deleted Then Continue For
-            If rUser("USER_CODE").ToString.Trim = "" OrElse rUser("USER_CODE").ToString.Trim.ToUpper = "SYSTEM" Then
-                MsgBox("Every user needs a user code, and SYSTEM is kept for the system password.", MsgBoxStyle.Exclamation, "Users")
+            ' A row left without a user code is not a user (SaveTable skips it).
+            If rUser.RowState = DataRowState.Deleted OrElse rUser("USER_CODE").ToString.Trim = "" Then Continue For
+            If rUser("USER_CODE").ToString.Trim.ToUpper = "SYSTEM" Then
+                MsgBox("SYSTEM is kept for the system password.", MsgBoxStyle.Exclamation, "Users")
                 Exit Sub
             End If
             rUser("USER_CODE") = rUser("USER_CODE").ToString.Trim.ToUpper
@@ -44,7 +47,7 @@ Public Class frmUsers
                 rUser("NEW_PASSWORD") = DBNull.Value
             End If
         Next
-        If SaveTable(tblUsers, "USERS") Then tblUsers.AcceptChanges()
+        If SaveTable(tblUsers, "USERS", "USER_CODE") Then tblUsers.AcceptChanges()
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
@@ -53,9 +56,10 @@ Public Class frmUsers
 
     ''' <summary>
     ''' Writes the grid's rows back as the whole content of the table (columns named NEW_* are the
-    ''' grid's own), in one transaction. Also used by frmUserGroups.
+    ''' grid's own; a row with a blank sKeyColumn is left out), in one transaction. Also used by
+    ''' frmUserGroups.
     ''' </summary>
-    Friend Shared Function SaveTable(ByVal tblData As DataTable, ByVal sTable As String) As Boolean
+    Friend Shared Function SaveTable(ByVal tblData As DataTable, ByVal sTable As String, ByVal sKeyColumn As String) As Boolean
         Dim lstColumns As List(Of String) = tblData.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName).Where(Function(s) Not s.StartsWith("NEW_")).ToList()
         Dim sInsert As String = "INSERT INTO [" & sTable & "] ([" & String.Join("],[", lstColumns) & "]) VALUES (" & String.Join(",", lstColumns.Select(Function(s, i) "@P" & i)) & ")"
 
@@ -65,7 +69,7 @@ Public Class frmUsers
                     cmd.ExecuteNonQuery()
                 End Using
                 For Each rData As DataRow In tblData.Rows
-                    If rData.RowState = DataRowState.Deleted Then Continue For
+                    If rData.RowState = DataRowState.Deleted OrElse rData(sKeyColumn).ToString.Trim = "" Then Continue For
                     Using cmd As New SqlCommand(sInsert, cnSQL, trnSave)
                         For i As Integer = 0 To lstColumns.Count - 1
                             cmd.Parameters.AddWithValue("@P" & i, rData(lstColumns(i)))

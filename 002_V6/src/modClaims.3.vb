@@ -195,7 +195,7 @@ Partial Module modClaims
         Dim sField As String
         If iSubEl = 0 Then
             sField = sArray(iEl).ToString
-            If sField.Contains(iSubEl) Then
+            If sField.Contains(gloSubElement) Then
                 sSubArray = Split(sField, gloSubElement)
                 sField = sSubArray(0)
             End If

@@ -365,7 +365,7 @@ ExcludeSubscriber:
                         frmCheckingProgress.lblCurrentAction.Refresh()
                         dvExclusions.Table = tblClaimData
                         dvExclusions.RowFilter = "SBRHL=" & iSBRHL & " AND PRVHL=" & iProvHL & " AND EXCLUDED IS NULL"
-                        ExcludeRowsAndRecordInErrorTable(dvExclusions, "Patient")
+                        ExcludeRowsAndRecordInErrorTable(dvExclusions, "Subscriber")
                     End If
 
 

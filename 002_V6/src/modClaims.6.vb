@@ -242,7 +242,7 @@ Partial Module modClaims
         End If
     End Sub
 
-    Private Sub SaveClaimData(ByVal strFileType As String, ByVal strCarrier As String, ByVal strFileName As String, Optional ByVal strClaimData As String = "", Optional ByVal iClmCount As Integer = 0, Optional ByVal iBatchCharges As Double = 0)
+    Friend Sub SaveClaimData(ByVal strFileType As String, ByVal strCarrier As String, ByVal strFileName As String, Optional ByVal strClaimData As String = "", Optional ByVal iClmCount As Integer = 0, Optional ByVal iBatchCharges As Double = 0)
         ' Any strClaimData passed in is replaced by every RAWDATA value joined with no separator.
         If strFileType = "P" Then 'ClaimData is the entire block of strings from the array fed from the file.
             strClaimData = ""

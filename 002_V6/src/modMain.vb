@@ -259,32 +259,266 @@ Public Module modMain
         astrERACheckNumbers = lstChecks.ToArray()
     End Sub
 
+    ''' <summary>
+    ''' Parses every stored 271 not matched yet (ELIGIBILITY_RESPONSES.SENT_BATCH_ID 0 or NULL):
+    ''' one ELIGIBILITY_RESULTS row per subscriber or dependent answered (STATUS A active, I not
+    ''' eligible, E error: an AAA rejection or no benefit), then SENT_BATCH_ID is set to the 270
+    ''' batch it answers (BHT03 echoes the batch ID; else the TRN trace is looked for in the sent
+    ''' files), or -1 when no batch fits or the file is no X12 interchange.
+    ''' </summary>
     Public Sub Process271Files()
-        Throw New NotImplementedException("Eligibility: parse 271 responses (Process271Files)")
+        Dim tblResponses As New DataTable
+        Dim tblSent As New DataTable
+        Using cmd As New SqlCommand("SELECT UID, FILE_DATA FROM [" & gloV6DBName & "].[dbo].[ELIGIBILITY_RESPONSES] WHERE SENT_BATCH_ID IS NULL OR SENT_BATCH_ID=0", cnSQL)
+            Using dr As SqlDataReader = cmd.ExecuteReader
+                tblResponses.Load(dr)
+            End Using
+        End Using
+        If tblResponses.Rows.Count = 0 Then Exit Sub
+        Using cmd As New SqlCommand("SELECT BatchID, FILE_DATA FROM [" & gloV6DBName & "].[dbo].[ELIGIBILITY_LOG] ORDER BY BatchID DESC", cnSQL)
+            Using dr As SqlDataReader = cmd.ExecuteReader
+                tblSent.Load(dr)
+            End Using
+        End Using
+
+        For Each rowResponse As DataRow In tblResponses.Rows
+            ' One array a person: 0 trace, 1 chart, 2 name, 3 member ID, 4 status, 5 details,
+            ' 6 "P" when the HL has dependents (the dependent's row then stands for it), "D" for a
+            ' dependent, 7 the payer answering.
+            Dim lstPeople As New List(Of String())
+            Dim astrCurrent() As String = Nothing
+            Dim strSourceErrors As String = ""
+            Dim strPayer As String = ""
+            Dim strBHTRef As String = ""
+            Dim iSentBatch As Integer = -1
+            Dim strText As String = rowResponse("FILE_DATA").ToString.TrimStart()
+
+            If strText.StartsWith("ISA") AndAlso strText.Length >= 106 Then
+                Dim chEl As Char = strText(3)
+                For Each strSeg As String In strText.Split(strText(105))
+                    Dim astrEl() As String = strSeg.Trim(ControlChars.Cr, ControlChars.Lf, " "c).Split(chEl)
+                    If astrEl.Length < 2 Then Continue For
+                    Select Case astrEl(0)
+                        Case "BHT"
+                            If astrEl.Length > 3 Then strBHTRef = astrEl(3)
+                        Case "HL"
+                            If astrEl.Length > 3 AndAlso (astrEl(3) = "22" OrElse astrEl(3) = "23") Then
+                                Dim astrParent() As String = astrCurrent
+                                astrCurrent = New String() {"", "", "", "", "", "", "", strPayer}
+                                If astrEl(3) = "22" AndAlso astrEl.Length > 4 AndAlso astrEl(4) = "1" Then astrCurrent(6) = "P"
+                                If astrEl(3) = "23" AndAlso astrParent IsNot Nothing Then
+                                    astrCurrent(6) = "D"
+                                    astrCurrent(3) = astrParent(3)
+                                    astrCurrent(4) = astrParent(4)
+                                    astrCurrent(5) = astrParent(5)
+                                End If
+                                lstPeople.Add(astrCurrent)
+                            End If
+                        Case "NM1"
+                            If astrEl(1) = "PR" AndAlso astrEl.Length > 3 Then strPayer = astrEl(3)
+                            If astrCurrent IsNot Nothing AndAlso (astrEl(1) = "IL" OrElse astrEl(1) = "03") AndAlso astrEl.Length > 3 Then
+                                astrCurrent(2) = astrEl(3) & If(astrEl.Length > 4 AndAlso astrEl(4) <> "", ", " & astrEl(4), "")
+                                If astrEl.Length > 9 AndAlso astrEl(9) <> "" Then astrCurrent(3) = astrEl(9)
+                            End If
+                        Case "TRN"
+                            If astrCurrent IsNot Nothing AndAlso astrEl(1) = "2" AndAlso astrEl.Length > 2 Then
+                                astrCurrent(0) = astrEl(2)
+                                Dim astrTrace() As String = astrEl(2).Split("-"c)
+                                If astrTrace.Length = 3 Then astrCurrent(1) = astrTrace(2)
+                            End If
+                        Case "AAA"
+                            Dim strReject As String = "Rejected: " & Describe271Code("AAA", If(astrEl.Length > 3, astrEl(3), "")) & " (AAA*" & String.Join("*", astrEl, 1, astrEl.Length - 1) & ")" & vbNewLine
+                            If astrCurrent Is Nothing Then
+                                strSourceErrors &= strReject
+                            Else
+                                astrCurrent(4) = "E"
+                                astrCurrent(5) &= strReject
+                            End If
+                        Case "EB"
+                            If astrCurrent IsNot Nothing Then
+                                astrCurrent(5) &= Describe271Code("EB", astrEl(1)) & ": EB*" & String.Join("*", astrEl, 1, astrEl.Length - 1) & vbNewLine
+                                If "12345".Contains(astrEl(1)) AndAlso astrEl(1).Length = 1 AndAlso astrCurrent(4) <> "E" Then
+                                    astrCurrent(4) = "A"
+                                ElseIf "678".Contains(astrEl(1)) AndAlso astrEl(1).Length = 1 AndAlso astrCurrent(4) = "" Then
+                                    astrCurrent(4) = "I"
+                                End If
+                            End If
+                    End Select
+                Next
+                ' A subscriber with dependents answered is stood for by its dependents' rows.
+                For i As Integer = lstPeople.Count - 2 To 0 Step -1
+                    If lstPeople(i)(6) = "P" AndAlso lstPeople(i + 1)(6) = "D" Then lstPeople.RemoveAt(i)
+                Next
+                If lstPeople.Count = 0 AndAlso strSourceErrors <> "" Then lstPeople.Add(New String() {"", "", "", "", "E", "", "", strPayer})
+                For Each astrPerson As String() In lstPeople
+                    If strSourceErrors <> "" Then
+                        astrPerson(4) = "E"
+                        astrPerson(5) = strSourceErrors & astrPerson(5)
+                    End If
+                    If astrPerson(4) = "" Then
+                        astrPerson(4) = "E"
+                        astrPerson(5) &= "No benefit information in the response" & vbNewLine
+                    End If
+                Next
+
+                ' The batch answered: BHT03 holds the 270's batch ID, else a trace of the file.
+                If IsNumeric(strBHTRef) Then
+                    For Each rowSent As DataRow In tblSent.Rows
+                        If rowSent("BatchID").ToString = CInt(strBHTRef).ToString Then iSentBatch = CInt(strBHTRef)
+                    Next
+                End If
+                If iSentBatch = -1 Then
+                    For Each rowSent As DataRow In tblSent.Rows
+                        If lstPeople.Exists(Function(a) a(0) <> "" AndAlso rowSent("FILE_DATA").ToString.Contains(a(0))) Then
+                            iSentBatch = CInt(rowSent("BatchID"))
+                            Exit For
+                        End If
+                    Next
+                End If
+            End If
+
+            For Each astrPerson As String() In lstPeople
+                Using cmd As New SqlCommand("INSERT INTO [" & gloV6DBName & "].[dbo].[ELIGIBILITY_RESULTS] (RESPONSE_UID, SENT_BATCH_ID, TRACE, PRACTICE_UID, APPT_UID, CHART, PATIENT_NAME, MEMBER_ID, PAYER, STATUS, DETAILS) VALUES (@RESPONSE_UID, @SENT_BATCH_ID, @TRACE, @PRACTICE_UID, @APPT_UID, @CHART, @PATIENT_NAME, @MEMBER_ID, @PAYER, @STATUS, @DETAILS)", cnSQL)
+                    Dim astrTrace() As String = astrPerson(0).Split("-"c)
+                    cmd.Parameters.AddWithValue("@RESPONSE_UID", rowResponse("UID"))
+                    cmd.Parameters.AddWithValue("@SENT_BATCH_ID", iSentBatch)
+                    cmd.Parameters.AddWithValue("@TRACE", astrPerson(0))
+                    cmd.Parameters.AddWithValue("@PRACTICE_UID", If(astrTrace.Length = 3 AndAlso IsNumeric(astrTrace(0)), CObj(CInt(astrTrace(0))), DBNull.Value))
+                    cmd.Parameters.AddWithValue("@APPT_UID", If(astrTrace.Length = 3 AndAlso IsNumeric(astrTrace(1)), CObj(CInt(astrTrace(1))), DBNull.Value))
+                    cmd.Parameters.AddWithValue("@CHART", astrPerson(1))
+                    cmd.Parameters.AddWithValue("@PATIENT_NAME", astrPerson(2))
+                    cmd.Parameters.AddWithValue("@MEMBER_ID", astrPerson(3))
+                    cmd.Parameters.AddWithValue("@PAYER", astrPerson(7))
+                    cmd.Parameters.AddWithValue("@STATUS", astrPerson(4))
+                    cmd.Parameters.AddWithValue("@DETAILS", astrPerson(5))
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Using cmd As New SqlCommand("UPDATE [" & gloV6DBName & "].[dbo].[ELIGIBILITY_RESPONSES] SET SENT_BATCH_ID=@SENT_BATCH_ID WHERE UID=@UID", cnSQL)
+                cmd.Parameters.AddWithValue("@SENT_BATCH_ID", iSentBatch)
+                cmd.Parameters.AddWithValue("@UID", rowResponse("UID"))
+                cmd.ExecuteNonQuery()
+            End Using
+        Next
     End Sub
 
+    ''' <summary>
+    ''' The reader's name for a 271 code: EB01 (eligibility or benefit) or AAA03 (reject reason);
+    ''' the code itself when it is not one of those listed.
+    ''' </summary>
+    Public Function Describe271Code(ByVal strSegment As String, ByVal strCode As String) As String
+        Select Case strSegment & strCode
+            Case "EB1" : Return "Active Coverage"
+            Case "EB2" : Return "Active - Full Risk Capitation"
+            Case "EB3" : Return "Active - Services Capitated"
+            Case "EB4" : Return "Active - Services Capitated to Primary Care Physician"
+            Case "EB5" : Return "Active - Pending Investigation"
+            Case "EB6" : Return "Inactive"
+            Case "EB7" : Return "Inactive - Pending Eligibility Update"
+            Case "EB8" : Return "Inactive - Pending Investigation"
+            Case "EBA" : Return "Co-Insurance"
+            Case "EBB" : Return "Co-Payment"
+            Case "EBC" : Return "Deductible"
+            Case "EBF" : Return "Limitations"
+            Case "EBG" : Return "Out of Pocket (Stop Loss)"
+            Case "EBL" : Return "Primary Care Provider"
+            Case "EBR" : Return "Other or Additional Payor"
+            Case "AAA15" : Return "Required application data missing"
+            Case "AAA42" : Return "Unable to respond at current time"
+            Case "AAA43" : Return "Invalid/Missing Provider Identification"
+            Case "AAA58" : Return "Invalid/Missing Date-of-Birth"
+            Case "AAA72" : Return "Invalid/Missing Subscriber/Insured ID"
+            Case "AAA73" : Return "Invalid/Missing Subscriber/Insured Name"
+            Case "AAA75" : Return "Subscriber/Insured Not Found"
+            Case "AAA76" : Return "Duplicate Subscriber/Insured ID Number"
+            Case Else : Return strSegment & " " & strCode
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' True for a date value, or for text that is a valid date written MM/dd/yyyy (the callers cut
+    ''' it at fixed places); False for anything else, Nothing and DBNull included.
+    ''' </summary>
     Public Function IsReallyDate(ByVal oValue As Object) As Boolean
-        Throw New NotImplementedException("Eligibility: IsReallyDate")
+        Dim dValue As Date
+        If oValue Is Nothing OrElse IsDBNull(oValue) Then Return False
+        If TypeOf oValue Is Date Then Return True
+        Return Date.TryParseExact(oValue.ToString.Trim, "MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dValue)
     End Function
 
+    ''' <summary>
+    ''' Adds a line to AGENT_LOG (time, this computer, the user) when iLevel is within the logging
+    ''' level kept in AGENT_SETTINGS (0 errors only ... 4 every step; 1 when none is kept). The
+    ''' callers are unattended tasks, so a failure to log goes to the console and the task goes on.
+    ''' </summary>
     Public Sub WriteToAgentLog(ByVal sMessage As String, ByVal iLevel As Integer)
-        Throw New NotImplementedException("Main window: command-line modes (WriteToAgentLog)")
+        Dim iLogLevel As Integer = 1
+        Try
+            Using cmd As New SqlCommand("SELECT TOP 1 LOGGING_LEVEL FROM [" & gloV6DBName & "].[dbo].[AGENT_SETTINGS]", cnSQL)
+                Dim oLevel As Object = cmd.ExecuteScalar()
+                If oLevel IsNot Nothing AndAlso IsNumeric(oLevel) Then iLogLevel = CInt(oLevel)
+            End Using
+            If iLevel > iLogLevel Then Exit Sub
+            Using cmd As New SqlCommand("INSERT INTO [" & gloV6DBName & "].[dbo].[AGENT_LOG] ([EVENT_DATE],[CPU],[NOTE],[USER_NAME]) VALUES (@EVENT_DATE,@CPU,@NOTE,@USER_NAME)", cnSQL)
+                cmd.Parameters.AddWithValue("@EVENT_DATE", Now)
+                cmd.Parameters.AddWithValue("@CPU", Environment.MachineName)
+                cmd.Parameters.AddWithValue("@NOTE", Left(sMessage, 1000))
+                cmd.Parameters.AddWithValue("@USER_NAME", If(gloCurrentUser = "", Environment.UserName, gloCurrentUser))
+                cmd.ExecuteNonQuery()
+            End Using
+        Catch ex As Exception
+            Console.Error.WriteLine("Agent log: " & sMessage & " (not logged: " & ex.Message & ")")
+        End Try
     End Sub
 
+    ''' <summary>
+    ''' True when the reader's result has a column of that name (case ignored).
+    ''' </summary>
     Public Function ReaderColumnExists(ByVal rdr As SqlDataReader, ByVal sColumn As String) As Boolean
-        Throw New NotImplementedException("Eligibility: ReaderColumnExists")
+        For i As Integer = 0 To rdr.FieldCount - 1
+            If String.Equals(rdr.GetName(i), sColumn, StringComparison.OrdinalIgnoreCase) Then Return True
+        Next
+        Return False
     End Function
 
+    ''' <summary>
+    ''' True when the reader's result has a column of that name (case ignored); the ERA wizard's
+    ''' name for ReaderColumnExists.
+    ''' </summary>
     Public Function FieldExistsInReader(ByVal rdr As SqlDataReader, ByVal sField As String) As Boolean
-        Throw New NotImplementedException("ERA autopost: FieldExistsInReader")
+        Return ReaderColumnExists(rdr, sField)
     End Function
 
+    ''' <summary>
+    ''' The database a UDL connection string names (Initial Catalog, or Database); "" when none.
+    ''' </summary>
     Public Function GetDBNameFromUDL(ByVal sUDL As String) As String
-        Throw New NotImplementedException("Eligibility: GetDBNameFromUDL")
+        If sUDL Is Nothing Then Return ""
+        For Each sPart As String In sUDL.Split(";"c)
+            Dim iPos As Integer = sPart.IndexOf("="c)
+            If iPos < 1 Then Continue For
+            Select Case sPart.Substring(0, iPos).Trim.ToUpperInvariant
+                Case "INITIAL CATALOG", "DATABASE"
+                    Return sPart.Substring(iPos + 1).Trim.Trim(""""c)
+            End Select
+        Next
+        Return ""
     End Function
 
+    ''' <summary>
+    ''' The database of the practice with that [Unique ID] in the practice list: its [Database
+    ''' Name], or the one its UDL names; "" when the practice is not listed.
+    ''' </summary>
     Public Function GetDBNameFromUID(ByVal iPracticeUID As Integer) As String
-        Throw New NotImplementedException("ERA autopost: GetDBNameFromUID")
+        Using cmd As New SqlCommand("SELECT * FROM " & gloPracticeListDBName & ".[dbo].[" & gloPracticeListTableName & "] WHERE [Unique ID]=@UID", cnSQL)
+            cmd.Parameters.AddWithValue("@UID", iPracticeUID)
+            Using rdr As SqlDataReader = cmd.ExecuteReader()
+                If Not rdr.Read() Then Return ""
+                If ReaderColumnExists(rdr, "Database Name") AndAlso rdr("Database Name").ToString <> "" Then Return rdr("Database Name").ToString
+                If ReaderColumnExists(rdr, "UDL") Then Return GetDBNameFromUDL(rdr("UDL").ToString)
+            End Using
+        End Using
+        Return ""
     End Function
 
     ''' <summary>
@@ -331,7 +565,7 @@ Public Module modMain
     End Sub
 
     Public Function StringToIntegerConverter(ByVal s As String) As Integer
-        Throw New NotImplementedException("Backup: StringToIntegerConverter")
+        Return CInt(s)
     End Function
 
     ''' <summary>

@@ -290,6 +290,36 @@ INSERT INTO [dbo].[Billing Detail] ([Unique ID],[Chart],[Billing],[Created Date]
 INSERT INTO [dbo].[History Header] ([Unique ID],[Billing],[Type],[Patient Code],[Guarantor Code],[Insurance Code],[Responsible],[Date Printed],[Method]) VALUES (1,'C000001',1,'C0001','CG0001','ACME',0,'2026-11-22',7);
 INSERT INTO [dbo].[History Detail] ([Unique ID],[History Header ID],[Detail ID],[Billing],[Item],[Type],[Patient Code],[Guarantor Code],[Insurance Code],[Responsible],[Date Printed],[Method]) VALUES (1,1,1,'C000001',1,1,'C0001','CG0001','ACME',0,'2026-11-22',7)
 GO
+CREATE TABLE [dbo].[Procedure Code](
+	[Code] [varchar](10) NOT NULL,
+	[Description] [varchar](60) NULL,
+ CONSTRAINT [PK_Procedure Code] PRIMARY KEY CLUSTERED ([Code] ASC)
+) ON [PRIMARY]
+GO
+-- ERA autopost sample (tests/V6.Tests/Data/era_sample.835 pays these two billings): [Procedure Code] lists the practice's codes for the wizard's default-code lists.
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('99212','Office visit, est. patient, level 2');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('99213','Office visit, est. patient, level 3');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('99214','Office visit, est. patient, level 4');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('INSPAY','Insurance payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('INSPART','Insurance partial payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('SECPAY','Secondary insurance payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('SECPART','Secondary partial payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('TERPAY','Tertiary insurance payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('TERPART','Tertiary partial payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('WOCONT','Contractual write-off');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('WOOTHER','Other write-off');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('NOTE','Remittance note');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('NOTE2','Remittance note 2');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('INSCB','Insurance charge back');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('ADJCB','Adjustment charge back');
+INSERT INTO [dbo].[NDCLytec User] ([Code],[Name],[Default Entry Date],[Entry Date]) VALUES ('POSTER','ERA Poster',0,NULL);
+INSERT INTO [dbo].[Patient] ([Chart Number],[Last Name],[First Name],[Middle Initial],[Birth Date],[Address 1],[Address 2],[City],[State],[Zip Code],[Zip Plus 4],[Sex],[Provider Code],[Primary Code],[Primary ID],[Primary Policy],[Primary Ins Relation],[Primary Insurance - Effective Date From],[Primary Insured - Guarantor],[Primary Insured - Patient],[Primary Insured Is],[Secondary Code],[Last Visit],[Charges],[Payments],[Balance]) VALUES ('C0003','SMITH','ANNA','','1962-02-02','56 PINE RD','','SPRINGFIELD','TX','75001','','1','CDR1','ACME','MEM3003','GRP1',1,'2026-01-01','CG0001','C0003',2,'SMB','2026-11-10',200,0,200);
+INSERT INTO [dbo].[Patient] ([Chart Number],[Last Name],[First Name],[Middle Initial],[Birth Date],[Address 1],[Address 2],[City],[State],[Zip Code],[Zip Plus 4],[Sex],[Provider Code],[Primary Code],[Primary ID],[Primary Policy],[Primary Ins Relation],[Primary Insurance - Effective Date From],[Primary Insured - Guarantor],[Primary Insured - Patient],[Primary Insured Is],[Secondary Code],[Last Visit],[Charges],[Payments],[Balance]) VALUES ('C0004','BROWN','TOM','','1990-09-09','78 CEDAR LN','','SPRINGFIELD','TX','75002','','0','CDR1','ACME','MEM4004','GRP1',1,'2026-01-01','CG0001','C0004',2,'','2026-11-12',100,0,100);
+INSERT INTO [dbo].[Billing Header] ([Billing],[Chart],[Created Date],[Total],[Charges],[Payments],[Original Ref No],[Prim Ins Payment],[Sec Ins Payment],[Tert Ins Payment],[Partial Prim Payment],[Partial Sec Payment],[Partial Ter Payment],[Billing Status Code],[Collection Status],[Bill Secondary],[Insurance Flag]) VALUES ('1001','C0003','2026-11-10',200,200,0,'',0,0,0,0,0,0,'','',0,0);
+INSERT INTO [dbo].[Billing Header] ([Billing],[Chart],[Created Date],[Total],[Charges],[Payments],[Original Ref No],[Prim Ins Payment],[Sec Ins Payment],[Tert Ins Payment],[Partial Prim Payment],[Partial Sec Payment],[Partial Ter Payment],[Billing Status Code],[Collection Status],[Bill Secondary],[Insurance Flag]) VALUES ('1002','C0004','2026-11-12',100,100,0,'',0,0,0,0,0,0,'','',0,0);
+INSERT INTO [dbo].[Billing Detail] ([Unique ID],[Chart],[Billing],[Created Date],[Service Date 1],[Service Date 2],[Provider Code],[Transaction Code],[Modifier 1],[Charge],[Units],[Extended],[Daysheet Flag],[Detail Note],[Print Note Statement],[Item],[Sub Item],[Print Detail],[User Code],[Entry Date],[Entry Time],[EFT]) VALUES (3,'C0003','1001','2026-11-10','2026-11-10','2026-11-10','CDR1','99214','',200,1,200,0,'',0,1,0,1,'ADMIN','2026-11-10','1753-01-01 09:00:00',0);
+INSERT INTO [dbo].[Billing Detail] ([Unique ID],[Chart],[Billing],[Created Date],[Service Date 1],[Service Date 2],[Provider Code],[Transaction Code],[Modifier 1],[Charge],[Units],[Extended],[Daysheet Flag],[Detail Note],[Print Note Statement],[Item],[Sub Item],[Print Detail],[User Code],[Entry Date],[Entry Time],[EFT]) VALUES (4,'C0004','1002','2026-11-12','2026-11-12','2026-11-12','CDR1','99213','',100,1,100,0,'',0,1,0,1,'ADMIN','2026-11-12','1753-01-01 09:05:00',0)
+GO
 USE [SampleOrtho]
 GO
 CREATE TABLE [dbo].[PRACTICE](
@@ -541,4 +571,26 @@ INSERT INTO [dbo].[Billing Detail] ([Unique ID],[Chart],[Billing],[Created Date]
 INSERT INTO [dbo].[Billing Detail] ([Unique ID],[Chart],[Billing],[Created Date],[Service Date 1],[Service Date 2],[Provider Code],[Transaction Code],[Modifier 1],[Charge],[Units],[Extended],[Daysheet Flag],[Detail Note],[Print Note Statement],[Item],[Sub Item],[Print Detail],[User Code],[Entry Date],[Entry Time],[EFT]) VALUES (2,'O0002','O000002','2026-11-21','2026-11-21','2026-11-21','ODR1','99212','',80,1,80,0,'',0,1,0,1,'ADMIN','2026-11-21','1753-01-01 08:20:00',0);
 INSERT INTO [dbo].[History Header] ([Unique ID],[Billing],[Type],[Patient Code],[Guarantor Code],[Insurance Code],[Responsible],[Date Printed],[Method]) VALUES (1,'O000001',1,'O0001','OG0001','ACME',0,'2026-11-22',7);
 INSERT INTO [dbo].[History Detail] ([Unique ID],[History Header ID],[Detail ID],[Billing],[Item],[Type],[Patient Code],[Guarantor Code],[Insurance Code],[Responsible],[Date Printed],[Method]) VALUES (1,1,1,'O000001',1,1,'O0001','OG0001','ACME',0,'2026-11-22',7)
+GO
+CREATE TABLE [dbo].[Procedure Code](
+	[Code] [varchar](10) NOT NULL,
+	[Description] [varchar](60) NULL,
+ CONSTRAINT [PK_Procedure Code] PRIMARY KEY CLUSTERED ([Code] ASC)
+) ON [PRIMARY]
+GO
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('99212','Office visit, est. patient, level 2');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('99213','Office visit, est. patient, level 3');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('99214','Office visit, est. patient, level 4');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('INSPAY','Insurance payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('INSPART','Insurance partial payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('SECPAY','Secondary insurance payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('SECPART','Secondary partial payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('TERPAY','Tertiary insurance payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('TERPART','Tertiary partial payment');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('WOCONT','Contractual write-off');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('WOOTHER','Other write-off');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('NOTE','Remittance note');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('NOTE2','Remittance note 2');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('INSCB','Insurance charge back');
+INSERT INTO [dbo].[Procedure Code] ([Code],[Description]) VALUES ('ADJCB','Adjustment charge back')
 GO

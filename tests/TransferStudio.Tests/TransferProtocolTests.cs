@@ -10,6 +10,10 @@ using CommStudio.Connections;
 using TransferStudio;
 using Xunit;
 
+// The stand-in modem is found through one process-wide variable (COMMSTUDIO_MODEM), so the
+// transfer tests take turns.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 namespace TransferStudio.Tests
 {
     /// <summary>
@@ -85,13 +89,17 @@ namespace TransferStudio.Tests
                 transfer => Assert.Throws<TransferRemoteCanceledException>(() => transfer.Download()));
         }
 
-        /// <summary>A receiver that never asks for data: the sender gives up after its ten waits.</summary>
+        /// <summary>
+        /// A receiver that answers only with headers whose CRC is wrong: the ZMODEM sender gives up
+        /// instead of waiting for ever.
+        /// </summary>
         [Fact]
-        public void Xmodem_SilentReceiver_GivesUp()
+        public void Zmodem_NoValidAnswer_GivesUp()
         {
-            TransferException ex = Raw(TransferProtocol.XmodemCrc, far => Thread.Sleep(Timeout.Infinite),
+            byte[] badHeader = System.Text.Encoding.ASCII.GetBytes("**\x18B0100000000ffff\r\n");
+            TransferException ex = Raw(TransferProtocol.Zmodem, far => { while (true) { far.Write(badHeader, 0, badHeader.Length); Thread.Sleep(5); } },
                 transfer => Assert.ThrowsAny<TransferException>(() => transfer.Upload(new MemoryStream(data), "claims.837")));
-            Assert.Contains("NAK or C", ex.Message);
+            Assert.Contains("Garbage count exceeded", ex.Message);
         }
 
         private static string NewFolder()

@@ -3,6 +3,7 @@ Imports V6
 ''' <summary>
 ''' The stored database login rests on modMain's AES pair, and the start's Windows paths on WinPath.
 ''' </summary>
+<Collection("V6 database")>
 Public Class StartupRulesTests
 
     <Fact>

@@ -86,7 +86,8 @@ Public Class StartupTests
         Dim frm As New frmUpgradeDatabaseVersion
         LoadDatFiles(frm)
         V6Database.Query("EXEC sys.sp_updateextendedproperty @name = N'DbVersion',@value = @DBVersion", "@DBVersion", CStr(gloConDBVersionThisExeUses - 1))
-        V6Database.Query("DROP TABLE [Backup_Logs]")
+        V6Database.Query("DROP TABLE [VALID_5010I]")
+        V6Database.Query("ALTER TABLE [AGENT_JOBS] DROP COLUMN [LAST_RUN]")
 
         Dim lstMessages As List(Of String) = ClosingMessages(Sub()
                                                                  frm.Show()
@@ -96,7 +97,8 @@ Public Class StartupTests
         Assert.Empty(lstMessages)
         Assert.Equal(DialogResult.OK, frm.DialogResult)
         Assert.Equal(gloConDBVersionThisExeUses, CInt(V6Database.Query("SELECT Value FROM sys.extended_properties WHERE class = 0 and name = 'DBVersion'").Rows(0)(0)))
-        Assert.Equal(1, V6Database.Query("SELECT * FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME='Backup_Logs'").Rows.Count)
+        Assert.Equal(2, V6Database.Query("SELECT * FROM VALID_5010I").Rows.Count)
+        Assert.True(V6Database.Query("SELECT * FROM AGENT_JOBS").Columns.Contains("LAST_RUN"))
         frm.Dispose()
     End Sub
 
