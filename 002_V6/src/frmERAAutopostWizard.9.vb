@@ -222,12 +222,15 @@ Partial Public Class frmERAAutopostWizard
 
     ''' <summary>
     ''' Shows the check of the chosen file (payer, payee, amount, check date and number, process
-    ''' date) in place of the welcome box, and keeps the payee's NPI and address for
-    ''' SelectPracticeFromNPI and the posting. Only the file's first check is read.
+    ''' date, the claims' payments and charge backs) in place of the welcome box, and keeps the
+    ''' payee's NPI and address for SelectPracticeFromNPI and the posting. Only the file's first
+    ''' check is read.
     ''' </summary>
     Private Function ShowERAPreview() As Boolean
         Dim lstSegs As List(Of String())
         Dim sLoop As String = ""
+        Dim dblPayments As Double = 0
+        Dim dblChargeBacks As Double = 0
         Try
             lstSegs = SplitERASegments(ReadERAFile())
         Catch ex As Exception
@@ -259,8 +262,12 @@ Partial Public Class frmERAAutopostWizard
                     If sLoop = "PE" Then strPayeeN3 = (Element(astrSeg, 1) & " " & Element(astrSeg, 2)).Trim
                 Case "N4"
                     If sLoop = "PE" Then strPayeeN4 = Element(astrSeg, 1) & ", " & Element(astrSeg, 2) & " " & Element(astrSeg, 3)
-                Case "LX", "CLP", "SE"
+                Case "LX"
                     ' The check's header ends where its claims begin.
+                    sLoop = ""
+                Case "CLP"
+                    If ERAAmount(Element(astrSeg, 4)) < 0 Then dblChargeBacks -= ERAAmount(Element(astrSeg, 4)) Else dblPayments += ERAAmount(Element(astrSeg, 4))
+                Case "SE"
                     Exit For
             End Select
         Next
@@ -270,6 +277,11 @@ Partial Public Class frmERAAutopostWizard
         End If
         lblCheckPayer.Text = strPayerN1
         lblCheckPayee.Text = strPayeeN1
+        ' The payment information step 3 shows: the check amount, the claims' payments and charge
+        ' backs (negative claim payments).
+        txtCheckAmount.Text = lblCheckAmount.Text.Replace("$", "").Replace(",", "")
+        txtChargeBacks.Text = Format(dblChargeBacks, "0.00")
+        lblTotalPayments.Text = Format(dblPayments, "0.00")
         fraWelcome.Left = -1333
         pnlCheck.Left = 6
         Return True
@@ -282,7 +294,7 @@ Partial Public Class frmERAAutopostWizard
     ''' [Original Ref No]), a T row (the billing's and the patient's totals before posting), per
     ''' service line a C row (the [Billing Detail] charge it pays, by REF*6R or else by code and
     ''' date), a P row (the payment) and an A row per CO/OA/PI adjustment (PR amounts are the
-    ''' patient's and only shown as reasons), then an "=" row with the totals after posting. Lines
+    ''' patient's and only shown as the P row's reason), then an "=" row with the totals after posting. Lines
     ''' are checked unless the billing is red or the line matched no charge. A claim with no billing
     ''' is one X row.
     ''' </summary>
@@ -450,6 +462,8 @@ Partial Public Class frmERAAutopostWizard
         Dim iBRow As Integer = AddGridRow("B", sBilling, sChart)
         flxGrid.TextMatrix(iBRow, 4) = "0"
         flxGrid.TextMatrix(iBRow, 6) = "Name: " & sName & " Billing: " & sBilling & " STATUS: " & sStatusText
+        ' Shown again in the wide note column; a B row's note is not posted.
+        flxGrid.TextMatrix(iBRow, 18) = flxGrid.TextMatrix(iBRow, 6)
         flxGrid.TextMatrix(iBRow, 22) = sSecondary
         flxGrid.TextMatrix(iBRow, 26) = sStatus
         flxGrid.TextMatrix(iBRow, 27) = sPrintSecondary
@@ -462,7 +476,7 @@ Partial Public Class frmERAAutopostWizard
 
         ' T: totals before posting.
         iRow = AddGridRow("T", sBilling, sChart)
-        flxGrid.TextMatrix(iRow, 6) = "Before posting"
+        flxGrid.TextMatrix(iRow, 8) = "Before posting"
         flxGrid.TextMatrix(iRow, 10) = Format(NumOrZero(rowBill("Charges")), "0.00")
         flxGrid.TextMatrix(iRow, 12) = Format(-NumOrZero(rowBill("Payments")), "0.00")
         flxGrid.TextMatrix(iRow, 16) = Format(NumOrZero(rowBill("Total")), "0.00")
@@ -517,7 +531,8 @@ Partial Public Class frmERAAutopostWizard
             For Each astrAdj As String() In oLine.Adjustments
                 If astrAdj(0) = "PR" Then
                     dblPatientResp += ERAAmount(astrAdj(2))
-                    sReasons = (sReasons & " PR-" & astrAdj(1)).Trim
+                    ' The first one is shown: the column holds one ERA_Reason_Codes code.
+                    If sReasons = "" Then sReasons = astrAdj(1)
                 End If
             Next
             If oLine.Paid <> 0 Then
@@ -550,7 +565,7 @@ Partial Public Class frmERAAutopostWizard
                 flxGrid.TextMatrix(iRow, 7) = oLine.DOS
                 If astrAdj(0) = "CO" Then flxGrid.TextMatrix(iRow, 8) = cboWO1.Text Else flxGrid.TextMatrix(iRow, 8) = cboWO2.Text
                 flxGrid.TextMatrix(iRow, 15) = Format(ERAAmount(astrAdj(2)), "0.00")
-                flxGrid.TextMatrix(iRow, 17) = astrAdj(0) & "-" & astrAdj(1)
+                flxGrid.TextMatrix(iRow, 17) = astrAdj(1)
                 flxGrid.TextMatrix(iRow, 25) = sMatched
                 flxGrid.TextMatrix(iRow, 33) = sLineProvider
                 flxGrid.TextMatrix(iRow, 42) = "0"
@@ -559,7 +574,7 @@ Partial Public Class frmERAAutopostWizard
 
         ' =: totals after posting.
         iRow = AddGridRow("=", sBilling, sChart)
-        flxGrid.TextMatrix(iRow, 6) = "After posting"
+        flxGrid.TextMatrix(iRow, 8) = "After posting"
         flxGrid.TextMatrix(iRow, 22) = sSecondary
         flxGrid.TextMatrix(iRow, 26) = sStatus
         flxGrid.TextMatrix(iRow, 27) = sPrintSecondary

@@ -10,6 +10,8 @@ Public Class frmFoundError
         If Not Me.Visible Then Exit Sub
 
         gloErrorResponse = "{Stop}"
+        ' The dialog is shown again for each error: no earlier answer may stand.
+        Me.DialogResult = Windows.Forms.DialogResult.None
         lblPatient.Text = strErrorFoundArray(0)
         lblProvider.Text = strErrorFoundArray(1)
         lblError.Text = strErrorFoundArray(2)

@@ -52,7 +52,12 @@ Public Class frmReportsProAdmin
             End If
             If strTitle <> "" Then lstLines.Insert(0, "TITLE " & strTitle)
             If strSQL <> "" Then lstLines.Add("SQL " & strSQL)
-            IO.File.WriteAllLines(strPath, lstLines.ToArray)
+            Try
+                IO.File.WriteAllLines(strPath, lstLines.ToArray)
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Continue For
+            End Try
 
             row.Cells(colFile.Index).Value = strFileName
             row.Cells(colFile.Index).ReadOnly = True

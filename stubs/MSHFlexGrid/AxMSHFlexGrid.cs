@@ -101,6 +101,14 @@ namespace AxMSHierarchicalFlexGridLib
             Grid.CellDoubleClick += (s, e) => { if (DblClick != null) DblClick(this, EventArgs.Empty); };
             Grid.Scroll += (s, e) => { if (Scroll != null) Scroll(this, EventArgs.Empty); };
             Grid.Enter += (s, e) => OnEnter(e);
+            // The ERA wizard's post marks, Chr(253) and Chr(168), are check boxes in the Wingdings font the
+            // grid's property bag sets; shown here as the same boxes.
+            Grid.CellFormatting += (s, e) =>
+            {
+                string v = e.Value as string;
+                if (v == "\u00FD") { e.Value = "\u2611"; e.FormattingApplied = true; }
+                else if (v == "\u00A8") { e.Value = "\u2610"; e.FormattingApplied = true; }
+            };
         }
 
         public void BeginInit() { }
@@ -118,7 +126,7 @@ namespace AxMSHierarchicalFlexGridLib
             get { return _dataSource; }
             set
             {
-                if (value != null) throw new NotImplementedException("ERA autopost: binding the grid to a data source");
+                if (value != null) throw new NotSupportedException("The stand-in grid binds no data source.");
                 _dataSource = null;
             }
         }

@@ -133,9 +133,9 @@ Public Class CarrierTerminalTests
         End Using
         frmCarrierOptions.cboCompanionGuideType.SelectedIndex = 1
         frmCarrierOptions.cboCompanionGuideType.SelectedIndex = 0
-        Assert.Equal(1, frmCarrierOptions.flxCompanionGuideP.Rows.Count)
+        Assert.Equal(1, frmCarrierOptions.flxCompanionGuideP.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         Assert.Equal("NM109", frmCarrierOptions.flxCompanionGuideP.Rows(0).Cells(frmCarrierOptions.colElement.Index).Value)
-        Assert.Equal("ZZ", V6Database.Query("SELECT CARRIER FROM MATRIX_5010P WHERE ELEMENT_ID='NM109'").Rows(0)(0))
+        Assert.Equal("NNNNNNNNN", V6Database.Query("SELECT FORMAT FROM MATRIX_5010P WHERE CARRIER='ZZ'").Rows(0)(0))
     End Sub
 
     ''' <summary>

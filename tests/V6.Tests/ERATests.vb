@@ -6,7 +6,7 @@ Imports System.Reflection
 ''' The ERA autopost wizard's jobs, through frmERAAutopostWizard as frmMail (EZ Post: the file in
 ''' gloFormLoadModifier, the mail row in lblMailUID) and frmMain open it, on the V6 database and
 ''' the sample practice SampleClinic (stubs/PracticeDb) in the stand-in. Data/era_sample.835 pays
-''' billing 1001 (150.00 and a CO-45 write-off of 50.00) and 1002 (100.00 in full) and holds claim
+''' billing 1001 (chart C0001: 150.00 and a CO-45 write-off of 50.00) and 1002 (chart C0002: 100.00 in full) and holds claim
 ''' 9999, which matches no billing; Data/era_two_checks.835 holds two checks.
 ''' </summary>
 <Collection("V6 database")>
@@ -30,12 +30,12 @@ Public Class ERATests
         gloProgramMode = "L   "
         gloCurrentUser = "SYSTEM"
         gloPracticeListDBName = V6Database.PracticeListDBName
-        V6Database.Query("DELETE FROM ERA_DEFAULT_PRACTICES; DELETE FROM ERA_DEFAULT_Codes")
+        V6Database.Query("DELETE FROM ERA_DEFAULT_PRACTICES; DELETE FROM ERA_DEFAULT_Codes; UPDATE ERA_OPTIONS SET BROWSE_PATH='', ARCHIVE_PATH='', ARCHIVE_EXT=''")
         ' Billings 1001 and 1002 unpaid again, as the sample data has them.
         Practice("DELETE FROM [P].[Billing Detail] WHERE [Billing] IN ('1001','1002') AND [Unique ID] > 4")
         Practice("UPDATE [P].[Billing Header] SET [Total]=200, [Payments]=0, [Original Ref No]='', [Bill Secondary]=0, [Insurance Flag]=0, [Prim Ins Payment]=0 WHERE [Billing]='1001'")
         Practice("UPDATE [P].[Billing Header] SET [Total]=100, [Payments]=0, [Original Ref No]='', [Bill Secondary]=0, [Insurance Flag]=0, [Prim Ins Payment]=0 WHERE [Billing]='1002'")
-        Practice("UPDATE [P].[Patient] SET [Payments]=0, [Balance]=[Charges] WHERE [Chart Number] IN ('C0003','C0004')")
+        Practice("UPDATE [P].[Patient] SET [Payments]=0, [Balance]=[Charges] WHERE [Chart Number] IN ('C0001','C0002')")
         sFolder = Path.Combine(Path.GetTempPath(), "v6era-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(sFolder)
     End Sub
@@ -128,7 +128,7 @@ Public Class ERATests
         Assert.Equal(0D, CDec(tblHeader.Rows(0)("Total")))
         Assert.Equal(-100D, CDec(tblHeader.Rows(0)("Payments")))
         Assert.Equal("ICN20261002", tblHeader.Rows(0)("Original Ref No"))
-        Assert.Equal(0D, CDec(Practice("SELECT [Balance] FROM [P].[Patient] WHERE [Chart Number]='C0003'").Rows(0)(0)))
+        Assert.Equal(150.25D, CDec(Practice("SELECT [Balance] FROM [P].[Patient] WHERE [Chart Number]='C0001'").Rows(0)(0)))
 
         Dim rowMail As DataRow = V6Database.Query("SELECT EOB_PostedBy, EOB_Payer, Note FROM MAIL WHERE UID=@UID", "@UID", CInt(sMailUID)).Rows(0)
         Assert.Equal("POSTER", rowMail("EOB_PostedBy"))
@@ -233,6 +233,20 @@ Public Class ERATests
     End Sub
 
     <Fact>
+    Public Sub Splitter_SplitsTheChosenFileAsATool()
+        Dim sFile As String = Path.Combine(sFolder, "remit.835")
+        File.Copy(MailTests.DataFile("era_two_checks.835"), sFile)
+        Dim frm As frmERASplitter = V6.My.MyProject.Forms.frmERASplitter
+        frm.Show()
+        frm.txtERAFile.Text = sFile
+        frm.cmdSplit.PerformClick()
+        frm.Close()
+        Assert.StartsWith("The ERA file was split into 2 files:", oBoxes.Texts.Single)
+        Assert.True(File.Exists(Path.Combine(sFolder, "remit_CHK1001.era")))
+        Assert.True(File.Exists(Path.Combine(sFolder, "remit_CHK1002.era")))
+    End Sub
+
+    <Fact>
     Public Sub Next_WithoutAPracticeStaysOnTheFirstStep()
         Dim frm As frmERAAutopostWizard = OpenFromMail("era_sample.835")
         Assert.Equal(-1, frm.cboPractices.SelectedIndex)
@@ -240,6 +254,30 @@ Public Class ERATests
         Assert.Equal("Please specify a practice to post this payment to", oBoxes.Texts.Single)
         Assert.True(frm.pnl1.Left > 0)
         Assert.Equal(0, V6Database.Query("SELECT * FROM ERA_DEFAULT_Codes").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Options_AreSavedToTheOptionsRow()
+        Dim frm As frmERAOptions = V6.My.MyProject.Forms.frmERAOptions
+        ' As the wizard's options link opens it.
+        gloFormLoadModifier = "Secondary"
+        frm.Show()
+        Assert.Equal("", gloFormLoadModifier)
+        frm.txtArchiveExt.Text = "arc"
+        frm.cmdOK.PerformClick()
+        Assert.Equal("arc", V6Database.Query("SELECT ARCHIVE_EXT FROM ERA_OPTIONS").Rows(0)(0))
+        Assert.Equal(1, V6Database.Query("SELECT * FROM ERA_OPTIONS").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ReasonCodes_AddedInTheGridAreSaved()
+        Dim frm As frmERAReasonCodes = V6.My.MyProject.Forms.frmERAReasonCodes
+        frm.Show()
+        DirectCast(frm.gridReasonCodes.DataSource, DataTable).Rows.Add("CO253", "Sequestration - reduction in federal payment")
+        frm.cmdSave.PerformClick()
+        frm.Close()
+        Assert.Equal("Sequestration - reduction in federal payment", V6Database.Query("SELECT Long_Description FROM ERA_Reason_Codes WHERE Remark_Code='CO253'").Rows(0)(0))
+        V6Database.Query("DELETE FROM ERA_Reason_Codes WHERE Remark_Code='CO253'")
     End Sub
 
     ''' <summary>

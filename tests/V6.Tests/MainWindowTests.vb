@@ -75,8 +75,8 @@ Public Class MainWindowTests
     Public Sub CheckDownloads_ImportsTheDownloadFolderThenClosesTheProgramOnTheFourthTick()
         SetLoggingLevel(4)
         File.Copy(MailTests.DataFile("carrier_notice.txt"), Path.Combine(sDownloads, "mw_notice.txt"))
+        ' Not shown: its Load is the whole start-up.
         Dim frm As New frmMain
-        frm.Show()
         Try
             RunAutoTasks(frm, "-CKDOWNLOADS")
             Assert.Equal(1, V6Database.Query("SELECT * FROM MAIL WHERE NAME='mw_notice.txt'").Rows.Count)

@@ -158,7 +158,7 @@ Public Class ReportsTests
         Dim strFile As String = EndingSlash(My.Application.Info.DirectoryPath) & "TestCarrierList.rpt"
         Try
             Forms.frmReportsProAdmin.Show()
-            Dim intRow As Integer = Forms.frmReportsProAdmin.gridReports.Rows.Add("TestCarrierList", "Carrier List", "SELECT CAR_ABBR, CAR_NAME FROM CARRIER")
+            Forms.frmReportsProAdmin.gridReports.Rows.Add("TestCarrierList", "Carrier List", "SELECT CAR_ABBR, CAR_NAME FROM CARRIER")
             Forms.frmReportsProAdmin.cmdSave.PerformClick()
             Forms.frmReportsProAdmin.Close()
             Forms.frmReportsProAdmin.Dispose()
