@@ -178,10 +178,24 @@ Public Class MailScreenTests
         frmMail.cmdMarkUnread.PerformClick()
         Assert.True(IsDBNull(Mail("carrier_notice.txt")("First_Viewed")))
 
-        ' A 277 is read as its claim status translation.
+        ' A 277 is read as its claim status translation and shown as the claim status report
+        ' (277Schema.xsd and ClaimStatus.rpt beside the program): the viewer is modal, so a timer
+        ' reads what it shows and closes it.
         SelectRow("claim_status.277")
-        frmMail.cmdRead.PerformClick()
+        Dim sReport As String = ""
+        Using tmr As New Timer With {.Interval = 50}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm As frmRptViewer In Application.OpenForms.OfType(Of frmRptViewer).ToList()
+                                         sReport = frm.CrystalReportViewer1.Controls(0).Text
+                                         frm.Close()
+                                     Next
+                                 End Sub
+            tmr.Start()
+            frmMail.cmdRead.PerformClick()
+        End Using
         Assert.Contains("ANSI 277 Claim Status Report", frmMail.rtb.Text)
+        Assert.Contains("CLAIM1001", sReport)
+        Assert.Contains("Accepted for processing.", sReport)
 
         Using New Answerer("No")
             frmMail.cmdDelete.PerformClick()
