@@ -16,6 +16,10 @@ Public Class MainWindowTests
     Private ReadOnly sUpdateFolder As String = WinPath("C:\ProgramData\SELRABEX\V6\")
     Private ReadOnly lstMessages As New List(Of String)
     Private WithEvents tmrBoxes As New Timer With {.Interval = 50, .Enabled = True}
+    ' What the tests change in the shared database, put back afterwards.
+    Private ReadOnly rSavedSettings As DataRow
+    Private ReadOnly tblSavedAgentSettings As DataTable
+    Private Shared ReadOnly asChangedSettings() As String = {"Download_Path", "New_Claims_Data_Path", "New_Claims_Data_Filename", "Auto_Check_New_Claims", "Fix_Forward", "Suppress_Exclusion_Message", "Modem_Timeout", "Split_ERAs", "Mark_Mail_Read_On_Click", "Default_Mail_Folder", "Last_Update_Check", "Next_Update_Check"}
 
     Public Sub New(ByVal fixture As V6Database)
         cnSQL.ChangeDatabase(gloV6DBName)
@@ -27,6 +31,8 @@ Public Class MainWindowTests
         gloBackupID = -1
         gloAutoELGCheck = -1
         gloAutoMailCheck = ""
+        rSavedSettings = V6Database.Query("SELECT * FROM PROGRAM_SETTINGS").Rows(0)
+        tblSavedAgentSettings = V6Database.Query("SELECT * FROM AGENT_SETTINGS")
         V6Database.Query("DELETE FROM AGENT_LOG; DELETE FROM AGENT_SETTINGS; DELETE FROM MAIL")
         Directory.CreateDirectory(sDownloads)
         rSettings(1) = sDownloads
@@ -36,12 +42,19 @@ Public Class MainWindowTests
     Public Sub Dispose() Implements IDisposable.Dispose
         tmrBoxes.Dispose()
         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If TypeOf frm Is frmBackup OrElse TypeOf frm Is frmMail OrElse TypeOf frm Is frmUpdates Then frm.Close()
+            If TypeOf frm Is frmBackup OrElse TypeOf frm Is frmMail OrElse TypeOf frm Is frmUpdates OrElse TypeOf frm Is frmEligibility Then frm.Close()
         Next
         Application.DoEvents()
         gloBackupID = -1
         gloAutoMailCheck = ""
         Directory.Delete(sDownloads, True)
+        V6Database.Query("DELETE FROM AGENT_LOG; DELETE FROM AGENT_SETTINGS; DELETE FROM MAILBOX_FOLDERS WHERE KEY_NAME='PAYERS'")
+        For Each r As DataRow In tblSavedAgentSettings.Rows
+            V6Database.Query("INSERT INTO AGENT_SETTINGS ([PROGRAM_FOLDER],[INTERVAL],[LOGGING_LEVEL],[LAST_CHECK],[CPU]) VALUES (@F,@I,@L,@C,@P)", "@F", r("PROGRAM_FOLDER"), "@I", r("INTERVAL"), "@L", r("LOGGING_LEVEL"), "@C", r("LAST_CHECK"), "@P", r("CPU"))
+        Next
+        For Each sColumn As String In asChangedSettings
+            V6Database.Query("UPDATE PROGRAM_SETTINGS SET [" & sColumn & "]=@V", "@V", rSavedSettings(sColumn))
+        Next
     End Sub
 
     ''' <summary>Closes every message box (OK), keeping its text.</summary>
@@ -103,6 +116,8 @@ Public Class MainWindowTests
             Assert.True(Application.OpenForms.OfType(Of frmBackup).Any())
             Assert.False(frm.tmrAutoClose.Enabled)
             V6.My.MyProject.Forms.frmBackup.Close()
+            ' (frmBackup's own messages about the jobs it lists are its business.)
+            lstMessages.Clear()
 
             ' -CKMAIL: frmMail imports and closes itself; the program closes after it.
             File.Copy(MailTests.DataFile("carrier_notice.txt"), Path.Combine(sDownloads, "mw_mail.txt"))
@@ -116,6 +131,14 @@ Public Class MainWindowTests
             Assert.Equal(1, V6Database.Query("SELECT * FROM MAIL WHERE NAME='mw_mail.txt'").Rows.Count)
             Assert.True(frm.tmrAutoClose.Enabled)
             frm.tmrAutoClose.Enabled = False
+
+            ' -CKELG<scheduleID>: frmEligibility, which runs that schedule itself (and closes the program).
+            gloPracticeListDBName = V6Database.PracticeListDBName
+            RunAutoTasks(frm, "-CKELG999")
+            Assert.Equal(999, gloAutoELGCheck)
+            Assert.True(Application.OpenForms.OfType(Of frmEligibility).Any())
+            V6.My.MyProject.Forms.frmEligibility.Close()
+            gloAutoELGCheck = -1
 
             ' -CKELR: no carrier fetches by FTP here, so nothing is imported; then the program closes.
             File.Copy(MailTests.DataFile("carrier_notice.txt"), Path.Combine(sDownloads, "mw_left.txt"))
