@@ -167,6 +167,28 @@ Public Module modMain
                 MsgBox(ex.Message)
             End Try
         End Using
+
+        ' The practice list sits in the practice-management program's database: the first
+        ' database on the server that holds the practice-list table.
+        gloPracticeListDBName = ""
+        Dim lstDatabases As New List(Of String)
+        Using cmd As New SqlCommand("SELECT name FROM master.dbo.sysdatabases WHERE name NOT IN ('master','tempdb','model','msdb') ORDER BY name", cnSQL)
+            Using rdr As SqlDataReader = cmd.ExecuteReader
+                While rdr.Read
+                    lstDatabases.Add(rdr(0).ToString)
+                End While
+            End Using
+        End Using
+        For Each sDatabase As String In lstDatabases
+            Using cmd As New SqlCommand("SELECT COUNT(*) FROM [" & sDatabase.Replace("]", "]]") & "].[dbo].[" & gloPracticeListTableName & "]", cnSQL)
+                Try
+                    cmd.ExecuteScalar()
+                    gloPracticeListDBName = "[" & sDatabase.Replace("]", "]]") & "]"
+                    Exit For
+                Catch ex As SqlException
+                End Try
+            End Using
+        Next
     End Sub
 
     ''' <summary>
