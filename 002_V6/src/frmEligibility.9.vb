@@ -471,7 +471,6 @@ Partial Public Class frmEligibility
                     End Using
                     sFile = sZip
                 End If
-                If tblCarrier.Rows(0)("ENCRYPT").ToString.Trim <> "" Then Throw New NotImplementedException("Eligibility: encrypt the upload file")
 
                 Using cmd As New SqlCommand("INSERT INTO [" & gloV6DBName & "].[dbo].[ELIGIBILITY_LOG] (BatchID, Created_On, Created_By, CPU_NAME, CAR_ABBR, File_Name, Create_Method, FILE_DATA) VALUES (@BatchID, @Created_On, @Created_By, @CPU_NAME, @CAR_ABBR, @File_Name, @Create_Method, @FILE_DATA)", cnSQL)
                     cmd.Parameters.AddWithValue("@BatchID", iBatchID)

@@ -4,6 +4,9 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Runtime.CompilerServices
 
+' The tests share the program's process-wide globals: they run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Test helper: the program's own database "V6" in the SQL Server stand-in, made the way the
 ''' upgrade makes it. modMain.cnSQL is opened on the stand-in, CREATE DATABASE makes V6, and every
