@@ -428,7 +428,7 @@ Public Module modMain
     ''' The reader's name for a 271 code: EB01 (eligibility or benefit) or AAA03 (reject reason);
     ''' the code itself when it is not one of those listed.
     ''' </summary>
-    Public Function Describe271Code(ByVal strSegment As String, ByVal strCode As String) As String
+    Private Function Describe271Code(ByVal strSegment As String, ByVal strCode As String) As String
         Select Case strSegment & strCode
             Case "EB1" : Return "Active Coverage"
             Case "EB2" : Return "Active - Full Risk Capitation"
