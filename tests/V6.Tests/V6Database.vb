@@ -27,6 +27,8 @@ Public Class V6Database
     Private ReadOnly oStandIn As SqlStandIn
 
     Public Sub New()
+        ' The program's folder, as frmMain_Load makes it before any form opens.
+        If Not Directory.Exists(WinPath("C:\ProgramData\SELRABEX\V6\")) Then Directory.CreateDirectory(WinPath("C:\ProgramData\SELRABEX\V6\"))
         oStandIn = SqlStandIn.Start()
         gloV6DBName = "V6"
         cnSQL = New SqlConnection(oStandIn.ConnectionString("master"))
