@@ -88,6 +88,12 @@ Public Class StartupTests
         V6Database.Query("EXEC sys.sp_updateextendedproperty @name = N'DbVersion',@value = @DBVersion", "@DBVersion", CStr(gloConDBVersionThisExeUses - 1))
         V6Database.Query("DROP TABLE [VALID_5010I]")
         V6Database.Query("ALTER TABLE [AGENT_JOBS] DROP COLUMN [LAST_RUN]")
+        ' BackupV6Database names its file after the database, in the database file's folder.
+        Dim sDBFile As String = V6Database.Query("select physical_name from sys.database_files;").Rows(0)(0).ToString
+        Dim sBackupFile As String = Path.Combine(Path.GetDirectoryName(sDBFile), "V6_" & Format(Today, "yyyyMMdd") & ".bak")
+        File.Delete(sBackupFile)
+        Dim sMarker As String = "PreUpgrade" & Guid.NewGuid().ToString("N")
+        V6Database.Query("INSERT INTO AGENT_JOBS (JOB_DB) VALUES (@M)", "@M", sMarker)
 
         Dim lstMessages As List(Of String) = ClosingMessages(Sub()
                                                                  frm.Show()
@@ -99,6 +105,10 @@ Public Class StartupTests
         Assert.Equal(gloConDBVersionThisExeUses, CInt(V6Database.Query("SELECT Value FROM sys.extended_properties WHERE class = 0 and name = 'DBVersion'").Rows(0)(0)))
         Assert.Equal(2, V6Database.Query("SELECT * FROM VALID_5010I").Rows.Count)
         Assert.True(V6Database.Query("SELECT * FROM AGENT_JOBS").Columns.Contains("LAST_RUN"))
+        ' The backup holds the database as it was: the row made before the upgrade.
+        Dim sBackup As String = System.Text.Encoding.UTF8.GetString(File.ReadAllBytes(sBackupFile))
+        Assert.Contains(sMarker, sBackup)
+        V6Database.Query("DELETE FROM AGENT_JOBS WHERE JOB_DB=@M", "@M", sMarker)
         frm.Dispose()
     End Sub
 
