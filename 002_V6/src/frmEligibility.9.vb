@@ -645,6 +645,7 @@ Partial Public Class frmEligibility
     End Sub
 
     Private Sub cmdSetupEligibility_Click(sender As Object, e As EventArgs) Handles cmdSetupEligibility.Click
+        frmEligibilityCarriers.MdiParent = frmMain
         frmEligibilityCarriers.Show()
     End Sub
 #End Region

@@ -175,6 +175,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cmdMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdMail.Click
+        frmMail.MdiParent = Me
         frmMail.Show()
     End Sub
 
@@ -853,6 +854,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cmdEligibilitySetup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEligibilitySetup.Click
+        frmEligibilityCarriers.MdiParent = Me
         frmEligibilityCarriers.Show()
     End Sub
 

@@ -83,6 +83,7 @@ Partial Public Class frmMain
             ElseIf strArg.StartsWith("-CKMAIL") Then
                 WriteToAgentLog("Checking mail", 4)
                 gloAutoMailCheck = "MAIL"
+                frmMail.MdiParent = Me
                 frmMail.Show()
                 blnAutoClose = True
             ElseIf strArg.StartsWith("-CKELG") Then

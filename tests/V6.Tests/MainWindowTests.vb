@@ -72,6 +72,18 @@ Public Class MainWindowTests
         GetType(frmMain).GetMethod("RunAutoTasks", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {(New String() {"V6.exe"}).Concat(asArgs).ToArray()})
     End Sub
 
+    ''' <summary>
+    ''' The main window as the program starts it (its default instance, shown), behind the licence
+    ''' check: without its start-up (Load).
+    ''' </summary>
+    Private Shared Function ShowMainWindow() As frmMain
+        Dim frm As frmMain = V6.My.MyProject.Forms.frmMain
+        Dim miLoad As MethodInfo = GetType(frmMain).GetMethod("frmMain_Load", BindingFlags.Instance Or BindingFlags.NonPublic)
+        GetType(Form).GetEvent("Load").RemoveEventHandler(frm, [Delegate].CreateDelegate(GetType(EventHandler), frm, miLoad))
+        frm.Show()
+        Return frm
+    End Function
+
     Private Shared Sub TickAutoClose(ByVal frm As frmMain)
         GetType(frmMain).GetMethod("tmrAutoClose_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {frm.tmrAutoClose, EventArgs.Empty})
     End Sub
@@ -109,7 +121,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub EachArgumentStartsItsTask()
-        Using frm As New frmMain
+        Using frm As frmMain = ShowMainWindow()
             ' -B<jobID>: frmBackup, which runs that job itself (and closes the program).
             RunAutoTasks(frm, "DBNAME=V6", "-B12")
             Assert.Equal(12, gloBackupID)
@@ -278,6 +290,33 @@ Public Class MainWindowTests
             frm.Show()
             Assert.Equal({False, True}, frm.gridPractices.Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells(frm.colUse.Index).Value)))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub MailAndEligibilitySetup_CloseAndLeaveTheMainWindowRunning()
+        Dim frmMainWindow As frmMain = ShowMainWindow()
+        ' An exception that reaches the loop fails the test (Mono would otherwise raise it again and again).
+        Dim onError As Threading.ThreadExceptionEventHandler = Sub(s, e) Throw New InvalidOperationException("The message loop got an exception", e.Exception)
+        AddHandler Application.ThreadException, onError
+        Try
+            For Each sButton As String In {"cmdMail_Click", "cmdEligibilitySetup_Click", "cmdMail_Click", "cmdEligibilitySetup_Click"}
+                GetType(frmMain).GetMethod(sButton, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frmMainWindow, {Nothing, EventArgs.Empty})
+                Application.DoEvents()
+                Dim frmChild As Form = frmMainWindow.MdiChildren.Single()
+                frmChild.Close()
+                ' The mouse moves over the main window while the loop runs.
+                For i As Integer = 0 To 20
+                    Cursor.Position = frmMainWindow.PointToScreen(New Drawing.Point(10 + i * 20, 60 + i * 10))
+                    Threading.Thread.Sleep(10)
+                    Application.DoEvents()
+                Next
+                Assert.True(frmChild.IsDisposed)
+            Next
+            Assert.True(frmMainWindow.Visible)
+        Finally
+            RemoveHandler Application.ThreadException, onError
+            frmMainWindow.Dispose()
+        End Try
     End Sub
 
 End Class
