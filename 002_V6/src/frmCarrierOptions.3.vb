@@ -85,6 +85,7 @@ Partial Public Class frmCarrierOptions
             End If
         Else
             ClearFields()
+            FillPayerIDs()
             cmdApply.Enabled = False
         End If
     End Sub
@@ -275,6 +276,7 @@ Partial Public Class frmCarrierOptions
 
     ''' <summary>The carrier's payer IDs; column 5 keeps the ID each row was saved under.</summary>
     Private Sub FillPayerIDs()
+        iRowEdited = -1
         gridPayerIDs.Rows.Clear()
         Using cmd As New SqlCommand("SELECT PAYER_ID, CARRIER_NA, STATE, ENROLLMENT, NOTES FROM PAYER_IDS WHERE CARABBR=@CARABBR ORDER BY PAYER_ID", cnSQL)
             cmd.Parameters.AddWithValue("@CARABBR", lblCarAbbr.Text)
@@ -296,7 +298,7 @@ Partial Public Class frmCarrierOptions
                 MsgBox(ex.Message)
             End Try
         End Using
-        iRowEdited = -1
+        tmrUpdatePayerIDs.Enabled = False
     End Sub
 
     Private Sub FillFTPDownloadPaths()

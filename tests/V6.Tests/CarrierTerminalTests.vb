@@ -99,6 +99,24 @@ Public Class CarrierTerminalTests
         Assert.Empty(msgBoxes.Texts)
     End Sub
 
+    ''' <summary>
+    ''' frmMain's Carrier Settings button with no, one and three carriers: the form is still open
+    ''' once the message loop has run past the payer-ID timer's interval.
+    ''' </summary>
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    <InlineData(3)>
+    Public Sub CarrierOptions_OpensFromTheMainWindowAndStaysOpen(ByVal iCarriers As Integer)
+        For i As Integer = 1 To iCarriers
+            V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, X_METHOD, FTP_TYPE, ALL_PAYERS) VALUES (@A, @N, 0, 0, 0)", "@A", "Z" & i, "@N", "Test Carrier " & i)
+        Next
+        OpenFromMainWindow()
+        Assert.True(frmCarrierOptions.Visible)
+        Assert.Equal(iCarriers, frmCarrierOptions.cboCarriers.Items.Count)
+        Assert.Empty(msgBoxes.Texts)
+    End Sub
+
     <Fact>
     Public Sub AdvancedPasswordSettings_QueueTheCarriersNextPasswords()
         V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, X_METHOD, FTP_TYPE) VALUES ('ZZ', 'Test Carrier', 2, 0)")
@@ -258,6 +276,22 @@ Public Class CarrierTerminalTests
             Assert.Matches("^[A-Z][A-Z0-9]{6}[0-9]$", s)
         Next
         Assert.NotEqual(CreateRandomPassword(), CreateRandomPassword())
+    End Sub
+
+    ''' <summary>frmMain's Carrier Settings button, then the message loop past tmrUpdatePayerIDs' interval.</summary>
+    Private Shared Sub OpenFromMainWindow()
+        Using frm As New frmMain
+            frm.cmdCarrierSettings.PerformClick()
+            Pump()
+        End Using
+    End Sub
+
+    Private Shared Sub Pump()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do While sw.ElapsedMilliseconds < 200
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
     End Sub
 
     ''' <summary>A dial-up carrier "BC" and one checked ready claim file for it (frmStatus).</summary>
