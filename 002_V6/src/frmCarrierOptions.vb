@@ -59,9 +59,10 @@ Partial Public Class frmCarrierOptions
 
     ''' <summary>
     ''' Every cell starts as "" so the ToString calls in the save do not meet Nothing, and the blank
-    ''' column 5 marks the row as unsaved.
+    ''' column 5 marks the row as unsaved. Mono's grid never raises DefaultValuesNeeded; its
+    ''' UserAddedRow comes with the new row as the user enters it.
     ''' </summary>
-    Private Sub gridPayerIDs_DefaultValuesNeeded(sender As Object, e As System.Windows.Forms.DataGridViewRowEventArgs) Handles gridPayerIDs.DefaultValuesNeeded
+    Private Sub gridPayerIDs_DefaultValuesNeeded(sender As Object, e As System.Windows.Forms.DataGridViewRowEventArgs) Handles gridPayerIDs.DefaultValuesNeeded, gridPayerIDs.UserAddedRow
         With e.Row
             .Cells(0).Value = ""
             .Cells(1).Value = ""

@@ -117,6 +117,31 @@ Public Class CarrierTerminalTests
         Assert.Empty(msgBoxes.Texts)
     End Sub
 
+    ''' <summary>
+    ''' Payer IDs on the form opened from the main window: an edited name, and a new row with only
+    ''' its ID and name typed, are saved by the grid's timer as the user leaves each row.
+    ''' </summary>
+    <Fact>
+    Public Sub CarrierOptions_PayerIDsEditedAndAddedInTheGridAreSaved()
+        V6Database.Query("DELETE FROM PAYER_IDS WHERE CARABBR='ZZ'")
+        V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, X_METHOD, FTP_TYPE, ALL_PAYERS) VALUES ('ZZ', 'Test Carrier', 0, 0, 0)")
+        V6Database.Query("INSERT INTO PAYER_IDS (PAYER_ID, CARABBR, CARRIER_NA, STATE, ENROLLMENT, NOTES) VALUES ('ZZ001', 'ZZ', 'FIRST PAYER', 'TX', 'Y', '')")
+        OpenFromMainWindow()
+        frmCarrierOptions.tabCarrierOptions.SelectedTab = frmCarrierOptions.tabPayerIDs
+        Dim g As DataGridView = frmCarrierOptions.gridPayerIDs
+        Assert.Equal("ZZ001", g(0, 0).Value)
+        TypeInto(g, 1, 0, "FIRST PAYER PLAN")
+        TypeInto(g, 0, 1, "ZZ002")
+        TypeInto(g, 1, 1, "SECOND PAYER")
+        g.CurrentCell = g(0, 0)
+        Pump()
+
+        Dim tbl As DataTable = V6Database.Query("SELECT PAYER_ID, CARRIER_NA, STATE, NOTES FROM PAYER_IDS WHERE CARABBR='ZZ' ORDER BY PAYER_ID")
+        Assert.Equal({"ZZ001|FIRST PAYER PLAN|TX|", "ZZ002|SECOND PAYER||"}, tbl.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray)
+        Assert.Empty(msgBoxes.Texts)
+        V6Database.Query("DELETE FROM PAYER_IDS WHERE CARABBR='ZZ'")
+    End Sub
+
     <Fact>
     Public Sub AdvancedPasswordSettings_QueueTheCarriersNextPasswords()
         V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, X_METHOD, FTP_TYPE) VALUES ('ZZ', 'Test Carrier', 2, 0)")
@@ -284,6 +309,15 @@ Public Class CarrierTerminalTests
             frm.cmdCarrierSettings.PerformClick()
             Pump()
         End Using
+    End Sub
+
+    ''' <summary>As the user types into a cell: moves there (the message loop runs), edits, ends the edit.</summary>
+    Private Shared Sub TypeInto(ByVal g As DataGridView, ByVal iColumn As Integer, ByVal iRow As Integer, ByVal sText As String)
+        g.CurrentCell = g(iColumn, iRow)
+        Pump()
+        Assert.True(g.BeginEdit(True))
+        g.EditingControl.Text = sText
+        Assert.True(g.EndEdit())
     End Sub
 
     Private Shared Sub Pump()
