@@ -69,7 +69,7 @@ Public Class CarrierTerminalTests
             .txtBBSPhone.Text = "5551212"
             .txtBBSLogin.Text = "SUB01"
             .txtBBSPassword.Text = "PW000001"
-            .cboBBSScript.Text = "BC"
+            .cboBBSScript.SelectedIndex = .cboBBSScript.FindString("BC" & vbTab)
             .cboFileXFerProtocol.SelectedIndex = 3
             .ckRenameP.Checked = True
             .txtRenameP.Text = "CLAIMS.TXT"
@@ -92,6 +92,7 @@ Public Class CarrierTerminalTests
             Assert.Equal("5551212", .txtBBSPhone.Text)
             Assert.Equal("PW000001", .txtBBSPassword.Text)
             Assert.Equal("Y Modem", .cboFileXFerProtocol.Text)
+            Assert.Equal("BC" & vbTab & "BLUE CROSS OF COLORADO", .cboBBSScript.Text)
             Assert.True(.ckRenameP.Checked)
             Assert.True(.optALLPayers.Checked)
             Assert.False(.cmdApply.Enabled)
