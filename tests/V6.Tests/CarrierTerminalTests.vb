@@ -69,7 +69,7 @@ Public Class CarrierTerminalTests
             .txtBBSPhone.Text = "5551212"
             .txtBBSLogin.Text = "SUB01"
             .txtBBSPassword.Text = "PW000001"
-            .cboBBSScript.Text = "BC"
+            .cboBBSScript.SelectedIndex = .cboBBSScript.FindString("BC" & vbTab)
             .cboFileXFerProtocol.SelectedIndex = 3
             .ckRenameP.Checked = True
             .txtRenameP.Text = "CLAIMS.TXT"
@@ -92,11 +92,55 @@ Public Class CarrierTerminalTests
             Assert.Equal("5551212", .txtBBSPhone.Text)
             Assert.Equal("PW000001", .txtBBSPassword.Text)
             Assert.Equal("Y Modem", .cboFileXFerProtocol.Text)
+            Assert.Equal("BC" & vbTab & "BLUE CROSS OF COLORADO", .cboBBSScript.Text)
             Assert.True(.ckRenameP.Checked)
             Assert.True(.optALLPayers.Checked)
             Assert.False(.cmdApply.Enabled)
         End With
         Assert.Empty(msgBoxes.Texts)
+    End Sub
+
+    ''' <summary>
+    ''' frmMain's Carrier Settings button with no, one and three carriers: the form is still open
+    ''' once the message loop has run past the payer-ID timer's interval.
+    ''' </summary>
+    <Theory>
+    <InlineData(0)>
+    <InlineData(1)>
+    <InlineData(3)>
+    Public Sub CarrierOptions_OpensFromTheMainWindowAndStaysOpen(ByVal iCarriers As Integer)
+        For i As Integer = 1 To iCarriers
+            V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, X_METHOD, FTP_TYPE, ALL_PAYERS) VALUES (@A, @N, 0, 0, 0)", "@A", "Z" & i, "@N", "Test Carrier " & i)
+        Next
+        OpenFromMainWindow()
+        Assert.True(frmCarrierOptions.Visible)
+        Assert.Equal(iCarriers, frmCarrierOptions.cboCarriers.Items.Count)
+        Assert.Empty(msgBoxes.Texts)
+    End Sub
+
+    ''' <summary>
+    ''' Payer IDs on the form opened from the main window: an edited name, and a new row with only
+    ''' its ID and name typed, are saved by the grid's timer as the user leaves each row.
+    ''' </summary>
+    <Fact>
+    Public Sub CarrierOptions_PayerIDsEditedAndAddedInTheGridAreSaved()
+        V6Database.Query("DELETE FROM PAYER_IDS WHERE CARABBR='ZZ'")
+        V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, X_METHOD, FTP_TYPE, ALL_PAYERS) VALUES ('ZZ', 'Test Carrier', 0, 0, 0)")
+        V6Database.Query("INSERT INTO PAYER_IDS (PAYER_ID, CARABBR, CARRIER_NA, STATE, ENROLLMENT, NOTES) VALUES ('ZZ001', 'ZZ', 'FIRST PAYER', 'TX', 'Y', '')")
+        OpenFromMainWindow()
+        frmCarrierOptions.tabCarrierOptions.SelectedTab = frmCarrierOptions.tabPayerIDs
+        Dim g As DataGridView = frmCarrierOptions.gridPayerIDs
+        Assert.Equal("ZZ001", g(0, 0).Value)
+        TypeInto(g, 1, 0, "FIRST PAYER PLAN")
+        TypeInto(g, 0, 1, "ZZ002")
+        TypeInto(g, 1, 1, "SECOND PAYER")
+        g.CurrentCell = g(0, 0)
+        Pump()
+
+        Dim tbl As DataTable = V6Database.Query("SELECT PAYER_ID, CARRIER_NA, STATE, NOTES FROM PAYER_IDS WHERE CARABBR='ZZ' ORDER BY PAYER_ID")
+        Assert.Equal({"ZZ001|FIRST PAYER PLAN|TX|", "ZZ002|SECOND PAYER||"}, tbl.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray)
+        Assert.Empty(msgBoxes.Texts)
+        V6Database.Query("DELETE FROM PAYER_IDS WHERE CARABBR='ZZ'")
     End Sub
 
     <Fact>
@@ -258,6 +302,31 @@ Public Class CarrierTerminalTests
             Assert.Matches("^[A-Z][A-Z0-9]{6}[0-9]$", s)
         Next
         Assert.NotEqual(CreateRandomPassword(), CreateRandomPassword())
+    End Sub
+
+    ''' <summary>frmMain's Carrier Settings button, then the message loop past tmrUpdatePayerIDs' interval.</summary>
+    Private Shared Sub OpenFromMainWindow()
+        Using frm As New frmMain
+            frm.cmdCarrierSettings.PerformClick()
+            Pump()
+        End Using
+    End Sub
+
+    ''' <summary>As the user types into a cell: moves there (the message loop runs), edits, ends the edit.</summary>
+    Private Shared Sub TypeInto(ByVal g As DataGridView, ByVal iColumn As Integer, ByVal iRow As Integer, ByVal sText As String)
+        g.CurrentCell = g(iColumn, iRow)
+        Pump()
+        Assert.True(g.BeginEdit(True))
+        g.EditingControl.Text = sText
+        Assert.True(g.EndEdit())
+    End Sub
+
+    Private Shared Sub Pump()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do While sw.ElapsedMilliseconds < 200
+            Application.DoEvents()
+            Threading.Thread.Sleep(5)
+        Loop
     End Sub
 
     ''' <summary>A dial-up carrier "BC" and one checked ready claim file for it (frmStatus).</summary>
