@@ -218,15 +218,12 @@ Public Class CarrierTerminalTests
     End Sub
 
     ''' <summary>
-    ''' FTP send and receive (frmFTP, frmMain's FTP button) against a local server, by FTP and by SFTP.
-    ''' Runs where V6_TEST_FTP is set to "host:ftpport:sftpport:user:password:folder" (folder = the
-    ''' user's home as this machine sees it).
+    ''' FTP send and receive (frmFTP, frmMain's FTP button) against the local servers that the
+    ''' test command starts (LocalServers), by FTP and by SFTP.
     ''' </summary>
     <Fact>
     Public Sub FTP_SendsTheBatchAndReceivesTheReports()
-        Dim sServer As String = Environment.GetEnvironmentVariable("V6_TEST_FTP")
-        If String.IsNullOrEmpty(sServer) Then Return
-        Dim a() As String = sServer.Split(":"c)
+        Dim a() As String = LocalServers.TestFtp()
         For Each sType As String In {"0", "1"}
             Dim sHome As String = Path.Combine(a(5), "v6test" & sType)
             Directory.CreateDirectory(Path.Combine(sHome, "out"))
