@@ -68,7 +68,7 @@ Public Class MainWindowTests
     End Sub
 
     ''' <summary>frmMain's dispatch for the given arguments (element 0 is the program).</summary>
-    Private Shared Sub RunAutoTasks(ByVal frm As frmMain, ByVal ParamArray asArgs() As String)
+    Friend Shared Sub RunAutoTasks(ByVal frm As frmMain, ByVal ParamArray asArgs() As String)
         GetType(frmMain).GetMethod("RunAutoTasks", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frm, New Object() {(New String() {"V6.exe"}).Concat(asArgs).ToArray()})
     End Sub
 
@@ -257,6 +257,27 @@ Public Class MainWindowTests
             frm.Close()
             Environment.SetEnvironmentVariable("V6_UPDATE_SERVER", Nothing)
             File.Delete(sScript)
+        End Try
+    End Sub
+
+    ''' <summary>Help, Check for Updates against the local FTP server (LocalServers): the notice it lists is downloaded.</summary>
+    <Fact>
+    Public Sub CheckForUpdates_DownloadsTheServersNoticeAndRecordsTheCheck()
+        Dim a() As String = LocalServers.TestFtp()
+        Dim sName As String = "v6update-" & Guid.NewGuid.ToString("N") & ".txt"
+        File.WriteAllText(Path.Combine(a(5), sName), "Version 6.1 is available" & vbCrLf)
+        Environment.SetEnvironmentVariable("V6_UPDATE_SERVER", a(0) & ":" & a(1))
+        Try
+            Using frm As New frmMain
+                frm.mnuCheckForUpdates.PerformClick()
+            End Using
+            Assert.True(Application.OpenForms.OfType(Of frmUpdates).Any())
+            Assert.Equal("Version 6.1 is available" & vbCrLf, File.ReadAllText(Path.Combine(sUpdateFolder, sName)))
+            Assert.Equal(Today, CDate(V6Database.Query("SELECT Last_Update_Check FROM PROGRAM_SETTINGS").Rows(0)(0)))
+        Finally
+            Environment.SetEnvironmentVariable("V6_UPDATE_SERVER", Nothing)
+            File.Delete(Path.Combine(a(5), sName))
+            File.Delete(Path.Combine(sUpdateFolder, sName))
         End Try
     End Sub
 
