@@ -85,6 +85,45 @@ Public Class EligibilityTests
         Assert.Equal(0, frmEligibility.flxPendingResponse.Rows.Count)
     End Sub
 
+    ''' <summary>
+    ''' The 270 goes up by FTP to the local server (LocalServers); its 271 comes back by SFTP through
+    ''' frmMain's dispatch for -CKELR, is imported from the download folder and matched to the batch.
+    ''' </summary>
+    <Fact>
+    Public Sub SendByFTP_AndCKELRFetchesThe271BySFTP()
+        Dim a() As String = LocalServers.TestFtp()
+        Dim sUp As String = LocalServers.ServerFolder(a, "v6elig_in")
+        Dim sDown As String = LocalServers.ServerFolder(a, "v6elig_out")
+        V6Database.Query("UPDATE ELIGIBILITY_CARRIER_SETTINGS SET X_METHOD=0, FTP_TYPE=0, FTP_ADDR=@H, FTP_PORT=@P, FTP_USER=@U, FTP_PASS=@W, FTP_UPPATH='v6elig_in' WHERE CAR_ABBR='EL'", "@H", a(0), "@P", a(1), "@U", a(3), "@W", a(4))
+        Using oAnswer As New Answerer
+            OpenOnPatient("C0001")
+            frmEligibility.cmdAdd.PerformClick()
+            frmEligibility.cmdSendIndividualsNow.PerformClick()
+            Assert.Empty(oAnswer.Texts)
+        End Using
+        Dim rLog As DataRow = V6Database.Query("SELECT * FROM ELIGIBILITY_LOG").Rows(0)
+        Assert.False(IsDBNull(rLog("FILE_SENT")))
+        Assert.Equal(rLog("FILE_DATA").ToString, File.ReadAllText(Path.Combine(sUp, Path.GetFileName(rLog("File_Name").ToString))))
+
+        Dim sDownloads As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "v6elig-" & Guid.NewGuid.ToString("N"))).FullName
+        rSettings = V6Database.Query("SELECT * FROM Program_Settings").Rows(0)
+        rSettings(1) = sDownloads
+        File.Copy(MailTests.DataFile("elig_job_response.271"), Path.Combine(sDown, "r" & Guid.NewGuid.ToString("N") & ".271"))
+        V6Database.Query("UPDATE ELIGIBILITY_CARRIER_SETTINGS SET FTP_TYPE=1, FTP_PORT=@P WHERE CAR_ABBR='EL'", "@P", a(2))
+        V6Database.Query("DELETE FROM ELIGIBILITY_FTP_DOWNLOADS; INSERT INTO ELIGIBILITY_FTP_DOWNLOADS (CARRIER, SEQUENCE, REMOTE_PATH, REMOTE_PATTERN, DELETE_FILE) VALUES ('EL', 1, 'v6elig_out', '*.271', 1)")
+        Using frmMain As New frmMain
+            MainWindowTests.RunAutoTasks(frmMain, "-CKELR")
+            Assert.True(frmMain.tmrAutoClose.Enabled)
+            frmMain.tmrAutoClose.Enabled = False
+        End Using
+        Assert.Empty(Directory.GetFiles(sDown))
+        Assert.Equal(2, V6Database.Query("SELECT * FROM ELIGIBILITY_RESULTS").Rows.Count)
+        Assert.Equal(rLog("BatchID"), V6Database.Query("SELECT SENT_BATCH_ID FROM ELIGIBILITY_RESPONSES").Rows(0)(0))
+        For Each sFolder As String In {sUp, sDown, sDownloads}
+            Directory.Delete(sFolder, True)
+        Next
+    End Sub
+
     <Fact>
     Public Sub SingleRequest_APatientWithoutAMemberIDIsRefused()
         OpenOnPatient("C0002")

@@ -140,13 +140,6 @@ Public Class MainWindowTests
             V6.My.MyProject.Forms.frmEligibility.Close()
             gloAutoELGCheck = -1
 
-            ' -CKELR: no carrier fetches by FTP here, so nothing is imported; then the program closes.
-            File.Copy(MailTests.DataFile("carrier_notice.txt"), Path.Combine(sDownloads, "mw_left.txt"))
-            RunAutoTasks(frm, "-CKELR")
-            Assert.True(frm.tmrAutoClose.Enabled)
-            Assert.True(File.Exists(Path.Combine(sDownloads, "mw_left.txt")))
-            frm.tmrAutoClose.Enabled = False
-
             ' -UPDAL is recognised (no login) and runs nothing.
             RunAutoTasks(frm, "-UPDAL")
             Assert.False(frm.tmrAutoClose.Enabled)
