@@ -156,24 +156,41 @@ Public Class BackupTests
     End Sub
 
     <Fact>
-    Public Sub Unattended_RunsTheJobAndCloses()
-        Dim intID As Integer = SaveJob(OpenBackup(), "Unattended")
-        Forms.frmBackup.Close()
+    Public Sub Unattended_RunFromTheCommandLineUploadsByFTPAndCloses()
+        Dim asServer() As String = LocalServers.TestFtp()
+        Dim strUpload As String = LocalServers.ServerFolder(asServer, "v6backup")
+        Dim frm As frmBackup = OpenBackup()
+        NewJob(frm, "Unattended")
+        frm.ckFTP.Checked = True
+        frm.cboFTPType.SelectedIndex = 0
+        frm.txtFTPAddress.Text = asServer(0)
+        frm.txtFTPPort.Text = asServer(1)
+        frm.txtFTPUser.Text = asServer(3)
+        frm.txtFTPPassword.Text = asServer(4)
+        frm.txtFTPUploadPath.Text = "v6backup"
+        frm.cmdSave.PerformClick()
+        Dim intID As Integer = CInt(frm.lblID.Text)
+        frm.Close()
         boxes.Texts.Clear()
 
-        ' What frmMain does for -B<UID>: set gloBackupID and open the form.
-        gloBackupID = intID
-        Dim frm As frmBackup = OpenBackup()
-        Dim dtmEnd As DateTime = Now.AddSeconds(60)
-        Do Until frm.IsDisposed OrElse Now > dtmEnd
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
+        ' frmMain's dispatch for -B<UID>, behind the licence check (pro mode as a BU licence leaves it).
+        frm = Forms.frmBackup
+        GetType(frmBackup).GetField("blnProMode", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, True)
+        Using frmMain As New frmMain
+            MainWindowTests.RunAutoTasks(frmMain, "-B" & intID)
+            Dim dtmEnd As DateTime = Now.AddSeconds(60)
+            Do Until frm.IsDisposed OrElse Now > dtmEnd
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Loop
+        End Using
         Assert.True(frm.IsDisposed)
         Assert.Empty(boxes.Texts)
         Assert.Equal("A", Scalar("SELECT Backup_Run_Method FROM Backup_Logs WHERE Backup_UID = @p0", intID))
         Assert.Equal("", Scalar("SELECT Error_Log FROM Backup_Logs WHERE Backup_UID = @p0", intID).ToString)
-        Assert.Single(Directory.GetFiles(strFolder, "*.bak"))
+        Dim strBak As String = Directory.GetFiles(strFolder, "*.bak").Single
+        Assert.Equal(File.ReadAllBytes(strBak), File.ReadAllBytes(Path.Combine(strUpload, Path.GetFileName(strBak))))
+        Directory.Delete(strUpload, True)
     End Sub
 
     <Fact>
