@@ -196,8 +196,12 @@ Partial Public Class frmMail
     ''' </summary>
     Private Sub flxMail_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles flxMail.CellClick
         If e.RowIndex < 0 OrElse blnFlxMailBusy Then Exit Sub
-        ShowPreview()
-        MarkMail()
+        ' Mono raises CellClick before the grid selects the clicked row; both read the selection
+        ' once the click has made it.
+        BeginInvoke(New MethodInvoker(Sub()
+                                          ShowPreview()
+                                          MarkMail()
+                                      End Sub))
     End Sub
 
     ''' <summary>

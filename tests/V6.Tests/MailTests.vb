@@ -360,6 +360,25 @@ Public Class MailScreenTests
         Assert.Equal(1, V6Database.Query("SELECT * FROM MAILBOX_FOLDERS WHERE KEY_NAME='ALL'").Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub ClickingARowPreviewsAndMarksThatRow()
+        Download("carrier_notice.txt", "claim_status.277")
+        rSettings(46) = 1
+        OpenMailOnAll()
+        SelectRow("claim_status.277")
+        Dim r As DataGridViewRow = frmMail.flxMail.Rows.Cast(Of DataGridViewRow).First(Function(x) x.Cells(frmMail.colName.Index).Value.ToString = "carrier_notice.txt")
+        ' The grid's own handling of a left click on the row's name cell.
+        Dim rc As Drawing.Rectangle = frmMail.flxMail.GetCellDisplayRectangle(frmMail.colName.Index, r.Index, False)
+        Dim oClick As New MouseEventArgs(MouseButtons.Left, 1, rc.X + 5, rc.Y + rc.Height \ 2, 0)
+        For Each sHandler As String In {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(sHandler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frmMail.flxMail, {oClick})
+        Next
+        Application.DoEvents()
+        Assert.Contains("Claims acknowledgment report", frmMail.rtb.Text)
+        Assert.False(IsDBNull(Mail("carrier_notice.txt")("First_Viewed")))
+        Assert.True(IsDBNull(Mail("claim_status.277")("First_Viewed")))
+    End Sub
+
     ''' <summary>
     ''' Answers the message boxes and input boxes that open while it lives: it clicks the button
     ''' sButton and types sText into an input box first. Texts collects what the boxes said.
