@@ -528,9 +528,9 @@ Partial Public Class frmMail
 
         Dim cboStatusCodes As ComboBox = CType(e.Control, ComboBox)
         ' The grid reuses one editing ComboBox across edits, so removing the handler before adding
-        ' it keeps exactly one TextChanged handler attached.
-        RemoveHandler cboStatusCodes.TextChanged, AddressOf cboStatus_Combo_TextChanged
-        AddHandler cboStatusCodes.TextChanged, AddressOf cboStatus_Combo_TextChanged
+        ' it keeps exactly one SelectedIndexChanged handler attached.
+        RemoveHandler cboStatusCodes.SelectedIndexChanged, AddressOf cboStatus_Combo_TextChanged
+        AddHandler cboStatusCodes.SelectedIndexChanged, AddressOf cboStatus_Combo_TextChanged
     End Sub
     Private Sub cboStatus_Combo_TextChanged(sender As Object, e As EventArgs)
         Dim strForeColor As String = ""
@@ -540,7 +540,7 @@ Partial Public Class frmMail
 
         Dim cbo As ComboBox = sender
 
-        ' Every text change writes STATUS_CODE to the database at once.
+        ' Every pick writes STATUS_CODE to the database at once.
         Using cmdStatusChange As New SqlClient.SqlCommand("UPDATE MAIL SET STATUS_CODE=@NewStatus WHERE UID=@UID", cnSQL)
             cmdStatusChange.Parameters.AddWithValue("@NewStatus", cbo.Text)
             cmdStatusChange.Parameters.AddWithValue("@UID", flxMail.CurrentRow.Cells(colUID.Index).Value)

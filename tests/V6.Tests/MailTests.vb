@@ -379,6 +379,22 @@ Public Class MailScreenTests
         Assert.True(IsDBNull(Mail("claim_status.277")("First_Viewed")))
     End Sub
 
+    <Fact>
+    Public Sub StatusPickedInTheGridIsSavedAndColoursTheRow()
+        V6Database.Query("DELETE FROM MAIL_STATUS_CODES WHERE STATUS_CODE='POSTED'; INSERT INTO MAIL_STATUS_CODES (STATUS_CODE, TEXT_COLOR, BACK_COLOR) VALUES ('POSTED', 'Blue', 'Yellow')")
+        Download("carrier_notice.txt")
+        OpenMailOnAll()
+        frmMail.colStatusCode.Visible = True
+        frmMail.flxMail.CurrentCell = frmMail.flxMail.Rows(0).Cells(frmMail.colStatusCode.Index)
+        frmMail.flxMail.BeginEdit(True)
+        CType(frmMail.flxMail.EditingControl, ComboBox).SelectedItem = "POSTED"
+        frmMail.flxMail.EndEdit()
+        V6Database.Query("DELETE FROM MAIL_STATUS_CODES WHERE STATUS_CODE='POSTED'")
+        Assert.Equal("POSTED", Mail("carrier_notice.txt")("STATUS_CODE"))
+        Assert.Equal(Drawing.Color.Blue.ToArgb, frmMail.flxMail.Rows(0).DefaultCellStyle.ForeColor.ToArgb)
+        Assert.Equal(Drawing.Color.Yellow.ToArgb, frmMail.flxMail.Rows(0).DefaultCellStyle.BackColor.ToArgb)
+    End Sub
+
     ''' <summary>
     ''' Answers the message boxes and input boxes that open while it lives: it clicks the button
     ''' sButton and types sText into an input box first. Texts collects what the boxes said.
