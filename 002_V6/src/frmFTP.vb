@@ -4,8 +4,9 @@ Imports Rebex.Net
 Public Class frmFTP
 
     ' gloXmitMode "" sends the ready claim batch of a CARRIER_SETTINGS carrier; "EM" sends
-    ' eligibility (270) files of an ELIGIBILITY_CARRIER_SETTINGS carrier. Both then fetch the
-    ' carrier's files from its FTP download paths into the download folder.
+    ' eligibility (270) files of an ELIGIBILITY_CARRIER_SETTINGS carrier; "R" (frmMail's Check
+    ' Mail) sends nothing. All then fetch the carrier's files from its FTP download paths into the
+    ' download folder.
     Private strSettingsTable As String
     Private strDownloadsTable As String
     Private tblFTPCarriers As DataTable
@@ -68,7 +69,7 @@ Public Class frmFTP
         cmdClose.Enabled = False
         Try
             ConnectToServer(rCarrier)
-            SendFiles(rCarrier)
+            If gloXmitMode <> "R" Then SendFiles(rCarrier)
             ReceiveFiles(rCarrier)
             AddLog("Done")
         Catch ex As Exception

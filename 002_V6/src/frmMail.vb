@@ -251,8 +251,8 @@ Partial Public Class frmMail
     End Sub
 
     ''' <summary>
-    ''' Downloads one carrier's mail through the terminal in receive mode; tmrImportNewReports
-    ''' imports what arrives when the session ends.
+    ''' Downloads one carrier's mail in receive mode, by its X_METHOD as frmStatus sends: 0 through
+    ''' frmFTP, 2 through the terminal, 1 on its web page; tmrImportNewReports imports what arrives.
     ''' </summary>
     Private Sub CheckMail_OnClick(ByVal sender As Object, ByVal e As EventArgs)
         Dim intPos As Integer = sender.ToString.IndexOf(" = ")
@@ -260,7 +260,20 @@ Partial Public Class frmMail
         gloCurrentCarrierAbbr = sender.ToString.Substring(0, intPos)
         gloCurrentCarrierName = sender.ToString.Substring(intPos + 3)
         gloXmitMode = "R"
-        frmTerminal.Show()
+        Dim strMethod As String
+        Using cmd As New SqlCommand("SELECT X_METHOD FROM " & gloV6DBName & ".DBO.CARRIER_SETTINGS WHERE CAR_ABBR=@CAR_ABBR", cnSQL)
+            cmd.Parameters.AddWithValue("@CAR_ABBR", gloCurrentCarrierAbbr)
+            strMethod = Convert.ToString(cmd.ExecuteScalar())
+        End Using
+        Select Case strMethod
+            Case "0"
+                frmFTP.Show()
+                frmFTP.cmdStart.PerformClick()
+            Case "2"
+                frmTerminal.Show()
+            Case "1"
+                MsgBox("Mail for " & gloCurrentCarrierName & " is collected through its web page.", MsgBoxStyle.Information, "Check Mail")
+        End Select
     End Sub
 
     ''' <summary>

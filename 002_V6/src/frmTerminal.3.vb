@@ -17,6 +17,8 @@ Partial Public Class frmTerminal
     ''' </summary>
     Private Sub frmTerminal_Load(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Load
         Dim i As Integer
+        ' The carrier asked for, before selecting one (cboCarriers_SelectedIndexChanged) replaces it.
+        Dim strAsked As String = gloCurrentCarrierAbbr
         tblModemCarriers = New DataTable("CARRIER_SETTINGS")
         Using cmd As New SqlCommand("SELECT CAR_ABBR AS ABBR, * FROM CARRIER_SETTINGS WHERE X_METHOD=@X_METHOD ORDER BY CAR_NAME", cnSQL)
             cmd.Parameters.AddWithValue("@X_METHOD", 2)
@@ -36,16 +38,16 @@ Partial Public Class frmTerminal
 
         If tblModemCarriers.Rows.Count > 0 Then
             cboCarriers.SelectedIndex = 0
-            If gloCurrentCarrierAbbr <> "" Then
+            If strAsked <> "" Then
                 For i = 0 To tblModemCarriers.Rows.Count - 1
-                    If tblModemCarriers.Rows(i)("CAR_ABBR").ToString = gloCurrentCarrierAbbr Then
+                    If tblModemCarriers.Rows(i)("CAR_ABBR").ToString = strAsked Then
                         cboCarriers.SelectedIndex = i
                         Exit For
                     End If
                 Next
                 ' A carrier asked for by the caller (frmMail's check mail, frmStatus' send) runs
                 ' its script at once.
-                If gloXmitMode <> "" And tblModemCarriers.Rows(cboCarriers.SelectedIndex)("CAR_ABBR").ToString = gloCurrentCarrierAbbr Then
+                If gloXmitMode <> "" And tblModemCarriers.Rows(cboCarriers.SelectedIndex)("CAR_ABBR").ToString = strAsked Then
                     tmrAutoRun.Enabled = True
                 End If
             End If

@@ -396,6 +396,51 @@ Public Class MailScreenTests
     End Sub
 
     ''' <summary>
+    ''' Check Mail for an FTP carrier (FA) beside a dial-up one (DM), against the local server that
+    ''' V6_TEST_FTP names ("host:ftpport:sftpport:user:password:folder", folder = the user's home
+    ''' as this machine sees it). A checked ready file of FA in frmStatus stays unsent.
+    ''' </summary>
+    <Fact>
+    Public Sub CheckMailFetchesAnFtpCarriersReportsWithoutSendingOrDialling()
+        Dim sServer As String = Environment.GetEnvironmentVariable("V6_TEST_FTP")
+        Assert.False(String.IsNullOrEmpty(sServer), "V6_TEST_FTP names no FTP server")
+        Dim a() As String = sServer.Split(":"c)
+        Dim sRemote As String = "v6mail" & Guid.NewGuid().ToString("N")
+        Dim sOut As String = Path.Combine(a(5), sRemote, "out")
+        Directory.CreateDirectory(sOut)
+        File.Copy(MailTests.DataFile("carrier_notice.txt"), Path.Combine(sOut, "carrier_notice.txt"))
+        File.Copy(MailTests.DataFile("claim_status.277"), Path.Combine(sOut, "claim_status.277"))
+        ' The server's user deletes there.
+        Process.Start("chmod", "-R a+rwX " & Path.Combine(a(5), sRemote)).WaitForExit()
+        V6Database.Query("DELETE FROM CARRIER_SETTINGS; DELETE FROM FTP_DOWNLOADS")
+        V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, CONTRACTOR, X_METHOD, FTP_TYPE, FTP_ADDR, FTP_PORT, FTP_USER, FTP_PASS, FTP_UPPATH, ALL_PAYERS) VALUES ('FA', 'FTP Carrier', 'FTP Contractor', 0, 0, @H, @P, @U, @W, @UP, 0)",
+                         "@H", a(0), "@P", a(1), "@U", a(3), "@W", a(4), "@UP", sRemote)
+        V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, CONTRACTOR, X_METHOD, FTP_TYPE, SCRIPT, ALL_PAYERS) VALUES ('DM', 'Dial-up Carrier', 'Dial Contractor', 2, 0, 'DM', 0)")
+        V6Database.Query("INSERT INTO FTP_DOWNLOADS (CARRIER, SEQUENCE, REMOTE_PATH, REMOTE_PATTERN, DELETE_FILE) VALUES ('FA', 1, @Path, '', 1)", "@Path", sRemote & "/out")
+        Dim frmStatus As frmStatus = V6.My.MyProject.Forms.frmStatus
+        frmStatus.lsvReadyFiles.Items.Clear()
+        frmStatus.lsvReadyFiles.Items.Add(New ListViewItem({"77", "", "", "", "", "C77.837", "", "FA"}) With {.Checked = True})
+        OpenMailOnAll()
+
+        frmMail.mnuCheckMail.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "FA = FTP Contractor").PerformClick()
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do While Mail("claim_status.277") Is Nothing AndAlso sw.ElapsedMilliseconds < 5000
+            Application.DoEvents()
+        Loop
+
+        Dim asLog As String() = V6.My.MyProject.Forms.frmFTP.lstLog.Items.Cast(Of Object).Select(Function(o) o.ToString).ToArray
+        V6.My.MyProject.Forms.frmFTP.Close()
+        frmStatus.lsvReadyFiles.Items.Clear()
+        Directory.Delete(Path.Combine(a(5), sRemote), True)
+        Assert.Equal("Done", asLog.Last)
+        Assert.NotNull(Mail("carrier_notice.txt"))
+        Assert.NotNull(Mail("claim_status.277"))
+        Assert.Empty(asLog.Where(Function(s) s.StartsWith("Sending")))
+        Assert.Contains("Received claim_status.277", asLog)
+        Assert.False(Application.OpenForms.OfType(Of frmTerminal).Any())
+    End Sub
+
+    ''' <summary>
     ''' Answers the message boxes and input boxes that open while it lives: it clicks the button
     ''' sButton and types sText into an input box first. Texts collects what the boxes said.
     ''' </summary>
