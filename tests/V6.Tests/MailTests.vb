@@ -102,9 +102,15 @@ Public Class MailScreenTests
         Next
     End Sub
 
+    ''' <summary>Opens the mail screen as frmMain's Mail button does: a child of the shown main window.</summary>
+    Private Shared Sub ShowMail()
+        Dim frmMainWindow As frmMain = MainWindowTests.ShowMainWindow()
+        GetType(frmMain).GetMethod("cmdMail_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frmMainWindow, {Nothing, EventArgs.Empty})
+    End Sub
+
     ''' <summary>Opens the mail screen (importing the download folder) on the All Mail folder.</summary>
     Private Sub OpenMailOnAll()
-        frmMail.Show()
+        ShowMail()
         frmMail.tvwFolders.SelectedNode = frmMail.tvwFolders.Nodes("ALL")
     End Sub
 
@@ -125,7 +131,7 @@ Public Class MailScreenTests
     Public Sub AutoMailCheck_ImportsEachKindSplitsTheEraAndCloses()
         Download("era_two_checks.835", "claim_status.277", "carrier_notice.txt", "reports.zip")
         gloAutoMailCheck = "MAIL"
-        frmMail.Show()
+        ShowMail()
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Do While Application.OpenForms.OfType(Of frmMail).Any() AndAlso sw.ElapsedMilliseconds < 5000
             Application.DoEvents()

@@ -76,7 +76,7 @@ Public Class MainWindowTests
     ''' The main window as the program starts it (its default instance, shown), behind the licence
     ''' check: without its start-up (Load).
     ''' </summary>
-    Private Shared Function ShowMainWindow() As frmMain
+    Friend Shared Function ShowMainWindow() As frmMain
         Dim frm As frmMain = V6.My.MyProject.Forms.frmMain
         Dim miLoad As MethodInfo = GetType(frmMain).GetMethod("frmMain_Load", BindingFlags.Instance Or BindingFlags.NonPublic)
         GetType(Form).GetEvent("Load").RemoveEventHandler(frm, [Delegate].CreateDelegate(GetType(EventHandler), frm, miLoad))
