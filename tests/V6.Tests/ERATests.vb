@@ -7,7 +7,8 @@ Imports System.Reflection
 ''' gloFormLoadModifier, the mail row in lblMailUID) and frmMain open it, on the V6 database and
 ''' the sample practice SampleClinic (stubs/PracticeDb) in the stand-in. Data/era_sample.835 pays
 ''' billing 1001 (chart C0001: 150.00 and a CO-45 write-off of 50.00) and 1002 (chart C0002: 100.00 in full) and holds claim
-''' 9999, which matches no billing; Data/era_two_checks.835 holds two checks.
+''' 9999, which matches no billing; Data/era_clinic_1004.835 pays billing 1004 (chart C0002: 80.00 in full);
+''' Data/era_two_checks.835 holds two checks.
 ''' </summary>
 <Collection("V6 database")>
 Public Class ERATests
@@ -31,10 +32,11 @@ Public Class ERATests
         gloCurrentUser = "SYSTEM"
         gloPracticeListDBName = V6Database.PracticeListDBName
         V6Database.Query("DELETE FROM ERA_DEFAULT_PRACTICES; DELETE FROM ERA_DEFAULT_Codes; UPDATE ERA_OPTIONS SET BROWSE_PATH='', ARCHIVE_PATH='', ARCHIVE_EXT=''")
-        ' Billings 1001 and 1002 unpaid again, as the sample data has them.
-        Practice("DELETE FROM [P].[Billing Detail] WHERE [Billing] IN ('1001','1002') AND [Unique ID] > 4")
+        ' Billings 1001, 1002 and 1004 unpaid again, as the sample data has them.
+        Practice("DELETE FROM [P].[Billing Detail] WHERE [Billing] IN ('1001','1002','1004') AND [Unique ID] > 4")
         Practice("UPDATE [P].[Billing Header] SET [Total]=200, [Payments]=0, [Original Ref No]='', [Bill Secondary]=0, [Insurance Flag]=0, [Prim Ins Payment]=0 WHERE [Billing]='1001'")
         Practice("UPDATE [P].[Billing Header] SET [Total]=100, [Payments]=0, [Original Ref No]='', [Bill Secondary]=0, [Insurance Flag]=0, [Prim Ins Payment]=0 WHERE [Billing]='1002'")
+        Practice("UPDATE [P].[Billing Header] SET [Total]=80, [Payments]=0, [Original Ref No]='', [Bill Secondary]=0, [Insurance Flag]=0, [Prim Ins Payment]=0 WHERE [Billing]='1004'")
         Practice("UPDATE [P].[Patient] SET [Payments]=0, [Balance]=[Charges] WHERE [Chart Number] IN ('C0001','C0002')")
         sFolder = Path.Combine(Path.GetTempPath(), "v6era-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(sFolder)
@@ -280,14 +282,35 @@ Public Class ERATests
         V6Database.Query("DELETE FROM ERA_Reason_Codes WHERE Remark_Code='CO253'")
     End Sub
 
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub PrintReports_AfterPostingASampleBillingShowsIt(ByVal blnDetail As Boolean)
+        Dim frm As frmERAAutopostWizard = OpenFromMail("era_clinic_1004.835")
+        frm.cboPractices.SelectedItem = "SampleClinic"
+        PickCodes(frm, "INSPAY")
+        frm.cmdNext.PerformClick()
+        frm.cmdNext.PerformClick()
+        frm.optPrintDetailReport.Checked = blnDetail
+        frm.cmdNext.PerformClick()
+
+        Assert.Empty(oBoxes.Texts)
+        Dim sReport As String = oBoxes.Reports.Single
+        Assert.Contains("1004", sReport)
+        Assert.Contains("ROE", sReport)
+        Assert.True(frm.pnl1.Left > 0)
+    End Sub
+
     ''' <summary>
     ''' Closes every message box shown while it lives, keeping its text: with the answers queued by
-    ''' Answer, in order, and OK for the rest; with ClickSplit it also splits in the split wizard.
+    ''' Answer, in order, and OK for the rest; with ClickSplit it also splits in the split wizard;
+    ''' it closes the report viewer, keeping what it showed.
     ''' </summary>
     Private NotInheritable Class MsgBoxes
         Implements IDisposable
         Public ReadOnly Texts As New List(Of String)
         Public ClickSplit As Boolean
+        Public ReadOnly Reports As New List(Of String)
         Private qAnswers As New Queue(Of DialogResult)
         Private ReadOnly hsAnswered As New HashSet(Of Form)
         Private WithEvents tmrAnswer As New Timer With {.Interval = 20, .Enabled = True}
@@ -303,6 +326,9 @@ Public Class ERATests
                     frmBox.DialogResult = If(qAnswers.Count > 0, qAnswers.Dequeue, DialogResult.OK)
                 ElseIf ClickSplit AndAlso TypeOf frmBox Is frmERASplitWizard AndAlso frmBox.Visible AndAlso hsAnswered.Add(frmBox) Then
                     DirectCast(frmBox, frmERASplitWizard).cmdOK.PerformClick()
+                ElseIf TypeOf frmBox Is frmRptViewer AndAlso frmBox.Visible AndAlso hsAnswered.Add(frmBox) Then
+                    Reports.Add(DirectCast(frmBox, frmRptViewer).CrystalReportViewer1.Controls(0).Text)
+                    frmBox.Close()
                 End If
             Next
         End Sub
