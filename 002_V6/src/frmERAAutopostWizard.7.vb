@@ -402,6 +402,7 @@ Partial Public Class frmERAAutopostWizard
 
             cmdNext.Text = "Post"
 
+            blnPosted = False ' A newly loaded file has not been posted yet.
             ' The grid for the second step is filled only after the defaults have been saved.
             ShowERAFileOnFlexGrid()
 

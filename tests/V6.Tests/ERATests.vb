@@ -60,6 +60,15 @@ Public Class ERATests
         Return frmERA
     End Function
 
+    ' Opens the file in SampleClinic with the usual codes and goes on to the review grid.
+    Private Function ReviewInClinic(ByVal sSample As String) As frmERAAutopostWizard
+        Dim frm As frmERAAutopostWizard = OpenFromMail(sSample)
+        frm.cboPractices.SelectedItem = "SampleClinic"
+        PickCodes(frm, "INSPAY")
+        frm.cmdNext.PerformClick()
+        Return frm
+    End Function
+
     Private Shared Sub PickCodes(ByVal frm As frmERAAutopostWizard, ByVal sPrimary As String)
         With frm
             .cboPIP.SelectedItem = sPrimary : .cboPPIP.SelectedItem = "INSPART"
@@ -282,14 +291,36 @@ Public Class ERATests
         V6Database.Query("DELETE FROM ERA_Reason_Codes WHERE Remark_Code='CO253'")
     End Sub
 
+    <Fact>
+    Public Sub Post_ASecondFileAfterBackPostsItToo()
+        Dim frm As frmERAAutopostWizard = ReviewInClinic("era_sample.835")
+        oBoxes.Answer(DialogResult.Yes)
+        frm.cmdNext.PerformClick()
+        frm.cmdBack.PerformClick()
+        oBoxes.Answer(DialogResult.Yes)
+        frm.cmdBack.PerformClick()
+        Assert.True(frm.pnl1.Left > 0)
+
+        ' Another file picked in the browse dialog, Next, and Post once the 30 seconds that stop a
+        ' second press have passed.
+        File.Copy(MailTests.DataFile("era_clinic_1004.835"), Path.Combine(sFolder, "second.835"))
+        oBoxes.PickFile = Path.Combine(sFolder, "second.835")
+        frm.cmdLookupERA.PerformClick()
+        Assert.Equal("EFT55502", frm.lblCheckNum.Text)
+        frm.cmdNext.PerformClick()
+        GetType(frmERAAutopostWizard).GetField("dtLastPostButtonPressed", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, Now.AddSeconds(-31))
+        frm.cmdNext.PerformClick()
+
+        Assert.Equal(-150D, CDec(Practice("SELECT [Extended] FROM [P].[Billing Detail] WHERE [Billing]='1001' AND [Transaction Code]='INSPAY'").Rows(0)(0)))
+        Assert.Equal(-80D, CDec(Practice("SELECT [Extended] FROM [P].[Billing Detail] WHERE [Billing]='1004' AND [Transaction Code]='INSPAY'").Rows(0)(0)))
+        Assert.Equal(-80D, CDec(Practice("SELECT [Payments] FROM [P].[Billing Header] WHERE [Billing]='1004'").Rows(0)(0)))
+    End Sub
+
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
     Public Sub PrintReports_AfterPostingASampleBillingShowsIt(ByVal blnDetail As Boolean)
-        Dim frm As frmERAAutopostWizard = OpenFromMail("era_clinic_1004.835")
-        frm.cboPractices.SelectedItem = "SampleClinic"
-        PickCodes(frm, "INSPAY")
-        frm.cmdNext.PerformClick()
+        Dim frm As frmERAAutopostWizard = ReviewInClinic("era_clinic_1004.835")
         frm.cmdNext.PerformClick()
         frm.optPrintDetailReport.Checked = blnDetail
         frm.cmdNext.PerformClick()
@@ -304,12 +335,13 @@ Public Class ERATests
     ''' <summary>
     ''' Closes every message box shown while it lives, keeping its text: with the answers queued by
     ''' Answer, in order, and OK for the rest; with ClickSplit it also splits in the split wizard;
-    ''' it closes the report viewer, keeping what it showed.
+    ''' it picks PickFile in a file dialog and closes the report viewer, keeping what it showed.
     ''' </summary>
     Private NotInheritable Class MsgBoxes
         Implements IDisposable
         Public ReadOnly Texts As New List(Of String)
         Public ClickSplit As Boolean
+        Public PickFile As String
         Public ReadOnly Reports As New List(Of String)
         Private qAnswers As New Queue(Of DialogResult)
         Private ReadOnly hsAnswered As New HashSet(Of Form)
@@ -326,6 +358,10 @@ Public Class ERATests
                     frmBox.DialogResult = If(qAnswers.Count > 0, qAnswers.Dequeue, DialogResult.OK)
                 ElseIf ClickSplit AndAlso TypeOf frmBox Is frmERASplitWizard AndAlso frmBox.Visible AndAlso hsAnswered.Add(frmBox) Then
                     DirectCast(frmBox, frmERASplitWizard).cmdOK.PerformClick()
+                ElseIf PickFile IsNot Nothing AndAlso frmBox.GetType.Name = "DialogForm" AndAlso frmBox.Visible Then
+                    frmBox.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = PickFile
+                    PickFile = Nothing
+                    frmBox.AcceptButton.PerformClick()
                 ElseIf TypeOf frmBox Is frmRptViewer AndAlso frmBox.Visible AndAlso hsAnswered.Add(frmBox) Then
                     Reports.Add(DirectCast(frmBox, frmRptViewer).CrystalReportViewer1.Controls(0).Text)
                     frmBox.Close()
