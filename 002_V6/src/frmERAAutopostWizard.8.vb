@@ -332,8 +332,7 @@ Partial Public Class frmERAAutopostWizard
 
     Private Sub txtNote_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtNote.Validating
         removetxtNote()
-        ' The text is already saved and the box hidden, and Cancel keeps focus from leaving it.
-        eventArgs.Cancel = True
+        ' The text is already saved and the box hidden, so focus may leave it and the form close.
     End Sub
 #End Region
 

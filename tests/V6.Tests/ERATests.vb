@@ -292,6 +292,17 @@ Public Class ERATests
     End Sub
 
     <Fact>
+    Public Sub Close_ClosesTheWizard()
+        Dim frm As frmERAAutopostWizard = OpenFromMail("era_sample.835")
+        frm.cmdClose.PerformClick()
+        Dim dtmEnd As Date = Now.AddSeconds(5)
+        Do Until frm.IsDisposed OrElse Now > dtmEnd
+            Application.DoEvents()
+        Loop
+        Assert.True(frm.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub Post_ASecondFileAfterBackPostsItToo()
         Dim frm As frmERAAutopostWizard = ReviewInClinic("era_sample.835")
         oBoxes.Answer(DialogResult.Yes)
