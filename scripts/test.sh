@@ -21,10 +21,10 @@ status=0
 timeout 2400 xvfb-run -a mono "$runner" \
     tests/TransferStudio.Tests/bin/Debug/net48/TransferStudio.Tests.dll \
     tests/V6.Tests/bin/Debug/net48/V6.Tests.dll -noshadow 2>&1 | tee "$log" || status=$?
-total=$(grep -oE 'Total: [0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
-failed=$(grep -oE 'Failed: [0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
-errors=$(grep -oE 'Errors: [0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
-skipped=$(grep -oE 'Skipped: [0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
+total=$(grep -oE 'Total: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
+failed=$(grep -oE 'Failed: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
+errors=$(grep -oE 'Errors: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
+skipped=$(grep -oE 'Skipped: +[0-9]+' "$log" | awk '{s+=$2} END {print s+0}')
 rm -f "$log"
 failed=$((failed + errors))
 echo "$((total - failed - skipped)) passed, $failed failed"
