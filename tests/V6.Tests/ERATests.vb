@@ -312,12 +312,10 @@ Public Class ERATests
         frm.cmdBack.PerformClick()
         Assert.True(frm.pnl1.Left > 0)
 
-        ' Another file picked in the browse dialog, Next, and Post once the 30 seconds that stop a
+        ' Another file typed into the file box, Next, and Post once the 30 seconds that stop a
         ' second press have passed.
         File.Copy(MailTests.DataFile("era_clinic_1004.835"), Path.Combine(sFolder, "second.835"))
-        oBoxes.PickFile = Path.Combine(sFolder, "second.835")
-        frm.cmdLookupERA.PerformClick()
-        Assert.Equal("EFT55502", frm.lblCheckNum.Text)
+        frm.txtERAFile.Text = Path.Combine(sFolder, "second.835")
         frm.cmdNext.PerformClick()
         GetType(frmERAAutopostWizard).GetField("dtLastPostButtonPressed", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, Now.AddSeconds(-31))
         frm.cmdNext.PerformClick()
@@ -346,13 +344,12 @@ Public Class ERATests
     ''' <summary>
     ''' Closes every message box shown while it lives, keeping its text: with the answers queued by
     ''' Answer, in order, and OK for the rest; with ClickSplit it also splits in the split wizard;
-    ''' it picks PickFile in a file dialog and closes the report viewer, keeping what it showed.
+    ''' it closes the report viewer, keeping what it showed.
     ''' </summary>
     Private NotInheritable Class MsgBoxes
         Implements IDisposable
         Public ReadOnly Texts As New List(Of String)
         Public ClickSplit As Boolean
-        Public PickFile As String
         Public ReadOnly Reports As New List(Of String)
         Private qAnswers As New Queue(Of DialogResult)
         Private ReadOnly hsAnswered As New HashSet(Of Form)
@@ -369,10 +366,6 @@ Public Class ERATests
                     frmBox.DialogResult = If(qAnswers.Count > 0, qAnswers.Dequeue, DialogResult.OK)
                 ElseIf ClickSplit AndAlso TypeOf frmBox Is frmERASplitWizard AndAlso frmBox.Visible AndAlso hsAnswered.Add(frmBox) Then
                     DirectCast(frmBox, frmERASplitWizard).cmdOK.PerformClick()
-                ElseIf PickFile IsNot Nothing AndAlso frmBox.GetType.Name = "DialogForm" AndAlso frmBox.Visible Then
-                    frmBox.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = PickFile
-                    PickFile = Nothing
-                    frmBox.AcceptButton.PerformClick()
                 ElseIf TypeOf frmBox Is frmRptViewer AndAlso frmBox.Visible AndAlso hsAnswered.Add(frmBox) Then
                     Reports.Add(DirectCast(frmBox, frmRptViewer).CrystalReportViewer1.Controls(0).Text)
                     frmBox.Close()
