@@ -403,21 +403,16 @@ Public Class MailScreenTests
 
     ''' <summary>
     ''' Check Mail for an FTP carrier (FA) beside a dial-up one (DM), against the local server that
-    ''' V6_TEST_FTP names ("host:ftpport:sftpport:user:password:folder", folder = the user's home
-    ''' as this machine sees it). A checked ready file of FA in frmStatus stays unsent.
+    ''' the test command starts (LocalServers). A checked ready file of FA in frmStatus stays unsent.
     ''' </summary>
     <Fact>
     Public Sub CheckMailFetchesAnFtpCarriersReportsWithoutSendingOrDialling()
-        Dim sServer As String = Environment.GetEnvironmentVariable("V6_TEST_FTP")
-        Assert.False(String.IsNullOrEmpty(sServer), "V6_TEST_FTP names no FTP server")
-        Dim a() As String = sServer.Split(":"c)
+        Dim a() As String = LocalServers.TestFtp()
         Dim sRemote As String = "v6mail" & Guid.NewGuid().ToString("N")
-        Dim sOut As String = Path.Combine(a(5), sRemote, "out")
-        Directory.CreateDirectory(sOut)
+        ' The server's user deletes there.
+        Dim sOut As String = LocalServers.ServerFolder(a, Path.Combine(sRemote, "out"))
         File.Copy(MailTests.DataFile("carrier_notice.txt"), Path.Combine(sOut, "carrier_notice.txt"))
         File.Copy(MailTests.DataFile("claim_status.277"), Path.Combine(sOut, "claim_status.277"))
-        ' The server's user deletes there.
-        Process.Start("chmod", "-R a+rwX " & Path.Combine(a(5), sRemote)).WaitForExit()
         V6Database.Query("DELETE FROM CARRIER_SETTINGS; DELETE FROM FTP_DOWNLOADS")
         V6Database.Query("INSERT INTO CARRIER_SETTINGS (CAR_ABBR, CAR_NAME, CONTRACTOR, X_METHOD, FTP_TYPE, FTP_ADDR, FTP_PORT, FTP_USER, FTP_PASS, FTP_UPPATH, ALL_PAYERS) VALUES ('FA', 'FTP Carrier', 'FTP Contractor', 0, 0, @H, @P, @U, @W, @UP, 0)",
                          "@H", a(0), "@P", a(1), "@U", a(3), "@W", a(4), "@UP", sRemote)
