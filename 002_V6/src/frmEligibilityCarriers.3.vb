@@ -33,9 +33,10 @@ Partial Public Class frmEligibilityCarriers
 
     ''' <summary>
     ''' Every cell starts as "" so the saving code can call ToString on it. An empty column 5 also
-    ''' marks the row as not yet saved.
+    ''' marks the row as not yet saved. Mono's grid never raises DefaultValuesNeeded; its
+    ''' UserAddedRow comes with the new row as the user enters it.
     ''' </summary>
-    Private Sub gridPayerIDs_DefaultValuesNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles gridPayerIDs.DefaultValuesNeeded
+    Private Sub gridPayerIDs_DefaultValuesNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles gridPayerIDs.DefaultValuesNeeded, gridPayerIDs.UserAddedRow
         With e.Row
             .Cells(0).Value = ""
             .Cells(1).Value = ""

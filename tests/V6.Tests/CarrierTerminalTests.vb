@@ -310,7 +310,7 @@ Public Class CarrierTerminalTests
     End Sub
 
     ''' <summary>As the user types into a cell: moves there (the message loop runs), edits, ends the edit.</summary>
-    Private Shared Sub TypeInto(ByVal g As DataGridView, ByVal iColumn As Integer, ByVal iRow As Integer, ByVal sText As String)
+    Friend Shared Sub TypeInto(ByVal g As DataGridView, ByVal iColumn As Integer, ByVal iRow As Integer, ByVal sText As String)
         g.CurrentCell = g(iColumn, iRow)
         Pump()
         Assert.True(g.BeginEdit(True))
@@ -318,7 +318,7 @@ Public Class CarrierTerminalTests
         Assert.True(g.EndEdit())
     End Sub
 
-    Private Shared Sub Pump()
+    Friend Shared Sub Pump()
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Do While sw.ElapsedMilliseconds < 200
             Application.DoEvents()

@@ -240,6 +240,40 @@ Public Class EligibilityTests
         Assert.Equal(-1, CInt(V6Database.Query("SELECT SENT_BATCH_ID FROM ELIGIBILITY_RESPONSES").Rows(0)(0)))
     End Sub
 
+    ''' <summary>
+    ''' Eligibility Setup as the main window's button opens it, carrier EL's payer IDs: a new row with
+    ''' only its ID and name typed, then one typed in full, are saved by the grid's timer as the user
+    ''' leaves each row.
+    ''' </summary>
+    <Fact>
+    Public Sub Setup_PayerIDsAddedInTheGridAreSaved()
+        V6Database.Query("DELETE FROM ELIGIBILITY_IDS")
+        Dim frmMainWindow As frmMain = MainWindowTests.ShowMainWindow()
+        Using msgBoxes As New Answerer
+            Try
+                GetType(frmMain).GetMethod("cmdEligibilitySetup_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frmMainWindow, {Nothing, EventArgs.Empty})
+                Dim frmSetup As frmEligibilityCarriers = V6.My.MyProject.Forms.frmEligibilityCarriers
+                frmSetup.tabCarrierOptions.SelectedTab = frmSetup.tabPayerIDs
+                Dim g As DataGridView = frmSetup.gridPayerIDs
+                CarrierTerminalTests.TypeInto(g, 0, 0, "55501")
+                CarrierTerminalTests.TypeInto(g, 1, 0, "FIRST PAYER")
+                CarrierTerminalTests.TypeInto(g, 0, 1, "55502")
+                CarrierTerminalTests.TypeInto(g, 1, 1, "SECOND PAYER")
+                CarrierTerminalTests.TypeInto(g, 2, 1, "TX")
+                CarrierTerminalTests.TypeInto(g, 3, 1, "Y")
+                CarrierTerminalTests.TypeInto(g, 4, 1, "NOTE")
+                g.CurrentCell = g(0, 0)
+                CarrierTerminalTests.Pump()
+                frmSetup.Close()
+            Finally
+                frmMainWindow.Dispose()
+            End Try
+            Dim tbl As DataTable = V6Database.Query("SELECT PAYER_ID, CARABBR, CARRIER_NA, STATE, ENROLLMENT, NOTES FROM ELIGIBILITY_IDS ORDER BY PAYER_ID")
+            Assert.Equal({"55501|EL|FIRST PAYER|||", "55502|EL|SECOND PAYER|TX|Y|NOTE"}, tbl.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray)
+            Assert.Empty(msgBoxes.Texts)
+        End Using
+    End Sub
+
     ''' <summary>Answers every message box with OK and keeps its text.</summary>
     Private NotInheritable Class Answerer
         Implements IDisposable
