@@ -232,8 +232,9 @@ Public Class frmFTP
             rPathRow("DELETE_FILE") = 0
             tblPaths.Rows.Add(rPathRow)
         End If
+        ' Each download path is read from the login folder, as the SFTP branch lists it.
+        Dim strHome As String = If(sftpClient Is Nothing, ftpClient.GetCurrentDirectory(), "")
         For Each rPath As DataRow In tblPaths.Rows
-            Dim strHome As String = ""
             Dim strPattern As String = rPath("REMOTE_PATTERN").ToString
             Dim astrNames As New List(Of String)
             If strPattern = "" Then strPattern = "*"
@@ -242,6 +243,7 @@ Public Class frmFTP
                     If Not item.IsDirectory Then astrNames.Add(item.Name)
                 Next
             Else
+                ftpClient.ChangeDirectory(strHome)
                 ftpClient.ChangeDirectory(If(rPath("REMOTE_PATH").ToString = "", ".", rPath("REMOTE_PATH").ToString))
                 For Each item As FtpItem In ftpClient.GetList()
                     If Not item.IsDirectory Then astrNames.Add(item.Name)

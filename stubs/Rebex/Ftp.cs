@@ -88,6 +88,8 @@ namespace Rebex.Net
 
         public void ChangeDirectory(string remotePath) { Client.SetWorkingDirectory(remotePath); }
 
+        public string GetCurrentDirectory() { return Client.GetWorkingDirectory(); }
+
         public void GetFile(string remotePath, string localPath)
         {
             if (Client.DownloadFile(localPath, remotePath, FtpLocalExists.Overwrite) != FtpStatus.Success)

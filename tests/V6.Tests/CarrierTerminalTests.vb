@@ -33,7 +33,7 @@ Public Class CarrierTerminalTests
 
     Public Sub New(ByVal fixture As V6Database)
         cnSQL.ChangeDatabase(gloV6DBName)
-        For Each sTable As String In {"CARRIER_SETTINGS", "FUTURE_PASSWORDS", "ClaimFiles", "OUTBOX", "HISTORY", "MAIL"}
+        For Each sTable As String In {"CARRIER_SETTINGS", "FUTURE_PASSWORDS", "ClaimFiles", "OUTBOX", "HISTORY", "MAIL", "FTP_DOWNLOADS"}
             V6Database.Query("DELETE FROM " & sTable)
         Next
         gloProgramMode = " L  "
@@ -263,7 +263,8 @@ Public Class CarrierTerminalTests
 
     ''' <summary>
     ''' FTP send and receive (frmFTP, frmMain's FTP button) against the local servers that the
-    ''' test command starts (LocalServers), by FTP and by SFTP.
+    ''' test command starts (LocalServers), by FTP and by SFTP, from two download paths typed
+    ''' relative to the login folder.
     ''' </summary>
     <Fact>
     Public Sub FTP_SendsTheBatchAndReceivesTheReports()
@@ -272,13 +273,17 @@ Public Class CarrierTerminalTests
             Dim sHome As String = Path.Combine(a(5), "v6test" & sType)
             Directory.CreateDirectory(Path.Combine(sHome, "out"))
             Directory.CreateDirectory(Path.Combine(sHome, "in"))
+            Directory.CreateDirectory(Path.Combine(sHome, "reports"))
             File.WriteAllText(Path.Combine(sHome, "out", "ack" & sType & ".txt"), "Claims acknowledgment report" & vbCrLf)
+            File.WriteAllText(Path.Combine(sHome, "reports", "era" & sType & ".txt"), "Remittance" & vbCrLf)
             ' The server's user writes there.
             Process.Start("chmod", "-R a+rwX " & sHome).WaitForExit()
             V6Database.Query("DELETE FROM CARRIER_SETTINGS; DELETE FROM ClaimFiles; DELETE FROM OUTBOX")
             ReadyClaimFile()
             V6Database.Query("UPDATE CARRIER_SETTINGS SET X_METHOD=0, FTP_TYPE=@T, FTP_ADDR=@H, FTP_PORT=@P, FTP_USER=@U, FTP_PASS=@W, FTP_UPPATH=@UP, FTP_DOWNPATH=@DOWN",
                              "@T", CInt(sType), "@H", a(0), "@P", If(sType = "0", a(1), a(2)), "@U", a(3), "@W", a(4), "@UP", "v6test" & sType & "/in", "@DOWN", "v6test" & sType & "/out")
+            V6Database.Query("DELETE FROM FTP_DOWNLOADS; INSERT INTO FTP_DOWNLOADS (CARRIER, SEQUENCE, REMOTE_PATH, REMOTE_PATTERN, DELETE_FILE) VALUES ('BC', 1, @OUT, '', 0); INSERT INTO FTP_DOWNLOADS (CARRIER, SEQUENCE, REMOTE_PATH, REMOTE_PATTERN, DELETE_FILE) VALUES ('BC', 2, @REPORTS, '', 0)",
+                             "@OUT", "v6test" & sType & "/out", "@REPORTS", "v6test" & sType & "/reports")
             gloXmitMode = ""
             V6.My.MyProject.Forms.frmFTP.Show()
             V6.My.MyProject.Forms.frmFTP.cmdStart.PerformClick()
@@ -288,6 +293,7 @@ Public Class CarrierTerminalTests
             Assert.Equal("ISA*00*CLAIMS~", File.ReadAllText(Path.Combine(sHome, "in", "C77.837")))
             Assert.Equal(0, V6Database.Query("SELECT * FROM OUTBOX").Rows.Count)
             Assert.True(File.Exists(Path.Combine(sDownloads, "ack" & sType & ".txt")))
+            Assert.True(File.Exists(Path.Combine(sDownloads, "era" & sType & ".txt")))
             Directory.Delete(sHome, True)
         Next
     End Sub
