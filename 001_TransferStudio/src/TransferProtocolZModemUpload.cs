@@ -384,7 +384,9 @@ namespace TransferStudio
 				{
 					case ZModemHeaderType.ZRINIT:
 						// Patch for GT Terminal...sends double ZRINIT if user timer got hop-ed, then
-						// follows through
+						// follows through. The XON that ends a hex header is passed over first.
+						while ((PeekByte() & 0x7F) == ZModemHeader.XON)
+							ReadRaw();
 						if (PeekByte() == '*')
 							continue;
 						

@@ -4,6 +4,8 @@ using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Sockets;
+using System.Text;
+using System.Text.RegularExpressions;
 using System.Threading;
 using System.Threading.Tasks;
 using CommStudio.Connections;
@@ -69,8 +71,17 @@ namespace TransferStudio.Tests
             });
             Assert.Equal(data, File.ReadAllBytes(Path.Combine(local, "report.txt")));
 
-            FarSide("rz -q -y", remote, (conn, transfer) => transfer.Upload(new MemoryStream(data), "claims.837"));
+            string log = Path.Combine(local, "line.log");
+            FarSide("rz -q -y", remote, (conn, transfer) =>
+            {
+                conn.BeginLog(log);
+                transfer.Upload(new MemoryStream(data), "claims.837");
+                conn.EndLog();
+            });
             Assert.Equal(data, File.ReadAllBytes(Path.Combine(remote, "claims.837")));
+            // rz's ZRINIT comes twice (at its start and for the ZRQINIT) and gets one ZFILE: a second
+            // sets off a second round of answers that outlasts the session.
+            Assert.Single(Regex.Matches(File.ReadAllText(log, Encoding.GetEncoding(28591)), "\\*\u0018C\u0004"));
         }
 
         /// <summary>Line noise and no block: the receiver gives up with "Too many errors." (no files waiting).</summary>
