@@ -247,7 +247,7 @@ Public Class EligibilityTests
     ''' </summary>
     <Fact>
     Public Sub Setup_PayerIDsAddedInTheGridAreSaved()
-        V6Database.Query("DELETE FROM ELIGIBILITY_IDS")
+        V6Database.Query("DELETE FROM ELIGIBILITY_IDS WHERE PAYER_ID LIKE '555%'")
         Dim frmMainWindow As frmMain = MainWindowTests.ShowMainWindow()
         Using msgBoxes As New Answerer
             Try
@@ -255,23 +255,26 @@ Public Class EligibilityTests
                 Dim frmSetup As frmEligibilityCarriers = V6.My.MyProject.Forms.frmEligibilityCarriers
                 frmSetup.tabCarrierOptions.SelectedTab = frmSetup.tabPayerIDs
                 Dim g As DataGridView = frmSetup.gridPayerIDs
-                CarrierTerminalTests.TypeInto(g, 0, 0, "55501")
-                CarrierTerminalTests.TypeInto(g, 1, 0, "FIRST PAYER")
-                CarrierTerminalTests.TypeInto(g, 0, 1, "55502")
-                CarrierTerminalTests.TypeInto(g, 1, 1, "SECOND PAYER")
-                CarrierTerminalTests.TypeInto(g, 2, 1, "TX")
-                CarrierTerminalTests.TypeInto(g, 3, 1, "Y")
-                CarrierTerminalTests.TypeInto(g, 4, 1, "NOTE")
+                ' The sample payer IDs come first; the new rows go below them.
+                Dim iRow As Integer = g.NewRowIndex
+                CarrierTerminalTests.TypeInto(g, 0, iRow, "55501")
+                CarrierTerminalTests.TypeInto(g, 1, iRow, "FIRST PAYER")
+                CarrierTerminalTests.TypeInto(g, 0, iRow + 1, "55502")
+                CarrierTerminalTests.TypeInto(g, 1, iRow + 1, "SECOND PAYER")
+                CarrierTerminalTests.TypeInto(g, 2, iRow + 1, "TX")
+                CarrierTerminalTests.TypeInto(g, 3, iRow + 1, "Y")
+                CarrierTerminalTests.TypeInto(g, 4, iRow + 1, "NOTE")
                 g.CurrentCell = g(0, 0)
                 CarrierTerminalTests.Pump()
                 frmSetup.Close()
             Finally
                 frmMainWindow.Dispose()
             End Try
-            Dim tbl As DataTable = V6Database.Query("SELECT PAYER_ID, CARABBR, CARRIER_NA, STATE, ENROLLMENT, NOTES FROM ELIGIBILITY_IDS ORDER BY PAYER_ID")
+            Dim tbl As DataTable = V6Database.Query("SELECT PAYER_ID, CARABBR, CARRIER_NA, STATE, ENROLLMENT, NOTES FROM ELIGIBILITY_IDS WHERE PAYER_ID LIKE '555%' ORDER BY PAYER_ID")
             Assert.Equal({"55501|EL|FIRST PAYER|||", "55502|EL|SECOND PAYER|TX|Y|NOTE"}, tbl.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)).ToArray)
             Assert.Empty(msgBoxes.Texts)
         End Using
+        V6Database.Query("DELETE FROM ELIGIBILITY_IDS WHERE PAYER_ID LIKE '555%'")
     End Sub
 
     ''' <summary>Answers every message box with OK and keeps its text.</summary>
