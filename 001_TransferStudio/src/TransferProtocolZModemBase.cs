@@ -710,8 +710,8 @@ namespace TransferStudio
                             break;
                     }
                 }
-                // A failed header parse does not use up garbageCount, so the loop keeps trying
-                // formats until a header comes back or junk bytes run out.
+                // A failed header parse returns null so a resend can be asked for; only junk
+                // format bytes use up garbageCount.
                 while (garbageCount > 0)
                 {
                     ZModemHeader header = null;
@@ -730,12 +730,13 @@ namespace TransferStudio
                             break;
                         default:
                             garbageCount--;
-                            break;
+                            continue;
                     }
                     if (header != null)
                     {
                         return header;
                     }
+                    return null;
                 }
                 throw new TransferException("Garbage count exceeded.");
             }

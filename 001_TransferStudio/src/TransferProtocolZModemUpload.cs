@@ -348,6 +348,7 @@ namespace TransferStudio
 		private FileAction SendFileHeader(TransferFileInfo remoteFileInfo)
 		{
 			bool sendHeader = true;
+			int errors = 0;
 			
 			while (true)
 			{
@@ -375,8 +376,14 @@ namespace TransferStudio
 			
 				ZModemHeader headerIn = ReadHeader();
 
+				// A reply lost or spoilt on the line gets the file header again.
 				if (headerIn == null)
-					return FileAction.FatalError;
+				{
+					if (errors++ > 10)
+						return FileAction.FatalError;
+					sendHeader = true;
+					continue;
+				}
 		
 				// Determine actions
 				//

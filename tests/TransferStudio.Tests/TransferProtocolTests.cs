@@ -107,10 +107,67 @@ namespace TransferStudio.Tests
         [Fact]
         public void Zmodem_NoValidAnswer_GivesUp()
         {
-            byte[] badHeader = System.Text.Encoding.ASCII.GetBytes("**\x18B0100000000ffff\r\n");
+            byte[] badHeader = System.Text.Encoding.ASCII.GetBytes("**\u0018B0100000000ffff\r\n");
             TransferException ex = Raw(TransferProtocol.Zmodem, far => { while (true) { far.Write(badHeader, 0, badHeader.Length); Thread.Sleep(5); } },
                 transfer => Assert.ThrowsAny<TransferException>(() => transfer.Upload(new MemoryStream(data), "claims.837")));
-            Assert.Contains("Garbage count exceeded", ex.Message);
+            Assert.Contains("Error count exceeded", ex.Message);
+        }
+
+        /// <summary>
+        /// Headers spoilt by line noise (wrong CRC) are asked for again at once: the receiver
+        /// repeats its ZRINIT instead of reading on until its 8 s read time-out, and the sender
+        /// repeats its ZFILE instead of giving the file up.
+        /// </summary>
+        [Fact]
+        public void Zmodem_HeaderCrcError_AsksAgain()
+        {
+            long asksAgainAfter = -1;
+            Raw<object>(TransferProtocol.Zmodem, far =>
+            {
+                StringBuilder line = new StringBuilder();
+                AwaitOnLine(far, line, "\u0018B01", 1);
+                SendOnLine(far, "**\u0018B04000000008907\r\n");
+                Stopwatch wait = Stopwatch.StartNew();
+                AwaitOnLine(far, line, "\u0018B01", 2);
+                asksAgainAfter = wait.ElapsedMilliseconds;
+                SendOnLine(far, "**\u0018B0800000000022d\r\nOO");
+            }, transfer => Assert.Throws<TransferTooFewFilesException>(() => transfer.Download(new MemoryStream())));
+            Assert.InRange(asksAgainAfter, 0, 4000);
+
+            Raw<object>(TransferProtocol.Zmodem, far =>
+            {
+                StringBuilder line = new StringBuilder();
+                AwaitOnLine(far, line, "\u0018B00", 1);
+                SendOnLine(far, "**\u0018B0100000000aa51\r\n");
+                AwaitOnLine(far, line, "\u0018A\u0004", 1);
+                SendOnLine(far, "**\u0018B0900000000a87d\r\n");
+                AwaitOnLine(far, line, "\u0018A\u0004", 2);
+                SendOnLine(far, "**\u0018B05000000002357\r\n");
+                AwaitOnLine(far, line, "\u0018A\u0008", 1);
+                SendOnLine(far, "**\u0018B0800000000022d\r\n");
+            }, transfer =>
+            {
+                transfer.Upload(new MemoryStream(data), "claims.837");
+                return null;
+            });
+        }
+
+        /// <summary>Reads the line until pattern has come count times.</summary>
+        private static void AwaitOnLine(NetworkStream far, StringBuilder line, string pattern, int count)
+        {
+            while (Regex.Matches(line.ToString(), pattern).Count < count)
+            {
+                int b = far.ReadByte();
+                if (b < 0)
+                    throw new EndOfStreamException();
+                line.Append((char)b);
+            }
+        }
+
+        private static void SendOnLine(NetworkStream far, string text)
+        {
+            byte[] bytes = Encoding.ASCII.GetBytes(text);
+            far.Write(bytes, 0, bytes.Length);
         }
 
         private static string NewFolder()
