@@ -83,6 +83,15 @@ namespace TransferStudio
 		{
 			if (disposing)
 			{
+				if (transfer != null)
+				{
+					transfer.BeginSession -= this.beginSessionEventHandler;
+					transfer.BeginFile -= this.beginFileEventHandler;
+					transfer.EndFile -= this.endFileEventHandler;
+					transfer.EndSession -= this.endSessionEventHandler;
+					transfer.PositionChanged -= this.positionChangedEventHandler;
+					transfer = null;
+				}
 				if (components != null)
 				{
 					components.Dispose();
