@@ -195,7 +195,7 @@ namespace TransferStudio
             {
                 // CAN is also ZDLE, so it must always be escaped or the receiver would take it as
                 // an escape lead-in.
-                case 0x18:
+                case ZDLE:
                     Write(ZDLE);
                     b ^= 0x40;
                     Write(b);
@@ -374,10 +374,10 @@ namespace TransferStudio
         {
             short crc = newCrc16.Crc(header.Bytes, 0, header.Bytes.Length);
 
-            Write(new byte[] { 0x2a, 0x2a, 0x18, 0x42 });
+            Write(new byte[] { ZPAD, ZPAD, ZDLE, ZHEX });
             WriteHex(header.Bytes);
             WriteHex(crc);
-            Write(0x0D);
+            Write(CR);
             Write(ESCAPEDLF);
             if ((header.Type != ZModemHeaderType.ZFIN) && (header.Type != ZModemHeaderType.ZACK))
             {
@@ -468,16 +468,16 @@ namespace TransferStudio
                     case 0x11:
                     case 0x91:
                         continue;
-                    case 0x18:                  
+                    case CAN:                  
                         // Check for a second CAN
                         WaitForInput(1);
-                        if (PeekByte() != 0x18)
+                        if (PeekByte() != CAN)
                         {
-                            return 0x18;
+                            return CAN;
                         }
                         ReadRaw();
                         WaitForInput(1);
-                        if (PeekByte() != 0x18)
+                        if (PeekByte() != CAN)
                         {
                             continue;
                         }
@@ -590,7 +590,7 @@ namespace TransferStudio
                     case 0x11:
                     case 0x13:
                         continue;
-                    case 0x18:
+                    case CAN:
                         // ZDLEのとき
                         return GOTCAN;
                     case ZCRCE:
@@ -695,7 +695,7 @@ namespace TransferStudio
                             // Only peeks, so a ZPAD not followed by ZDLE leaves the next byte to
                             // be looked at again on the next pass.
                             WaitForInput(1);
-                            if (PeekByte() != 0x18)
+                            if (PeekByte() != ZDLE)
                             {
                                 break;
                             }
