@@ -1,12 +1,12 @@
 -- Sample practice-management data for the SQL Server stand-in. The practice-management program's
 -- databases are a host's data, not the program's: this script makes a small stand-in for them, with
--- only the tables and columns the V6 code reads or writes (gaps/sql_globals.md A2), and a few rows
--- of made-up sample data. Batches are separated by GO lines.
+-- only the tables and columns the V6 code reads or writes, and a few rows of made-up sample data.
+-- Batches are separated by GO lines.
 -- Databases: PracticeList (the practice list "Practice List" and [Practice Lst Setting]) and two
 -- practice databases, SampleClinic and SampleOrtho, named by the list's [Database Name] column.
 -- Note: the code reads the practice list from gloPracticeListDBName & ".[dbo].[<gloPracticeListTableName>]",
--- and nothing assigns gloPracticeListDBName (it stays "", so the name resolves in the current
--- database). "PracticeList" is this sample's name for that database; the table name follows the
+-- and gloPracticeListDBName is the first database on the server that holds that table
+-- (modMain.GetRegisteredNameAndVersion). "PracticeList" is this sample's name for it; the table name follows the
 -- login string's 4th field, default "Practice List" (frmMain.vb:118-124).
 -- [Practice Lst Setting] is left empty: it holds evaluation dates, and no trial is made here.
 CREATE DATABASE [PracticeList]
