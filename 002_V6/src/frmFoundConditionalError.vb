@@ -1,5 +1,5 @@
 ''' <summary>
-''' The error dialog of frmFoundError, shown by ErrorFound (modClaims.4) for a conditional edit.
+''' The error dialog of frmFoundError, shown by ErrorFound (modClaims.ErrorFound.vb) for a conditional edit.
 ''' </summary>
 Public Class frmFoundConditionalError
     Inherits frmFoundError

@@ -1,7 +1,7 @@
 Public Class frmFoundError
 
     ''' <summary>
-    ''' Shows the error ErrorFound (modClaims.4) put in strErrorFoundArray: 0 name, 1 provider, 2
+    ''' Shows the error ErrorFound (modClaims.ErrorFound.vb) put in strErrorFoundArray: 0 name, 1 provider, 2
     ''' error text, 3 chart, 4 field label, 5 current value, 6 claim number. The answer goes back in
     ''' gloErrorResponse: "{Stop}", "{Ignore}", "{ExcludeDetail}", "{Exclude}" or the corrected
     ''' value. It starts as "{Stop}", so closing the window cannot pass an earlier answer on.

@@ -64,7 +64,7 @@ Public Class SchemaTests
 
     <Fact>
     Public Sub VersionProbes_FindEveryLevelTheyProbe()
-        ' frmMain.2.vb:446, run where neither mark gives the version: the schema answers every
+        ' frmMain.MenusAndButtons.vb:446, run where neither mark gives the version: the schema answers every
         ' probe, up to 12 (the probes stop there), and the level is written to PROGRAM_SETTINGS.
         Using frm As New frmMain
             Assert.Equal(12, frm.determineDatabaseVersion())
@@ -75,14 +75,14 @@ Public Class SchemaTests
 
     <Fact>
     Public Sub Preload_GivesTheReferenceRowsTheChecksRead()
-        ' modClaims.2.vb:56 walks the segment definitions in SEGINDEX order from its key rows.
+        ' modClaims.DBTMerge.vb:56 walks the segment definitions in SEGINDEX order from its key rows.
         Dim tblSegs As DataTable = V6Database.Query("SELECT * FROM " & gloV6DBName & ".DBO.SEGMENTS_5010P ORDER BY SEGINDEX")
         Dim lstIndexes As List(Of Integer) = tblSegs.Rows.Cast(Of DataRow).Select(Function(r) CInt(r.Item(1))).ToList()
         For Each iKey As Integer In New Integer() {10, 400, 700, 900, 1200, 2400, 2700, 4600, 4800, 5500, 16100}
             Assert.Contains(iKey, lstIndexes)
         Next
         Assert.Equal("ISA", tblSegs.Rows(0).Item(5).ToString)
-        ' modClaims.2.vb:141: the default carrier row for payer IDs not listed.
+        ' modClaims.DBTMerge.vb:141: the default carrier row for payer IDs not listed.
         Assert.Equal("AV", V6Database.Query("SELECT CARABBR FROM PAYER_IDS WHERE PAYER_ID=@ID", "@ID", "Unmatched").Rows(0)(0).ToString)
         ' frmMail.vb:105: status colours are .NET colour names.
         For Each r As DataRow In V6Database.Query("SELECT * FROM MAIL_STATUS_CODES").Rows
@@ -92,7 +92,7 @@ Public Class SchemaTests
 
     <Fact>
     Public Sub PracticeList_GivesThePracticesWhoseDatabasesExist()
-        ' frmERAAutopostWizard.2.vb:120, with the sample practice list's database.
+        ' frmERAAutopostWizard.LoadAndLookup.vb:120, with the sample practice list's database.
         Dim tbl As DataTable = V6Database.Query("Select * from " & V6Database.PracticeListDBName & ".[dbo].[" & gloPracticeListTableName & "] WHERE Convert(nvarchar(250), [Database Name]) IN (SELECT NAME FROM master.dbo.sysdatabases) ORDER BY [PRACTICE NAME]")
         Assert.Equal(New String() {"SampleClinic", "SampleOrtho"}, tbl.Rows.Cast(Of DataRow).Select(Function(r) r("Database Name").ToString).ToArray())
         Assert.Equal(2, V6Database.Query("SELECT * FROM [SampleClinic].dbo.Patient").Rows.Count)
@@ -100,7 +100,7 @@ Public Class SchemaTests
 
     <Fact>
     Public Sub BackupFiles_RunDateComesFromTheColumnDefault()
-        ' frmBackup.6.vb:487 inserts without Backup_Run and later filters on it.
+        ' frmBackup.RunBackup.vb:487 inserts without Backup_Run and later filters on it.
         Using cmd As New SqlCommand("INSERT INTO [Backup_Files] ([Backup_UID],[Backup_RunID],[Backup_File_Name]) VALUES (@UID,@RunID,@File)", cnSQL)
             cmd.Parameters.AddWithValue("@UID", 901)
             cmd.Parameters.AddWithValue("@RunID", 1)
