@@ -506,7 +506,7 @@ Partial Public Class frmEligibility
         Next
         LoadPending()
         ' An automatic run moves its job on to the next scheduled time.
-        If sMethod = "A" AndAlso IsNumeric(lblJobID.Text) Then UpdateAgentLog123(CInt(lblJobID.Text))
+        If sMethod = "A" AndAlso IsNumeric(lblJobID.Text) Then UpdateAgentJobRun(CInt(lblJobID.Text))
     End Sub
 
     ''' <summary>

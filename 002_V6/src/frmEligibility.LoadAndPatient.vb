@@ -187,7 +187,7 @@ Partial Public Class frmEligibility
 
     End Sub
 
-    Private Sub UpdateAgentLog123(iUID As Integer)
+    Private Sub UpdateAgentJobRun(iUID As Integer)
         'This uses Atlas only date and time must be tweaked to create the next run
         Dim dtNextRun As Date
         Dim iFrequency As Integer = -1
