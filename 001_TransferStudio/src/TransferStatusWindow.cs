@@ -8,7 +8,7 @@ namespace TransferStudio
 {
 	/// <summary>
 	/// Shows the progress and the result of one transfer session. It subscribes to the transfer's
-	/// events on construction and drops the transfer when the session ends.
+	/// events on construction and drops the transfer when the session ends or the window is disposed.
 	/// </summary>
 	internal class TransferStatusWindow : Form
 	{
@@ -42,7 +42,7 @@ namespace TransferStudio
 		private DateTime fileStart;
 		private string lastFileTransferred;
 		/// <summary>
-		/// Kept in fields so EndSession can unsubscribe exactly these instances.
+		/// Kept in fields so EndSession and Dispose can unsubscribe exactly these instances.
 		/// </summary>
 		private EventHandler beginSessionEventHandler;
 		private EventHandler beginFileEventHandler;
