@@ -57,6 +57,9 @@ Partial Public Class frmBackup
         Else
             strSQLSERVER = cnSQL.DataSource.ToString.ToUpper
         End If
+        ' A port after a comma is dropped, and a local alias stands for this machine.
+        If strSQLSERVER.Contains(",") Then strSQLSERVER = strSQLSERVER.Substring(0, strSQLSERVER.IndexOf(","))
+        If strSQLSERVER = "." Or strSQLSERVER = "(LOCAL)" Or strSQLSERVER = "LOCALHOST" Or strSQLSERVER = "127.0.0.1" Then strSQLSERVER = My.Computer.Name.ToString.ToUpper
         ' Both sides are uppercased because machine names compare case-insensitively. When SQL
         ' Server runs on this machine, the local full path is also reachable as the remote folder,
         ' so the two fields are kept identical.
@@ -213,6 +216,7 @@ Partial Public Class frmBackup
             ' credentials in the listbox trail.
             mysftp.Login(txtFTPUser.Text, txtFTPPassword.Text)
         Catch ex As Exception
+            mysftp.Dispose()
             MsgBox(ex.Message)
             Return False
         End Try
@@ -273,6 +277,7 @@ Partial Public Class frmBackup
             ' test.
             rebexft.Login(txtFTPUser.Text, txtFTPPassword.Text)
         Catch ex As Exception
+            rebexft.Dispose()
             MsgBox(ex.Message)
             Return False
         End Try
@@ -708,6 +713,7 @@ Partial Public Class frmBackup
             smail.Connect(txtNotifyOutboundServer.Text, Convert.ToInt16(txtNotifyOutboundPort.Text))
             smail.Login(txtNotifyUserName.Text, txtNotifyPassword.Text)
         Catch ex As Exception
+            smail.Dispose()
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Error Logging into smtp mail server")
             Return
         End Try
@@ -740,6 +746,8 @@ Partial Public Class frmBackup
 
         Catch ex As Exception
             MsgBox("Error sending message" & vbCrLf & ex.Message)
+        Finally
+            smail.Dispose()
         End Try
 
     End Sub
