@@ -383,20 +383,20 @@ Partial Public Class frmBackup
                         If txtMonthlyWeeks.Text.Contains("Third") Then DirectCast(newTrigger, MonthlyDOWTrigger).WeeksOfMonth += WhichWeek.ThirdWeek
                         If txtMonthlyWeeks.Text.Contains("Fourth") Then DirectCast(newTrigger, MonthlyDOWTrigger).WeeksOfMonth += WhichWeek.FourthWeek
                     End If
+                End If
 
-                    'Days of Week
-                    If txtMonthlyWeekdays.Text <> "" Then
-                        If txtMonthlyWeekdays.Text.Contains("All Days") Then
-                            DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek = DaysOfTheWeek.AllDays
-                        Else
-                            DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek = If(txtMonthlyWeekdays.Text.Contains("Sunday"), DaysOfTheWeek.Sunday, CType(0, DaysOfTheWeek))
-                            If txtMonthlyWeekdays.Text.Contains("Monday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Monday
-                            If txtMonthlyWeekdays.Text.Contains("Tuesday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Tuesday
-                            If txtMonthlyWeekdays.Text.Contains("Wednesday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Wednesday
-                            If txtMonthlyWeekdays.Text.Contains("Thursday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Thursday
-                            If txtMonthlyWeekdays.Text.Contains("Friday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Friday
-                            If txtMonthlyWeekdays.Text.Contains("Saturday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Saturday
-                        End If
+                'Days of Week
+                If txtMonthlyWeekdays.Text <> "" Then
+                    If txtMonthlyWeekdays.Text.Contains("All Days") Then
+                        DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek = DaysOfTheWeek.AllDays
+                    Else
+                        DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek = If(txtMonthlyWeekdays.Text.Contains("Sunday"), DaysOfTheWeek.Sunday, CType(0, DaysOfTheWeek))
+                        If txtMonthlyWeekdays.Text.Contains("Monday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Monday
+                        If txtMonthlyWeekdays.Text.Contains("Tuesday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Tuesday
+                        If txtMonthlyWeekdays.Text.Contains("Wednesday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Wednesday
+                        If txtMonthlyWeekdays.Text.Contains("Thursday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Thursday
+                        If txtMonthlyWeekdays.Text.Contains("Friday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Friday
+                        If txtMonthlyWeekdays.Text.Contains("Saturday") Then DirectCast(newTrigger, MonthlyDOWTrigger).DaysOfWeek += DaysOfTheWeek.Saturday
                     End If
                 End If
                 newTask.Triggers.Add(newTrigger)
