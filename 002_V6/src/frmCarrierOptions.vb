@@ -176,17 +176,19 @@ Partial Public Class frmCarrierOptions
             sqlUpdate.CommandText = strSQL
             sqlUpdate.Connection = cnSQL
             Try
-                ' A failure only shows the message. The grid updates below still run afterwards.
+                ' A failure shows the message and leaves the grid as it is.
                 sqlUpdate.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox(ex.Message)
+                iRowEdited = -1
+                Exit Sub
             End Try
 
         End Using
 
-        ' After a save with a name present, column 5 takes the current ID, so the next edit of
-        ' this row compares against it.
-        If gridPayerIDs.Item(1, iRowEdited).Value Is Nothing Then
+        ' After a save with a name and an ID present, column 5 takes the current ID, so the next
+        ' edit of this row compares against it.
+        If gridPayerIDs.Item(1, iRowEdited).Value Is Nothing OrElse gridPayerIDs.Item(0, iRowEdited).Value Is Nothing Then
         Else
             'blank row
             gridPayerIDs.Item(5, iRowEdited).Value = gridPayerIDs.Item(0, iRowEdited).Value.ToString
