@@ -85,9 +85,12 @@ Partial Public Class frmERAAutopostWizard
                 End Using
             End If
 
-            ' A blank character at conEZPostMode lists no practices and leaves both arrays as they
-            ' were. "S" reads ERA_PRACTICES. Any other character reads the practice list table,
-            ' keeping only databases that exist on the server, sorted by practice name.
+            ' A blank character at conEZPostMode lists no practices and leaves both arrays holding
+            ' only the empty spare slot. "S" reads ERA_PRACTICES. Any other character reads the
+            ' practice list table, keeping only databases that exist on the server, sorted by
+            ' practice name.
+            ReDim iPracticeUIDs(0)
+            ReDim sPracticeDBNames(0)
             If gloProgramMode.Substring(conEZPostMode, 1).ToUpper <> " " Then
                 If gloProgramMode.Substring(conEZPostMode, 1).ToUpper = "S" Then
                     Using cmdListPractices As New SqlCommand("Select * from [" & gloV6DBName & "].[dbo].[ERA_PRACTICES]",
@@ -221,7 +224,7 @@ Partial Public Class frmERAAutopostWizard
         End While 'end of reload loop
         ' The secondary rules must be exactly four characters. Anything else, including a null
         ' column read as "", falls back to "YYYY".
-        If strSecondaryRules.Length <> 4 Then
+        If Len(strSecondaryRules) <> 4 Then
             strSecondaryRules = "YYYY"
         End If
         ' Layout 1 puts the practice choice first and the file choice second. Any other value
@@ -447,7 +450,7 @@ Partial Public Class frmERAAutopostWizard
                 End If
             End If
         End With
-        cdlOpen.ShowDialog()
+        If cdlOpen.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
         ' Dir returns "" for a file that isn't there, so processing goes on only when a name is
         ' set and the file is found.
         If (cdlOpen.FileName = "") = False And (Dir(cdlOpen.FileName) = "") = False Then
@@ -492,7 +495,7 @@ Partial Public Class frmERAAutopostWizard
                         rdrCheckDefaultPractices.Read()
                         ' i indexes cboPractices directly, because both lists were filled
                         ' together.
-                        For i = 0 To UBound(sPracticeDBNames)
+                        For i = 0 To UBound(sPracticeDBNames) - 1
                             If sPracticeDBNames(i) = rdrCheckDefaultPractices("LYTECDBNAME").ToString Then
                                 iPracticeIndex = i
                                 Exit For
@@ -514,7 +517,7 @@ Partial Public Class frmERAAutopostWizard
                     Using rdrCheckDefaultPractices As SqlDataReader = cmdCheckDefaultPractices.ExecuteReader
                         If rdrCheckDefaultPractices.HasRows = True Then
                             rdrCheckDefaultPractices.Read()
-                            For i = 0 To UBound(sPracticeDBNames)
+                            For i = 0 To UBound(sPracticeDBNames) - 1
                                 If sPracticeDBNames(i) = rdrCheckDefaultPractices("LYTECDBNAME").ToString Then
                                     iPracticeIndex = i
                                     Exit For

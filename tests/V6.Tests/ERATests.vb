@@ -258,6 +258,15 @@ Public Class ERATests
     End Sub
 
     <Fact>
+    Public Sub Open_ADefaultPracticeWithNoDatabaseNamePicksNone()
+        V6Database.Query("INSERT INTO ERA_DEFAULT_PRACTICES (NPI, ADDRESS, LYTECDBNAME) VALUES ('1234567893', @ADDRESS, '')", "@ADDRESS", "100 MAIN ST" & vbNewLine & "SPRINGFIELD, TX 75001")
+        Dim frm As frmERAAutopostWizard = OpenFromMail("era_sample.835")
+        Assert.Equal(-1, frm.cboPractices.SelectedIndex)
+        Assert.Equal("EFT55501", frm.lblCheckNum.Text)
+        Assert.Empty(oBoxes.Texts)
+    End Sub
+
+    <Fact>
     Public Sub Next_WithoutAPracticeStaysOnTheFirstStep()
         Dim frm As frmERAAutopostWizard = OpenFromMail("era_sample.835")
         Assert.Equal(-1, frm.cboPractices.SelectedIndex)
