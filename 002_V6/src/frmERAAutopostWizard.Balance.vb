@@ -106,7 +106,7 @@ Partial Public Class frmERAAutopostWizard
             For i = 0 To .Rows - 1
                 If .TextMatrix(i, eEraGrid.OpenClose) = "T" And .TextMatrix(i, eEraGrid.DED).Contains("CLICK HERE TO CORRECT") Then
                     bAllClicked = False
-                Else
+                ElseIf .TextMatrix(i, eEraGrid.OpenClose) = "T" Then
                     bAllClicked = True
                 End If
                 If bAllClicked Then
