@@ -494,14 +494,14 @@ Partial Public Class frmEligibilityCarriers
                 cmd.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox(ex.Message)
+                Exit Sub
             End Try
         End Using
-        ' Download paths are saved whether or not the UPDATE above raised an error, since that
-        ' Catch only shows the message.
-        SaveFTPDownloadpaths()
-        ' Clearing this marks the form as saved. It stays True only when SaveFields left through
-        ' one of its early Exit Subs.
+        ' Download paths are saved only after the UPDATE above succeeded.
+        ' Clearing this marks the form as saved. It stays True when SaveFields left through one
+        ' of its early Exit Subs, and SaveFTPDownloadpaths sets it again when its batch fails.
         cmdApply.Enabled = False
+        SaveFTPDownloadpaths()
     End Sub
 
     Private Sub SaveFTPDownloadpaths()
@@ -544,12 +544,23 @@ Partial Public Class frmEligibilityCarriers
 
             End If
 
+            Dim tr As SqlTransaction = Nothing
             Try
                 cmd.CommandText = sSQL
                 cmd.Connection = cnSQL
+                tr = cnSQL.BeginTransaction()
+                cmd.Transaction = tr
                 cmd.ExecuteNonQuery()
+                tr.Commit()
             Catch ex As SqlException
+                If tr IsNot Nothing Then
+                    Try
+                        tr.Rollback()
+                    Catch
+                    End Try
+                End If
                 MsgBox(ex.Message)
+                cmdApply.Enabled = True
             End Try
         End Using
     End Sub
