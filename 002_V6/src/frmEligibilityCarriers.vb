@@ -370,9 +370,10 @@ Partial Public Class frmEligibilityCarriers
 
                 End Using
             Catch ex As Exception
-                ' A query failure only shows a message and then falls through, so the loads below
-                ' still run for this carrier name.
+                ' A query failure shows a message and stops here, so the loads below do not run
+                ' for this carrier name.
                 MsgBox(ex.Message)
+                Exit Sub
             End Try
         End Using
 
