@@ -54,6 +54,7 @@ Partial Public Class frmMail
 
         Catch ex As Exception
           MsgBox(ex.Message)
+          .EndUpdate()
           Exit Sub
         End Try
       End Using
@@ -77,7 +78,7 @@ Partial Public Class frmMail
                 hshNodes.Add(readTemp.Item("KEY_NAME"), nodChild)
               Else
                 ' Hashtable returns Nothing for a missing key. A folder whose parent was not
-                ' loaded is therefore left out of the tree.
+                ' loaded is therefore left out of the tree and of the "send to folder" menu.
                 nodParent = hshNodes(readTemp.Item("Parent"))
                 If nodParent IsNot Nothing Then
                   nodChild = nodParent.Nodes.Add(CStr(readTemp.Item("KEY_NAME")), readTemp.Item("NAME").ToString, 0, 1)
@@ -85,6 +86,8 @@ Partial Public Class frmMail
                     nodDefault = nodChild
                   End If
                   hshNodes.Add(readTemp.Item("KEY_NAME"), nodChild)
+                Else
+                  Continue While
                 End If
               End If
               ReDim Preserve astrMailFolderKeys(UBound(astrMailFolderKeys) + 1)
@@ -117,7 +120,7 @@ Partial Public Class frmMail
 
 
     blnFlxMailBusy = True
-    flxMail.Rows.Clear()
+    If flxMail.DataSource Is Nothing Then flxMail.Rows.Clear()
     Dim lstDataGridViewRows As New List(Of DataGridViewRow)
 
 
@@ -214,6 +217,7 @@ Partial Public Class frmMail
           End Using
         Catch ex As Exception
           MsgBox(ex.Message)
+          blnFlxMailBusy = False
           Exit Sub
         End Try
       End Using
@@ -413,6 +417,7 @@ Partial Public Class frmMail
           End Using
         Catch ex As Exception
           MsgBox(ex.Message)
+          blnFlxMailBusy = False
           Exit Sub
         End Try
       End Using
