@@ -136,6 +136,7 @@ Partial Public Class frmMail
                     End Using
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    blnFlxMailBusy = False
                     Exit Sub
                 End Try
             End Using
@@ -321,6 +322,7 @@ Partial Public Class frmMail
                     End Using
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    blnFlxMailBusy = False
                     Exit Sub
                 End Try
             End Using
