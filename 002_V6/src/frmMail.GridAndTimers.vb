@@ -484,6 +484,7 @@ Partial Public Class frmMail
                 End Using
             Catch exSQL As Exception
                 MsgBox(exSQL.Message)
+                blnFiltersBusy = False
                 Exit Sub
             End Try
         End Using
