@@ -203,6 +203,7 @@ Partial Public Class frmMail
                                             ' "$" is removed from the whole name, including the
                                             ' payer part.
                                             strSave = strSave.Replace("$", "")
+                                            strSave = String.Join("_", strSave.Split(Path.GetInvalidFileNameChars()))
 
                                         End If
                                     End While
@@ -302,6 +303,7 @@ Partial Public Class frmMail
 
             Case "EOB"
 
+                If flxMail.SelectedRows.Count = 0 Then Exit Sub
                 Using cmdReportData As New SqlClient.SqlCommand("SELECT REPORT_DATA FROM " & gloV6DBName & ".DBO.MAIL WHERE UID=@UID", cnSQL)
                     Try
                         ' This needs at least one selected row, and only the first selected row is
@@ -329,6 +331,7 @@ Partial Public Class frmMail
                 frmRptViewer.Dispose()
 
             Case "EZPOST"
+                If flxMail.SelectedRows.Count = 0 Then Exit Sub
                 'prompt to continue to EZ POst
                 If Convert.ToString(flxMail.SelectedRows(0).Cells(colDatePosted.Index).Value) <> "" Then
                     If MsgBox("This check has already been posted on " & Convert.ToString(flxMail.SelectedRows(0).Cells(colDatePosted.Index).Value) & " by " & Convert.ToString(flxMail.SelectedRows(0).Cells(colPostedBy.Index).Value) & ". Are you sure you wish to continue to EZ Post?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "This ERA has already been posted") = MsgBoxResult.No Then
@@ -393,6 +396,7 @@ Partial Public Class frmMail
                 ' so this method returns at once while the wizard still needs the file.
                 frmERAAutopostWizard.Show()
             Case "EXPORT"
+                If flxMail.SelectedRows.Count = 0 Then Exit Sub
                 Using cmdREPORT_DATA As New SqlClient.SqlCommand("SELECT REPORT_DATA FROM " & gloV6DBName & ".DBO.MAIL WHERE UID=@UID", cnSQL)
                     Try
                         cmdREPORT_DATA.Parameters.AddWithValue("@UID", flxMail.SelectedRows(0).Cells(colUID.Index).Value)
