@@ -84,10 +84,10 @@ Partial Public Class frmMail
                     Using zip As ZipFile = ZipFile.Read(EndingSlash(strDownloadPath) & fInfo.Name)
                         For Each ZipEntry As ZipEntry In zip
                             Dim strEntryFullPath As String = Path.GetFullPath(Path.Combine(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"), ZipEntry.FileName))
-                            ' An entry whose combined, resolved path falls outside
-                            ' Unzipped_Reports is skipped, so it is neither extracted nor listed
-                            ' for import.
-                            If Not strEntryFullPath.StartsWith(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"), StringComparison.OrdinalIgnoreCase) Then Continue For
+                            ' A folder entry, and an entry whose combined, resolved path falls
+                            ' outside Unzipped_Reports, is skipped, so it is neither extracted nor
+                            ' listed for import.
+                            If ZipEntry.IsDirectory OrElse Not strEntryFullPath.StartsWith(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"), StringComparison.OrdinalIgnoreCase) Then Continue For
 
                             ReDim Preserve astrZipEntries(UBound(astrZipEntries) + 1)
                             astrZipEntries(UBound(astrZipEntries)) = "C:\ProgramData\SELRABEX\V6\Unzipped_Reports\" & ZipEntry.FileName
@@ -284,7 +284,7 @@ Partial Public Class frmMail
                                     .AddWithValue("@ReportData", sFileData)
 
                                     'Adding the report data as binary data to the table.
-                                    .AddWithValue("@ReportBytes", docEncoding.GetBytes(sFileData))
+                                    .AddWithValue("@ReportBytes", bytes)
 
                                     If IsDate(sgloERACheckDate) Then
                                         .AddWithValue("@EOB_CHECK_DATE", sgloERACheckDate)

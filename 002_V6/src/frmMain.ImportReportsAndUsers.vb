@@ -54,8 +54,8 @@ Partial Public Class frmMain
             ' Closing the reader also closes the stream, and MoveTo at the end of the loop needs
             ' the handle released.
             bin.Close()
-            ' ASCII decoding turns every byte above 127 into "?". Only the plain non-ERA branch
-            ' below stores the original bytes. The zip and ERA branches store UTF-8 of this
+            ' ASCII decoding turns every byte above 127 into "?". The plain and zip non-ERA
+            ' branches below store the original bytes. The ERA branches store UTF-8 of this
             ' decoded text.
             strFileText = System.Text.Encoding.ASCII.GetString(aBytes)
             ' Everything below branches on sgloMailFileType as it stands right after this call on
@@ -71,11 +71,11 @@ Partial Public Class frmMain
                     Dim strUnzipBase As String = Path.GetFullPath(WinPath("C:\ProgramData\SELRABEX\V6\Unzipped_Reports\"))
                     For Each e In zip
                         Dim strEntryPath As String = Path.GetFullPath(Path.Combine(strUnzipBase, e.FileName))
-                        ' Entries whose full path resolves outside Unzipped_Reports, such as
-                        ' "..\x.txt", are skipped: not extracted, not listed and not imported. The
-                        ' base ends in a backslash, so a sibling folder like "Unzipped_Reports2"
-                        ' does not pass the prefix test.
-                        If Not strEntryPath.StartsWith(strUnzipBase, StringComparison.OrdinalIgnoreCase) Then Continue For
+                        ' Folder entries, and entries whose full path resolves outside
+                        ' Unzipped_Reports, such as "..\x.txt", are skipped: not extracted, not
+                        ' listed and not imported. The base ends in a backslash, so a sibling
+                        ' folder like "Unzipped_Reports2" does not pass the prefix test.
+                        If e.IsDirectory OrElse Not strEntryPath.StartsWith(strUnzipBase, StringComparison.OrdinalIgnoreCase) Then Continue For
                         ReDim Preserve astrZipFiles(UBound(astrZipFiles) + 1)
                         ' The stored path is built from the raw entry name, not from strEntryPath,
                         ' and it is what gets opened and deleted below.
@@ -195,7 +195,7 @@ Partial Public Class frmMain
                             SQL_Command.Parameters.AddWithValue("@Folder", "ALL")
                             SQL_Command.Parameters.AddWithValue("@Note", "")
                             SQL_Command.Parameters.AddWithValue("@ReportData", strFileText)
-                            SQL_Command.Parameters.AddWithValue("@ReportBytes", utf.GetBytes(strFileText))
+                            SQL_Command.Parameters.AddWithValue("@ReportBytes", aBytes)
                             If IsDate(sgloERACheckDate) Then
                                 SQL_Command.Parameters.AddWithValue("@EOB_CHECK_DATE", sgloERACheckDate)
                             Else
@@ -428,7 +428,7 @@ Partial Public Class frmMain
                 Case "EMPTY"
                     returnValue = frmEstablishSystemPassword.ShowDialog()
                     If returnValue = Windows.Forms.DialogResult.OK Then
-                        frmUserGroups.Show()
+                        frmChangePassword.ShowDialog()
                     End If
                 Case Else
                     frmChangePassword.ShowDialog()

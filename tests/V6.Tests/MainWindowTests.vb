@@ -120,6 +120,25 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub CheckDownloads_ImportsAZippedReportInAFolderWithItsOwnBytes()
+        Dim abReport As Byte() = {&H52, &H45, &H50, &HE9, &HFF, &HA}
+        Using zip As New Ionic.Zip.ZipFile
+            zip.AddDirectoryByName("notes")
+            zip.AddEntry("notes/month.xls", abReport)
+            zip.Save(Path.Combine(sDownloads, "mw_reports.zip"))
+        End Using
+        Dim frm As New frmMain
+        Try
+            RunAutoTasks(frm, "-CKDOWNLOADS")
+            Dim rMail As DataRow = V6Database.Query("SELECT * FROM MAIL WHERE NAME='notes/month.xls'").Rows.Cast(Of DataRow).Single
+            Assert.Equal(".xls", rMail("Report_Type"))
+            Assert.Equal(abReport, CType(rMail("Report_Bytes"), Byte()))
+        Finally
+            If Not frm.IsDisposed Then frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub EachArgumentStartsItsTask()
         Using frm As frmMain = ShowMainWindow()
             ' -B<jobID>: frmBackup, which runs that job itself (and closes the program).
