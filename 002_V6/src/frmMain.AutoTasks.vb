@@ -165,7 +165,7 @@ Partial Public Class frmMain
                     End If
                     rdr.Close()
                 End Using
-            Catch exSQL As OleDbException
+            Catch exSQL As SqlException
                 MsgBox(exSQL.Message)
             End Try
         End Using
@@ -271,6 +271,7 @@ Partial Public Class frmMain
                             sftpClient.Login(dt_ELIG_CARRIER_SETTINGS.Rows(x).Item("FTP_USER").ToString(), dt_ELIG_CARRIER_SETTINGS.Rows(x).Item("FTP_PASS").ToString())
                         Else
                             WriteToAgentLog("Login for User:" & dt_ELIG_CARRIER_SETTINGS.Rows(x).Item("FTP_USER").ToString & " failed: " & ex.Message, 0)
+                            DropConnection(blnSecure)
                             Continue For
                         End If
                     End Try
@@ -278,6 +279,7 @@ Partial Public Class frmMain
                 End If
             Catch ex As Exception
                 WriteToAgentLog("Failure logging onto " & dt_ELIG_CARRIER_SETTINGS.Rows(x).Item("FTP_ADDR").ToString & ": " & ex.Message, 0)
+                DropConnection(blnSecure)
                 Continue For
             End Try
             WriteToAgentLog("Login Successful", 4)
@@ -298,10 +300,10 @@ Partial Public Class frmMain
             ' loop for multiple remote folder structures
             If dt_ELIG_FTP_DOWNLOADS.Rows.Count > 0 Then
                 For i = 0 To dt_ELIG_FTP_DOWNLOADS.Rows.Count - 1
-                    ' When REMOTE_PATH is empty, no directory change or listing happens, so
-                    ' lstRemoteFiles still holds the last list fetched. That may come from an
-                    ' earlier row or carrier, and this row's pattern is applied to it. The list is
-                    ' also left unchanged when ChangeDirectory or the listing throws.
+                    ' When REMOTE_PATH is empty, no directory change happens and the current
+                    ' remote directory is listed. The list is emptied first, so it stays empty
+                    ' when ChangeDirectory or the listing throws.
+                    lstRemoteFiles.Clear()
                     If dt_ELIG_FTP_DOWNLOADS.Rows(i).Item("REMOTE_PATH").ToString() <> "" Then
                         WriteToAgentLog("Attempting to Change Remote Path To:" & dt_ELIG_FTP_DOWNLOADS.Rows(i).Item("REMOTE_PATH").ToString, 4)
                         Try
@@ -310,6 +312,12 @@ Partial Public Class frmMain
                             Else
                                 sftpClient.ChangeDirectory(dt_ELIG_FTP_DOWNLOADS.Rows(i).Item("REMOTE_PATH").ToString())
                             End If
+                            GetRemoteFileList(lstRemoteFiles, blnSecure)
+                        Catch ex As Exception
+                            WriteToAgentLog(ex.Message, 0)
+                        End Try
+                    Else
+                        Try
                             GetRemoteFileList(lstRemoteFiles, blnSecure)
                         Catch ex As Exception
                             WriteToAgentLog(ex.Message, 0)
@@ -386,6 +394,18 @@ Partial Public Class frmMain
 
     End Sub
 
+    Private Sub DropConnection(ByVal blnUseSecure As Boolean)
+        Try
+            If blnUseSecure = False Then
+                If ftpClient.IsConnected Then ftpClient.Disconnect()
+            Else
+                If sftpClient.IsConnected Then sftpClient.Disconnect()
+            End If
+        Catch ex As Exception
+            WriteToAgentLog("Disconnect Failed: " & ex.Message, 1)
+        End Try
+    End Sub
+
     ' GetRemoteFileList:  returns a list of all files through sftp or ftp
     Private Sub GetRemoteFileList(ByRef lstRemoteFiles As List(Of String), ByVal blnUseSecure As Boolean)
         Dim colItems As Rebex.Net.FtpItemCollection
@@ -411,11 +431,10 @@ Partial Public Class frmMain
                 colItems = ftpClient.EndGetList(aftpColl)
                 colItems.Sort()
             Catch ex As Exception
-
+                Throw
             End Try
 
-            ' If the listing threw, colItems is still Nothing here and this loop raises, so the
-            ' caller's Catch sees the error.
+            ' A failed listing is rethrown above, so the caller's Catch sees the error.
             For i = 0 To colItems.Count - 1
                 If (colItems(i).Name <> ".") And colItems(i).Name <> ".." And Not colItems(i).Name.StartsWith("<<") Then
                     ' skip parent and this directory
@@ -443,11 +462,10 @@ Partial Public Class frmMain
                 colitemssftp = sftpClient.EndGetList(aftpCollSftp)
                 colitemssftp.Sort()
             Catch ex As Exception
-
+                Throw
             End Try
 
-            ' If the listing threw, colitemssftp is still Nothing here and this loop raises, so
-            ' the caller's Catch sees the error.
+            ' A failed listing is rethrown above, so the caller's Catch sees the error.
             For i = 0 To colitemssftp.Count - 1
                 If (colitemssftp(i).Name <> ".") And colitemssftp(i).Name <> ".." And Not colitemssftp(i).Name.StartsWith("<<") Then
                     ' skip parent and this directory

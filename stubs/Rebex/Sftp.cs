@@ -206,6 +206,8 @@ namespace Rebex.Net
             _host = null;
         }
 
+        public bool IsConnected { get { return _client != null && _client.IsConnected; } }
+
         public void Dispose() { Disconnect(); }
     }
 }

@@ -124,6 +124,27 @@ Public Class EligibilityTests
         Next
     End Sub
 
+    ''' <summary>A download rule with no remote path fetches from the folder the login lands in.</summary>
+    <Fact>
+    Public Sub CKELR_ARuleWithNoRemotePathFetchesFromTheLoginFolder()
+        Dim a() As String = LocalServers.TestFtp()
+        Dim sName As String = "r" & Guid.NewGuid.ToString("N") & ".271"
+        Dim sRemote As String = Path.Combine(LocalServers.ServerFolder(a, ""), sName)
+        File.Copy(MailTests.DataFile("elig_job_response.271"), sRemote)
+        Dim sDownloads As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "v6elig-" & Guid.NewGuid.ToString("N"))).FullName
+        rSettings = V6Database.Query("SELECT * FROM Program_Settings").Rows(0)
+        rSettings(1) = sDownloads
+        V6Database.Query("UPDATE ELIGIBILITY_CARRIER_SETTINGS SET X_METHOD=0, FTP_TYPE=0, FTP_ADDR=@H, FTP_PORT=@P, FTP_USER=@U, FTP_PASS=@W WHERE CAR_ABBR='EL'", "@H", a(0), "@P", a(1), "@U", a(3), "@W", a(4))
+        V6Database.Query("DELETE FROM ELIGIBILITY_FTP_DOWNLOADS; INSERT INTO ELIGIBILITY_FTP_DOWNLOADS (CARRIER, SEQUENCE, REMOTE_PATH, REMOTE_PATTERN, DELETE_FILE) VALUES ('EL', 1, '', @N, 1)", "@N", sName)
+        Using frmMain As New frmMain
+            MainWindowTests.RunAutoTasks(frmMain, "-CKELR")
+            frmMain.tmrAutoClose.Enabled = False
+        End Using
+        Assert.False(File.Exists(sRemote))
+        Assert.Equal(1, V6Database.Query("SELECT * FROM ELIGIBILITY_RESPONSES").Rows.Count)
+        Directory.Delete(sDownloads, True)
+    End Sub
+
     <Fact>
     Public Sub SingleRequest_APatientWithoutAMemberIDIsRefused()
         OpenOnPatient("C0002")
