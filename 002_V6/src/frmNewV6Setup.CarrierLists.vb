@@ -36,121 +36,123 @@ Partial Public Class frmNewV6Setup
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
-                lsvCarriers.BeginUpdate()
+                If cnDbase.State = ConnectionState.Open Then
+                    lsvCarriers.BeginUpdate()
 
-                Using cmdVal = New OleDbCommand("SELECT * FROM CARRIER WHERE CAR_ABBR <> 'ZZ' ORDER BY CAR_ABBR", cnDbase)
-                    Try
-                        Using drReader = cmdVal.ExecuteReader
+                    Using cmdVal = New OleDbCommand("SELECT * FROM CARRIER WHERE CAR_ABBR <> 'ZZ' ORDER BY CAR_ABBR", cnDbase)
+                        Try
+                            Using drReader = cmdVal.ExecuteReader
 
-                            Do While drReader.Read
-                                lsv = New ListViewItem
-                                ' This pads the item to 45 subitems (indices 0 to 44) so every
-                                ' index set below exists. SubItems(0) is the item's own text, so
-                                ' the loop adds 44 more.
-                                Do While lsv.SubItems.Count <= 44
-                                    lsv.SubItems.Add("")
+                                Do While drReader.Read
+                                    lsv = New ListViewItem
+                                    ' This pads the item to 45 subitems (indices 0 to 44) so every
+                                    ' index set below exists. SubItems(0) is the item's own text, so
+                                    ' the loop adds 44 more.
+                                    Do While lsv.SubItems.Count <= 44
+                                        lsv.SubItems.Add("")
+                                    Loop
+                                    lsv.SubItems(0).Text = drReader("CAR_ABBR").ToString
+                                    lsv.SubItems(10).Text = drReader("ACTKEY").ToString
+                                    ' Column 2 (availability) starts blank and is filled in below only
+                                    ' if the master list has this carrier.
+                                    lsv.SubItems(2).Text = ""
+                                    lsv.SubItems(7).Text = drReader("CONTACT_NM").ToString
+                                    lsv.SubItems(9).Text = drReader("EMAIL").ToString
+                                    lsv.SubItems(8).Text = drReader("CONTACT_PH").ToString
+                                    lsv.SubItems(1).Text = drReader("CAR_NAME").ToString
+                                    lsv.SubItems(4).Text = drReader("CONTRACTOR").ToString
+                                    lsv.SubItems(3).Text = drReader("SUB_ID").ToString
+                                    lsv.SubItems(6).Text = drReader("SUB_FSNM").ToString
+                                    lsv.SubItems(5).Text = drReader("SUB_LSNM").ToString
+
+                                    If drReader("TEST_PROD").ToString = "TEST" Then lsv.SubItems(11).Text = 0 Else lsv.SubItems(11).Text = 1 ' TEST_PROD
+
+                                    lsv.SubItems(13).Text = drReader("BBSPHONE").ToString
+                                    lsv.SubItems(14).Text = drReader("BBSUSERID").ToString
+                                    lsv.SubItems(15).Text = drReader("BBSUSERPW").ToString
+                                    lsv.SubItems(16).Text = drReader("CAR_PHONE").ToString
+                                    lsv.SubItems(17).Text = drReader("PASSWORD").ToString
+
+                                    ' Column 12 is the transmit method index that cboXmitMethod uses:
+                                    ' 0 is FTP, 1 is web and 2 is dial-up board. The secure FTP modem
+                                    ' name maps to 0, and any other modem name maps to 2.
+                                    Select Case drReader("MODEM_NAME").ToString
+                                        Case "WEB"
+                                            lsv.SubItems(12).Text = 1
+                                        Case "Physicians Software Secure FTP"
+                                            lsv.SubItems(12).Text = 0
+                                        Case Else
+                                            lsv.SubItems(12).Text = 2
+                                    End Select
+
+                                    lsv.SubItems(18).Text = drReader("MODEM_NAME").ToString
+                                    ' Columns 19, 25, 26 and 28 get fixed starting values. For a
+                                    ' carrier found in the master list, columns 25 and 28 are then
+                                    ' overwritten by FTP_TYPE and FTP_PORT.
+                                    lsv.SubItems(19).Text = 4
+                                    lsv.SubItems(20).Text = drReader("BBSPHONE").ToString
+
+
+                                    ' BBSPW2 is read on its own so that a CARRIER table without this
+                                    ' field still loads. Reading a missing field throws, and column 21
+                                    ' is then left blank.
+                                    Try
+                                        lsv.SubItems(21).Text = drReader("BBSPW2").ToString
+                                    Catch ex As Exception
+                                        lsv.SubItems(21).Text = ""
+                                    End Try
+                                    lsv.SubItems(22).Text = drReader("SCRIPT").ToString
+                                    lsv.SubItems(23).Text = drReader("PROTOCOL").ToString
+                                    ' Protocol codes 3 and 4 both become 3. Any other value, including
+                                    ' blank, becomes 4, so column 23 always ends up as 0 to 4.
+                                    Select Case drReader("PROTOCOL").ToString
+                                        Case "0"
+                                            lsv.SubItems(23).Text = "0"
+                                        Case "1"
+                                            lsv.SubItems(23).Text = "1"
+                                        Case "2"
+                                            lsv.SubItems(23).Text = "2"
+                                        Case "3", "4"
+                                            lsv.SubItems(23).Text = "3"
+                                        Case Else
+                                            lsv.SubItems(23).Text = "4"
+                                    End Select
+
+                                    lsv.SubItems(24).Text = drReader("EMULATION").ToString
+                                    lsv.SubItems(25).Text = 1
+
+                                    lsv.SubItems(26).Text = 0
+                                    lsv.SubItems(27).Text = ""
+                                    lsv.SubItems(28).Text = 22
+                                    lsv.SubItems(29).Text = drReader("BBSUSERPW").ToString
+                                    lsv.SubItems(30).Text = drReader("BBSUSERPW").ToString
+                                    lsv.SubItems(31).Text = ""
+                                    lsv.SubItems(32).Text = ""
+                                    lsv.SubItems(33).Text = drReader("WEB_ADDR").ToString
+                                    lsv.SubItems(34).Text = drReader("BBSUSERPW").ToString
+                                    lsv.SubItems(35).Text = drReader("BBSUSERPW").ToString
+                                    lsv.SubItems(36).Text = drReader("SEGMENT").ToString
+                                    lsv.SubItems(37).Text = drReader("ELEMENT").ToString
+                                    lsv.SubItems(38).Text = drReader("SUBEL").ToString
+                                    lsv.SubItems(39).Text = drReader("UNWRAP").ToString
+                                    lsv.SubItems(40).Text = drReader("BLOCK").ToString
+                                    lsv.SubItems(41).Text = drReader("ZIPFILE").ToString
+                                    lsv.SubItems(42).Text = drReader("ZIPPW").ToString
+                                    lsv.SubItems(43).Text = drReader("OUTPUT_NM").ToString
+
+                                    lsvCarriers.Items.Add(lsv)
                                 Loop
-                                lsv.SubItems(0).Text = drReader("CAR_ABBR").ToString
-                                lsv.SubItems(10).Text = drReader("ACTKEY").ToString
-                                ' Column 2 (availability) starts blank and is filled in below only
-                                ' if the master list has this carrier.
-                                lsv.SubItems(2).Text = ""
-                                lsv.SubItems(7).Text = drReader("CONTACT_NM").ToString
-                                lsv.SubItems(9).Text = drReader("EMAIL").ToString
-                                lsv.SubItems(8).Text = drReader("CONTACT_PH").ToString
-                                lsv.SubItems(1).Text = drReader("CAR_NAME").ToString
-                                lsv.SubItems(4).Text = drReader("CONTRACTOR").ToString
-                                lsv.SubItems(3).Text = drReader("SUB_ID").ToString
-                                lsv.SubItems(6).Text = drReader("SUB_FSNM").ToString
-                                lsv.SubItems(5).Text = drReader("SUB_LSNM").ToString
-
-                                If drReader("TEST_PROD").ToString = "TEST" Then lsv.SubItems(11).Text = 0 Else lsv.SubItems(11).Text = 1 ' TEST_PROD
-
-                                lsv.SubItems(13).Text = drReader("BBSPHONE").ToString
-                                lsv.SubItems(14).Text = drReader("BBSUSERID").ToString
-                                lsv.SubItems(15).Text = drReader("BBSUSERPW").ToString
-                                lsv.SubItems(16).Text = drReader("CAR_PHONE").ToString
-                                lsv.SubItems(17).Text = drReader("PASSWORD").ToString
-
-                                ' Column 12 is the transmit method index that cboXmitMethod uses:
-                                ' 0 is FTP, 1 is web and 2 is dial-up board. The secure FTP modem
-                                ' name maps to 0, and any other modem name maps to 2.
-                                Select Case drReader("MODEM_NAME").ToString
-                                    Case "WEB"
-                                        lsv.SubItems(12).Text = 1
-                                    Case "Physicians Software Secure FTP"
-                                        lsv.SubItems(12).Text = 0
-                                    Case Else
-                                        lsv.SubItems(12).Text = 2
-                                End Select
-
-                                lsv.SubItems(18).Text = drReader("MODEM_NAME").ToString
-                                ' Columns 19, 25, 26 and 28 get fixed starting values. For a
-                                ' carrier found in the master list, columns 25 and 28 are then
-                                ' overwritten by FTP_TYPE and FTP_PORT.
-                                lsv.SubItems(19).Text = 4
-                                lsv.SubItems(20).Text = drReader("BBSPHONE").ToString
 
 
-                                ' BBSPW2 is read on its own so that a CARRIER table without this
-                                ' field still loads. Reading a missing field throws, and column 21
-                                ' is then left blank.
-                                Try
-                                    lsv.SubItems(21).Text = drReader("BBSPW2").ToString
-                                Catch ex As Exception
-                                    lsv.SubItems(21).Text = ""
-                                End Try
-                                lsv.SubItems(22).Text = drReader("SCRIPT").ToString
-                                lsv.SubItems(23).Text = drReader("PROTOCOL").ToString
-                                ' Protocol codes 3 and 4 both become 3. Any other value, including
-                                ' blank, becomes 4, so column 23 always ends up as 0 to 4.
-                                Select Case drReader("PROTOCOL").ToString
-                                    Case "0"
-                                        lsv.SubItems(23).Text = "0"
-                                    Case "1"
-                                        lsv.SubItems(23).Text = "1"
-                                    Case "2"
-                                        lsv.SubItems(23).Text = "2"
-                                    Case "3", "4"
-                                        lsv.SubItems(23).Text = "3"
-                                    Case Else
-                                        lsv.SubItems(23).Text = "4"
-                                End Select
+                            End Using
 
-                                lsv.SubItems(24).Text = drReader("EMULATION").ToString
-                                lsv.SubItems(25).Text = 1
+                        Catch CarEnumEx As Exception
+                            MsgBox(CarEnumEx.Message)
+                        End Try
 
-                                lsv.SubItems(26).Text = 0
-                                lsv.SubItems(27).Text = ""
-                                lsv.SubItems(28).Text = 22
-                                lsv.SubItems(29).Text = drReader("BBSUSERPW").ToString
-                                lsv.SubItems(30).Text = drReader("BBSUSERPW").ToString
-                                lsv.SubItems(31).Text = ""
-                                lsv.SubItems(32).Text = ""
-                                lsv.SubItems(33).Text = drReader("WEB_ADDR").ToString
-                                lsv.SubItems(34).Text = drReader("BBSUSERPW").ToString
-                                lsv.SubItems(35).Text = drReader("BBSUSERPW").ToString
-                                lsv.SubItems(36).Text = drReader("SEGMENT").ToString
-                                lsv.SubItems(37).Text = drReader("ELEMENT").ToString
-                                lsv.SubItems(38).Text = drReader("SUBEL").ToString
-                                lsv.SubItems(39).Text = drReader("UNWRAP").ToString
-                                lsv.SubItems(40).Text = drReader("BLOCK").ToString
-                                lsv.SubItems(41).Text = drReader("ZIPFILE").ToString
-                                lsv.SubItems(42).Text = drReader("ZIPPW").ToString
-                                lsv.SubItems(43).Text = drReader("OUTPUT_NM").ToString
-
-                                lsvCarriers.Items.Add(lsv)
-                            Loop
-
-
-                        End Using
-
-                    Catch CarEnumEx As SqlException
-                        MsgBox(CarEnumEx.Message)
-                    End Try
-
-                End Using
-                lsvCarriers.EndUpdate()
+                    End Using
+                    lsvCarriers.EndUpdate()
+                End If
             End If
         End If
 
