@@ -144,6 +144,7 @@ Partial Public Class frmNewV6Setup
             Else
                 sRegData = oReg.GetValue("DataPath")
             End If
+            oReg.Close()
         End If
 
         ' The VirtualStore copy under the current user is only read when the machine-wide DataPath
@@ -168,6 +169,7 @@ Partial Public Class frmNewV6Setup
                 Else
                     sRegData = oReg.GetValue("DataPath")
                 End If
+                oReg.Close()
             End If
 
             If sRegData <> "" Then
