@@ -22,11 +22,19 @@ Partial Module modClaims
 
         strAllPayersCar = ""
 
-        ' Line breaks are stripped first so the fixed ISA offsets below count from the true start.
+        ' Unless they are the segment terminator, line breaks are stripped first so the fixed ISA
+        ' offsets below count from the true start.
         ' This also means a file wrapped at any width splits only on its own segment terminator.
-        strFileData = Replace(strFileData, vbCrLf, "")
-        strFileData = Replace(strFileData, vbLf, "")
-        strFileData = Replace(strFileData, Chr(13), "")
+        ' When the first line break falls right after ISA16, line breaks are the segment
+        ' terminator and each is kept as a single line feed.
+        If strFileData.IndexOfAny(New Char() {ChrW(13), ChrW(10)}) = 105 Then
+            strFileData = Replace(strFileData, vbCrLf, vbLf)
+            strFileData = Replace(strFileData, Chr(13), vbLf)
+        Else
+            strFileData = Replace(strFileData, vbCrLf, "")
+            strFileData = Replace(strFileData, vbLf, "")
+            strFileData = Replace(strFileData, Chr(13), "")
+        End If
 
         If strFileData.Length < 200 OrElse Not (strFileData.Substring(0, 3) = "ISA") Then
             MsgBox("The file you have selected does not appear to be a valid claim file")
@@ -115,7 +123,7 @@ Partial Module modClaims
 
         Dim cmdPayerIDs As SqlClient.SqlCommand
         cmdPayerIDs = New SqlClient.SqlCommand("SELECT * FROM " & gloV6DBName & ".DBO.PAYER_IDS", cnSQL)
-        ' Unlike the segment-definition load, a failure here shows a message and does not end the
+        ' As with the segment-definition load, a failure here shows a message and ends the
         ' merge.
         Try
             Using rdrPayerIDs As SqlClient.SqlDataReader = cmdPayerIDs.ExecuteReader
@@ -126,6 +134,7 @@ Partial Module modClaims
             End Using
         Catch ex As SqlClient.SqlException
             MsgBox(ex.Message)
+            Exit Sub
         Finally
             cmdPayerIDs.Dispose()
         End Try
@@ -148,6 +157,7 @@ Partial Module modClaims
         ' The last element, the text after the final terminator, is not processed.
         For lngLine = 0 To UBound(astrSegments) - 1
             strSeg = astrSegments(lngLine).ToString.Trim
+            If gloSegment = vbLf AndAlso strSeg.Length > 0 Then strSeg &= gloSegment
 
             If strSeg.Length > 0 Then
                 ' Key segments move the search start to their bookmark, so matching resumes at
@@ -255,9 +265,10 @@ Partial Module modClaims
                         "2)You have no entry in the ANSISEG table for this segment." & vbCrLf & _
                         "In either case you will want make a note of the above information, and contact your Validator representative to have this problem corrected. Pressing OK will continue to process your batch, but this record will be ignored.", MsgBoxStyle.OkOnly, lngSegIndex & "-No Match was found for this record!")
                         ' With no match, the pointer returns to the bookmark and the segment is
-                        ' handled under that row's SEGINDEX.
+                        ' handled under that row's SEGINDEX, or under 0 when the bookmark is past
+                        ' the last row.
                         lngSegRow = lngSavedRow
-                        lngSegIndex = dtInboundSegs.Rows(lngSegRow).Item(1)
+                        If lngSegRow < dtInboundSegs.Rows.Count Then lngSegIndex = dtInboundSegs.Rows(lngSegRow).Item(1)
                     End If
 
                     ' blnPaidActual is reset for every segment, so a history row is written only
@@ -457,10 +468,11 @@ Partial Module modClaims
                             If strSecProcedures.Length > 1 Then
                                 strSecProcedures = strSecProcedures.Replace(gloSubElement, "")
                                 intSubField = 1
-                                ' The sub-element separators are removed, and the pointers are
-                                ' then written back one per subfield. "10" and "11" are taken as
-                                ' two characters, every other pointer as one. For example, "2:10"
-                                ' becomes "210", which gives 2 in subfield 1 and 10 in subfield 2.
+                                ' Pointers written together are split, one per subfield. "10" and
+                                ' "11" are taken as two characters, every other pointer as one. For
+                                ' example, "210" gives 2 in subfield 1 and 10 in subfield 2. A field
+                                ' already split by sub-element separators reads as its first pointer
+                                ' (GetFieldValue), so it is left as it is.
                                 ' A field of one character is left untouched.
                                 Do Until strSecProcedures.Length <= 0
                                     'Pointers 10 and 11 take two characters, all others one

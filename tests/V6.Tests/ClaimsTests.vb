@@ -199,6 +199,18 @@ Public Class ClaimsTests
     End Sub
 
     <Fact>
+    Public Sub DBTMerge_ReadsLineBreaksAsTheSegmentTerminator()
+        ReDim astrCarstoProcessAbbrs(0)
+        InitializeTables()
+        DBTMerge(DataText("claims_5010p.837").Replace("~" & vbCrLf, vbLf))
+        Assert.Equal({"AV", "DS"}, astrCarstoProcessAbbrs.Skip(1))
+        Assert.Equal({"PAT001|AV", "PAT002|DS", "PAT003|XC"}, tblHist.Rows.Cast(Of DataRow).Select(Function(r) r("CHARTNO") & "|" & r("CARRIER")))
+        Dim astrSV1 = tblClaimData.Rows.Cast(Of DataRow).Select(Function(r) r("RAWDATA").ToString).Where(Function(sRaw) sRaw.StartsWith("SV1*"))
+        Assert.Equal(3, astrSV1.Count)
+        Assert.All(astrSV1, Sub(sRaw) Assert.EndsWith("*1***1" & vbLf, sRaw))
+    End Sub
+
+    <Fact>
     Public Sub CheckElement_AppliesRequiredLengthTypeAndFormat()
         Dim tblMatrix As DataTable = V6Database.Query("SELECT * FROM MATRIX_5010P WHERE 1=0")
         Dim Rule = Function(strReq As String, iMin As Integer, iSize As Integer, strType As String, strFormat As String)
