@@ -108,9 +108,7 @@ Partial Module modClaims
         If strInputString.Trim.ToString.Length >= intLength Then
             RJZF = Right(Trim(strInputString), intLength)
         Else
-            Dim strTemp As String
-            strTemp = strInputString.PadLeft(intLength)
-            RJZF = strTemp.Replace(" ", "0")
+            RJZF = Trim(strInputString).PadLeft(intLength, "0"c)
         End If
 
     End Function
