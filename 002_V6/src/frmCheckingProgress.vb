@@ -107,7 +107,7 @@ Public Class frmCheckingProgress
         gloClaimsInFile = tblHist.Rows.Count
 
         ' A new file is kept in ClaimFiles (type P) so it can be checked again from Previous Files.
-        If lngClaimFileUID = -1 Then SaveClaimData("P", "", strFileName, "", gloClaimsInFile, SumCharges())
+        If lngClaimFileUID = -1 AndAlso Not SaveClaimData("P", "", strFileName, "", gloClaimsInFile, SumCharges()) Then Return False
 
         For iCarToProcess = 1 To UBound(astrCarstoProcessAbbrs)
             gloCurrentCarrierAbbr = astrCarstoProcessAbbrs(iCarToProcess)
@@ -312,7 +312,7 @@ Public Class frmCheckingProgress
         If Not IO.Directory.Exists(strFolder) Then IO.Directory.CreateDirectory(strFolder)
         IO.File.WriteAllText(IO.Path.Combine(strFolder, strOutFile), sbFile.ToString, System.Text.Encoding.Default)
 
-        SaveClaimData("C", gloCurrentCarrierAbbr, strOutFile, sbFile.ToString, iClaims, dblAmount)
+        If Not SaveClaimData("C", gloCurrentCarrierAbbr, strOutFile, sbFile.ToString, iClaims, dblAmount) Then Exit Sub
         Using cmd As New SqlCommand("INSERT INTO OUTBOX (BATCHID, FILENAME) VALUES (@BATCHID, @FILENAME)", cnSQL)
             cmd.Parameters.AddWithValue("@BATCHID", CStr(gloBatchID))
             cmd.Parameters.AddWithValue("@FILENAME", strOutFile)

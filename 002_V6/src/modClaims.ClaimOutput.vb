@@ -242,7 +242,8 @@ Partial Module modClaims
         End If
     End Sub
 
-    Friend Sub SaveClaimData(ByVal strFileType As String, ByVal strCarrier As String, ByVal strFileName As String, Optional ByVal strClaimData As String = "", Optional ByVal iClmCount As Integer = 0, Optional ByVal iBatchCharges As Double = 0)
+    ''' <summary>Returns False, after showing why, when the ClaimFiles row could not be written.</summary>
+    Friend Function SaveClaimData(ByVal strFileType As String, ByVal strCarrier As String, ByVal strFileName As String, Optional ByVal strClaimData As String = "", Optional ByVal iClmCount As Integer = 0, Optional ByVal iBatchCharges As Double = 0) As Boolean
         ' Any strClaimData passed in is replaced by every RAWDATA value joined with no separator.
         If strFileType = "P" Then 'ClaimData is the entire block of strings from the array fed from the file.
             strClaimData = ""
@@ -267,9 +268,11 @@ Partial Module modClaims
                 sqlCmdWriteToClaimFiles.ExecuteNonQuery()
             Catch ex As Exception
                 MsgBox(ex.Message)
+                Return False
             End Try
         End Using
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' Splits text into lines of intBlockSize characters, each ending in CRLF. For example, 10
