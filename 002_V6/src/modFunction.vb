@@ -175,11 +175,13 @@ Public Class ListViewDateSort
     Implements System.Collections.IComparer
     Private mSortColumn As Integer
     Private mSortOrder As System.Windows.Forms.SortOrder
+    Private mNow As Date
     Public Sub New(sortColumn As Integer, sortOrder As System.Windows.Forms.SortOrder)
 
 
         mSortColumn = sortColumn
         mSortOrder = sortOrder
+        mNow = Now
 
     End Sub
 
@@ -195,29 +197,29 @@ Public Class ListViewDateSort
 
         If (mSortColumn = 0) Then
 
-            ' Empty text and text that IsDate rejects both become Now instead of throwing, so such
-            ' rows sort as the current moment: ascending, a blank cell comes after 01/01/2020 but
-            ' before any future date.
+            ' Empty text and text that IsDate rejects both become the time the sorter was created
+            ' instead of throwing, so such rows sort as that moment: ascending, a blank cell comes
+            ' after 01/01/2020 but before any future date.
             If (listviewX.Text = "") Then
-                item1 = Now
+                item1 = mNow
             Else
                 If (IsDate(listviewX.Text)) Then
                     Dim strTemp As String = listviewX.Text
                     item1 = CType(strTemp, Date)
                 Else
-                    item1 = Now
+                    item1 = mNow
                 End If
 
             End If
 
             If (listviewY.Text = "") Then
-                item2 = Now
+                item2 = mNow
             Else
                 If (IsDate(listviewY.Text)) Then
                     Dim strTemp As String = listviewY.Text
                     item2 = CType(strTemp, Date)
                 Else
-                    item2 = Now
+                    item2 = mNow
                 End If
 
             End If
@@ -227,25 +229,25 @@ Public Class ListViewDateSort
             ' Same fallback as for column 0, applied to the chosen subitem; each row must have a
             ' subitem at mSortColumn.
             If (listviewX.SubItems(mSortColumn).Text = "") Then
-                item1 = Now
+                item1 = mNow
             Else
                 If (IsDate(listviewX.SubItems(mSortColumn).Text)) Then
                     Dim strTemp As String = listviewX.SubItems(mSortColumn).Text
                     item1 = CType(strTemp, Date)
                 Else
-                    item1 = Now
+                    item1 = mNow
                 End If
 
             End If
 
             If (listviewY.SubItems(mSortColumn).Text = "") Then
-                item2 = Now
+                item2 = mNow
             Else
                 If (IsDate(listviewY.SubItems(mSortColumn).Text)) Then
                     Dim strTemp As String = listviewY.SubItems(mSortColumn).Text
                     item2 = CType(strTemp, Date)
                 Else
-                    item2 = Now
+                    item2 = mNow
                 End If
 
             End If
