@@ -11,24 +11,26 @@ Module modLytecConnection
         End If
 
         ' The connection names no database, and sp_databases lists all databases on the server.
-        Dim cnnDatabases As SqlConnection = New SqlConnection( _
+        Using cnnDatabases As SqlConnection = New SqlConnection( _
             "server=192.168.0.1;uid=sa;pwd=<password>")
 
-        cnnDatabases.Open()
+            cnnDatabases.Open()
 
-        ' Set up the SqlCommand object
-        Dim cmdDatabases As New SqlCommand
-        cmdDatabases.Connection = cnnDatabases
-        cmdDatabases.CommandType = CommandType.StoredProcedure
-        cmdDatabases.CommandText = "sp_databases"
+            ' Set up the SqlCommand object
+            Dim cmdDatabases As New SqlCommand
+            cmdDatabases.Connection = cnnDatabases
+            cmdDatabases.CommandType = CommandType.StoredProcedure
+            cmdDatabases.CommandText = "sp_databases"
 
-        ' Create an instance of a DataReader.
-        Dim drDatabases As SqlDataReader = cmdDatabases.ExecuteReader
+            ' Create an instance of a DataReader.
+            Using drDatabases As SqlDataReader = cmdDatabases.ExecuteReader
 
-        ' Retrieve all the data from the Databases stored procedure.
-        Do While drDatabases.Read
-            MessageBox.Show(drDatabases.GetString(0))
-        Loop
+                ' Retrieve all the data from the Databases stored procedure.
+                Do While drDatabases.Read
+                    MessageBox.Show(drDatabases.GetString(0))
+                Loop
+            End Using
+        End Using
     End Sub
 
 End Module
