@@ -372,9 +372,9 @@ Partial Public Class frmMain
         ' The decrypted setting decides the route. An empty result blocks access with a message.
         ' "EMPTY" opens the dialog to set a system password first. Any other value requires the
         ' system password dialog.
-        Dim models As String = modMain.AES_Decrypt(rSettings(44).ToString, gloAESPassword)
+        Dim strSystemPassword As String = modMain.AES_Decrypt(rSettings(44).ToString, gloAESPassword)
 
-        Select Case models
+        Select Case strSystemPassword
             Case ""
                 MsgBox("The SELRABEX Software Suite database was found to be in an unusable state. This is usually caused by someone attempting to remove the system password. Please contact support or resotre from a backup.")
             Case "EMPTY"
@@ -394,9 +394,9 @@ Partial Public Class frmMain
         'menu option to launch the user interface
         'Popup to check system password then dialog result then launch the user interface
         Dim returnValue As DialogResult
-        Dim models As String = modMain.AES_Decrypt(rSettings(44).ToString, gloAESPassword)
+        Dim strSystemPassword As String = modMain.AES_Decrypt(rSettings(44).ToString, gloAESPassword)
 
-        Select Case models
+        Select Case strSystemPassword
             Case ""
                 MsgBox("The SELRABEX Software Suite database was found to be in an unusable state. This is usually caused by someone attempting to remove the system password. Please contact support or resotre from a backup.")
             Case "EMPTY"
@@ -420,9 +420,9 @@ Partial Public Class frmMain
 
         If gloCurrentUser = "SYSTEM" Then
             'SYSTEM changes the new system password
-            Dim models As String = modMain.AES_Decrypt(rSettings(44).ToString, gloAESPassword)
+            Dim strSystemPassword As String = modMain.AES_Decrypt(rSettings(44).ToString, gloAESPassword)
 
-            Select Case models
+            Select Case strSystemPassword
                 Case ""
                     MsgBox("The SELRABEX Software Suite database was found to be in an unusable state. This is usually caused by someone attempting to remove the system password. Please contact support or resotre from a backup.")
                 Case "EMPTY"
