@@ -117,7 +117,7 @@ Partial Public Class frmMail
 				str277FileContents = str277FileContents.Replace(vbCrLf, "~")
 			ElseIf str277FileContents.Substring(105, 1) = vbCr Then
 				str277FileContents = str277FileContents.Replace(vbCr, "~")
-			ElseIf str277FileContents.Substring(106, 1) = vbLf Then
+			ElseIf str277FileContents.Substring(105, 1) = vbLf Then
 				str277FileContents = str277FileContents.Replace(vbLf, "~")
 			End If
 		End If

@@ -402,6 +402,34 @@ Public Class MailScreenTests
     End Sub
 
     ''' <summary>
+    ''' A 277 whose segments end in bare line feeds, with a second claim whose status names the billing
+    ''' provider (85), not one of the text report's own entities.
+    ''' </summary>
+    <Fact>
+    Public Sub ReadingALineFeedEnded277ShowsEachClaimWithItsOwnEntity()
+        File.WriteAllText(Path.Combine(sDownloads, "unix_status.277"), File.ReadAllText(MailTests.DataFile("claim_status.277")) _
+            .Replace("STC*A1:20:PR", "STC*A1:19:PR").Replace("SE*15*", "TRN*2*CLAIM1002~STC*A1:19:85*20261201**75~SE*17*").Replace("~", vbLf))
+        OpenMailOnAll()
+        SelectRow("unix_status.277")
+        Dim sReport As String = ""
+        Using tmr As New Timer With {.Interval = 50}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm As frmRptViewer In Application.OpenForms.OfType(Of frmRptViewer).ToList()
+                                         sReport = frm.CrystalReportViewer1.Controls(0).Text
+                                         frm.Close()
+                                     Next
+                                 End Sub
+            tmr.Start()
+            frmMail.cmdRead.PerformClick()
+        End Using
+        Dim sText As String = frmMail.rtb.Text
+        Assert.Contains("Status: Payer acknowledges receipt", sText)
+        Assert.Contains("CLAIM1002", sText.Substring(sText.IndexOf("Payer acknowledges receipt")))
+        Assert.Contains("Status: Entity acknowledges receipt", sText.Substring(sText.IndexOf("CLAIM1002")))
+        Assert.Contains("CLAIM1002", sReport)
+    End Sub
+
+    ''' <summary>
     ''' Check Mail for an FTP carrier (FA) beside a dial-up one (DM), against the local server that
     ''' the test command starts (LocalServers). A checked ready file of FA in frmStatus stays unsent.
     ''' </summary>
