@@ -206,7 +206,7 @@ SendAgain:
                 Dim dvDetailExclusions As New DataView
                 dvDetailExclusions.Table = tblClaimData
                 dvDetailExclusions.RowFilter = "PATHL=" & iPATHL & " AND SBRHL=" & iSBRHL & " AND PRVHL=" & iProvHL _
-                    & " AND DETAIL=" & iClaimNumber
+                    & " AND CLAIM=" & iDetailClaim & " AND DETAIL=" & iClaimNumber
                 For j = 0 To dvDetailExclusions.Count - 1
                     dvDetailExclusions.Item(j).Item(10) = True 'Turn on Excluded records...
                 Next

@@ -142,6 +142,25 @@ Public Class ClaimsTests
     End Sub
 
     <Fact>
+    Public Sub ErrorAnswer_ExcludeLine_LeavesOutThatLineOfThatClaimOnly()
+        ' DOE's claim gets a line 2 with a bad service date; DOE's second claim has a good line 2.
+        Dim fnLine As Func(Of Integer, String, String, String) = Function(n, sCode, sDate) "LX*" & n & "~" & vbCrLf & "SV1*HC:" & sCode & "*80.00*UN*1***1~" & vbCrLf & "DTP*472*D8*" & sDate & "~" & vbCrLf
+        File.WriteAllText(Path.Combine(strFolder, "claims_lines.837"), DataText("claims_error.837").Replace("12O.00", "200.00").Replace("HL*3*1*22*0~",
+            fnLine(2, "99214", "2024111X") & "CLM*PAT004*160.00***11:B:1*Y*A*Y*Y~" & vbCrLf & "HI*ABK:J0300~" & vbCrLf & fnLine(1, "99215", "20241115") & fnLine(2, "99216", "20241115") & "HL*3*1*22*0~"))
+        answers.OnError = Sub(frm) frm.cmdExcludeDetail.PerformClick()
+        ReDim aNewClaimFilesToProcess(1)
+        aNewClaimFilesToProcess(1) = Path.Combine(strFolder, "claims_lines.837")
+        WaitForCheck(Sub() V6.My.MyProject.Forms.frmCheckingProgress.Show())
+
+        Assert.Equal(1, answers.Errors.Count)
+        Dim strSent As String = QueuedText()
+        Assert.DoesNotContain("99214", strSent)
+        Assert.Contains("CLM*PAT001*", strSent)
+        Assert.Contains("SV1*HC:99216*", strSent)
+        Assert.Contains("This service detail line was EXCLUDED from the batch", V6Database.Query("SELECT ACTION FROM ERRORS").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+    End Sub
+
+    <Fact>
     Public Sub ErrorAnswer_Stop_QueuesNothing_AndYesSavesTheEditsSoFar()
         CheckErrorFile(Sub(frm) frm.cmdStop.PerformClick(), DialogResult.Yes)
         Assert.Equal("Save Edits Thus Far?", answers.Captions.Single)
