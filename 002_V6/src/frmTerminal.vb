@@ -111,7 +111,7 @@ Partial Public Class frmTerminal
           End Using
         Catch ex As Exception
           MsgBox(ex.Message)
-          Exit Sub
+          GoTo StepQuit
         End Try
       End Using
 

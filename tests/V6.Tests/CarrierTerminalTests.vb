@@ -261,6 +261,27 @@ Public Class CarrierTerminalTests
         V6.My.MyProject.Forms.frmStatus.lsvReadyFiles.Items.Clear()
     End Sub
 
+    <Fact>
+    Public Sub Terminal_AFailingPasswordQueryAfterConnectingHangsUpAndEndsTheRun()
+        Dim blnHungUp As Boolean
+        V6Database.Query("DROP TABLE FUTURE_PASSWORDS")
+        Try
+            Using bbs As Process = StartBBS("rd" & vbLf)
+                ReadyClaimFile()
+                frmTerminal.Show()
+                frmTerminal.cmdSendReceive.PerformClick()
+                blnHungUp = bbs.WaitForExit(5000)
+                If Not bbs.HasExited Then bbs.Kill()
+            End Using
+        Finally
+            V6Database.Query("CREATE TABLE [dbo].[FUTURE_PASSWORDS]([UID] [int] IDENTITY(1,1) NOT NULL, [PASSWORD] [varchar](50) NULL, [CARRIER] [varchar](10) NULL, [ORDER_INDEX] [int] NULL)")
+        End Try
+        Assert.Contains(msgBoxes.Texts, Function(s) s.Contains("FUTURE_PASSWORDS"))
+        Assert.True(blnHungUp)
+        Assert.False(Application.OpenForms.OfType(Of frmTerminal).Any())
+        V6.My.MyProject.Forms.frmStatus.lsvReadyFiles.Items.Clear()
+    End Sub
+
     ''' <summary>
     ''' FTP send and receive (frmFTP, frmMain's FTP button) against the local servers that the
     ''' test command starts (LocalServers), by FTP and by SFTP, from two download paths typed
