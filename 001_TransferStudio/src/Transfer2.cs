@@ -559,7 +559,7 @@ namespace TransferStudio
 		[
 			Browsable(true),
 			Category("File Transfer"),
-			DefaultValue(TransferProtocol.Zmodem),
+			DefaultValue(TransferProtocol.Ymodem),
 			Description("Type of protocol to use in the file transfer.")
 		]
 		public TransferProtocol Protocol

@@ -1,4 +1,5 @@
 using System;
+using System.ComponentModel;
 using System.IO;
 using System.Linq;
 using System.Net;
@@ -28,6 +29,14 @@ namespace TransferStudio.Tests
             byte[] check = Encoding.ASCII.GetBytes("123456789");
             Assert.Equal(0xCBF43926u, Crc32.QuickValue(check, 0, check.Length));
             Assert.Equal(0xCBF43926u, Crc32.QuickValue(new MemoryStream(check), check.Length));
+        }
+
+        /// <summary>A form's designer writes Zmodem out, as a new component starts with Ymodem.</summary>
+        [Fact]
+        public void Protocol_ZmodemChosenInTheDesignerIsSaved()
+        {
+            Transfer2 transfer = new Transfer2 { Protocol = TransferProtocol.Zmodem };
+            Assert.True(TypeDescriptor.GetProperties(transfer)["Protocol"].ShouldSerializeValue(transfer));
         }
 
         /// <summary>XMODEM carries no length: the last block arrives padded with CTRL-Z.</summary>
