@@ -464,20 +464,20 @@ Partial Public Class frmMail
             ' Select the node at the mouse position.
             If Not (tvwFolders.SelectedNode Is TargetNode) Then
                 Me.tvwFolders.SelectedNode = TargetNode
-
-                Dim MovingNode As TreeNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
-
-                ' The walk goes up from the target through its ancestors. If it meets the dragged
-                ' node, the drop would put a folder inside itself or one of its own subfolders, so
-                ' the drop is refused.
-                While Not (TargetNode Is Nothing)
-                    If (TargetNode Is MovingNode) Then
-                        e.Effect = DragDropEffects.None
-                        Exit Sub
-                    End If
-                    TargetNode = TargetNode.Parent
-                End While
             End If
+
+            Dim MovingNode As TreeNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
+
+            ' The walk goes up from the target through its ancestors. If it meets the dragged
+            ' node, the drop would put a folder inside itself or one of its own subfolders, so
+            ' the drop is refused.
+            While Not (TargetNode Is Nothing)
+                If (TargetNode Is MovingNode) Then
+                    e.Effect = DragDropEffects.None
+                    Exit Sub
+                End If
+                TargetNode = TargetNode.Parent
+            End While
 
             e.Effect = DragDropEffects.Move
         ElseIf (e.Data.GetDataPresent("System.Windows.Forms.DataGridViewSelectedRowCollection", True)) Then

@@ -238,6 +238,34 @@ Public Class MailScreenTests
         Assert.Null(frmMail.tvwFolders.Nodes("PAYERS"))
     End Sub
 
+    ''' <summary>
+    ''' A folder dragged over itself (the node selected as the drag starts) and over its subfolder, the
+    ''' mouse moving twice within each, as the tree raises DragOver.
+    ''' </summary>
+    <Fact>
+    Public Sub AFolderIsNeverDroppedIntoItselfOrItsSubfolder()
+        OpenMailOnAll()
+        frmMail.tvwFolders.SelectedNode = Nothing
+        Using New Answerer("OK", "Payers")
+            frmMail.cmdAddFolder.PerformClick()
+        End Using
+        Dim nodPayers As TreeNode = frmMail.tvwFolders.Nodes("PAYERS")
+        frmMail.tvwFolders.SelectedNode = nodPayers
+        Using New Answerer("OK", "Medicare")
+            frmMail.cmdAddFolder.PerformClick()
+        End Using
+        nodPayers.ExpandAll()
+        frmMail.tvwFolders.SelectedNode = nodPayers
+        Dim miDragOver As Reflection.MethodInfo = GetType(frmMail).GetMethod("tvwFolders_DragOver", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each nodTarget As TreeNode In {nodPayers, nodPayers, nodPayers.Nodes(0), nodPayers.Nodes(0)}
+            Dim ptAt As Drawing.Point = frmMail.tvwFolders.PointToScreen(New Drawing.Point(nodTarget.Bounds.Left + 2, nodTarget.Bounds.Top + 2))
+            Dim e As New DragEventArgs(New DataObject(nodPayers), 0, ptAt.X, ptAt.Y, DragDropEffects.Move, DragDropEffects.Move)
+            miDragOver.Invoke(frmMail, {frmMail.tvwFolders, e})
+            Assert.Same(nodTarget, frmMail.tvwFolders.SelectedNode)
+            Assert.Equal(DragDropEffects.None, e.Effect)
+        Next
+    End Sub
+
     <Fact>
     Public Sub RuleSavedInTheEditorIsAppliedAtTheNextLoad()
         frmMailRules.Show()
