@@ -319,9 +319,9 @@ Partial Public Class frmERAAutopostWizard
             txtNote.Parent = flxGrid
             txtNote.BringToFront()
             ' This second placement, made after the box is moved into the grid, is the one that
-            ' sets its final bounds.
-            txtNote.SetBounds(.Left + .CellLeft, .Top + .CellTop, _
-            .CellWidth, .CellHeight)
+            ' sets its final bounds: the cell's, converted from twips, within the grid.
+            txtNote.SetBounds(TwipsToPixels(.CellLeft), TwipsToPixels(.CellTop), _
+            TwipsToPixels(.CellWidth), TwipsToPixels(.CellHeight))
             txtNote.Text = .Text
             txtNote.SelectionLength = Len(.Text)
 

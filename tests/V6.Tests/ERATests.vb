@@ -202,6 +202,13 @@ Public Class ERATests
         frm.flxGrid.Row = iX
         ClickGrid(frm)
         Assert.Equal(Chr(168), frm.flxGrid.TextMatrix(iX, 6))
+
+        ' A click on a line's note opens the note editor over that cell (15 twips a pixel).
+        frm.flxGrid.Row = GridRow(frm, "P", "1001")
+        frm.flxGrid.Col = 18
+        ClickGrid(frm)
+        Assert.True(frm.txtNote.Visible)
+        Assert.Equal({frm.flxGrid.CellLeft \ 15, frm.flxGrid.CellTop \ 15, frm.flxGrid.CellWidth \ 15}, {frm.txtNote.Left, frm.txtNote.Top, frm.txtNote.Width})
     End Sub
 
     <Fact>
