@@ -265,9 +265,11 @@ Partial Public Class frmBackup
             ElseIf optOccursMonthly.Checked = True Then
                 Dim trig As New MonthlyTrigger(1, MonthsOfTheYear.AllMonths)
                 trig.StartBoundary = Today
+                td.Triggers.Add(trig)
             ElseIf optOccursOnce.Checked = True Then
                 Dim trig As New TimeTrigger
                 trig.StartBoundary = Today
+                td.Triggers.Add(trig)
             ElseIf optOccursWeekly.Checked = True Then
                 Dim trig As New WeeklyTrigger(DaysOfTheWeek.Sunday, 1)
                 trig.DaysOfWeek = DaysOfTheWeek.Monday Or DaysOfTheWeek.Saturday
