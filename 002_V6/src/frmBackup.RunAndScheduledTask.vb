@@ -161,8 +161,9 @@ Partial Public Class frmBackup
             newTask.Principal.LogonType = TaskLogonType.InteractiveToken
 
             ' Writes today's date back into the box because every trigger below builds its
-            ' StartBoundary from this text together with tmStart.
-            If Not IsDate(txtTaskStartDate.Text) Then
+            ' StartBoundary from this text together with tmStart. The box holds month-first text (its
+            ' mask and the date picker), so it is read month-first whatever the machine's date order.
+            If Not Date.TryParse(txtTaskStartDate.Text, Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, Nothing) Then
                 txtTaskStartDate.Text = Format((Today), "MM/dd/yyyy")
             End If
 
@@ -178,7 +179,7 @@ Partial Public Class frmBackup
             'Need to account for timings
             If optOccursComputerStarts.Checked Then
                 Dim newTrigger As Trigger = New BootTrigger()
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 ' A blank or unparseable end date leaves the trigger with no end.
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
@@ -186,7 +187,7 @@ Partial Public Class frmBackup
                 newTask.Triggers.Add(newTrigger)
             ElseIf optOccursDaily.Checked And optDailyEvery.Checked Then 'Daily - every "x" days
                 Dim newTrigger As Trigger = New DailyTrigger(1)
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
                 End If
@@ -198,7 +199,7 @@ Partial Public Class frmBackup
                 ' The constructor's Sunday is replaced below by Monday to Friday with a one-week
                 ' interval.
                 Dim newTrigger As Trigger = New WeeklyTrigger(DaysOfTheWeek.Sunday, 1)
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
                 End If
@@ -207,7 +208,7 @@ Partial Public Class frmBackup
                 newTask.Triggers.Add(newTrigger)
             ElseIf optOccursMonthly.Checked And optMonthOnDayOfMonth.Checked Then 'Monthly day "x" of the month
                 Dim newTrigger As Trigger = New MonthlyTrigger(1, MonthsOfTheYear.AllMonths)
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
                 End If
@@ -349,7 +350,7 @@ Partial Public Class frmBackup
                 ' The constructor values (Sunday, all months, first week) stay in force for any
                 ' part the text boxes below do not replace.
                 Dim newTrigger As Trigger = New MonthlyDOWTrigger(DaysOfTheWeek.Sunday, MonthsOfTheYear.AllMonths, WhichWeek.FirstWeek)
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
                 End If
@@ -402,14 +403,14 @@ Partial Public Class frmBackup
                 newTask.Triggers.Add(newTrigger)
             ElseIf optOccursOnce.Checked Then 'One time at "x" time
                 Dim newTrigger As Trigger = New TimeTrigger()
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
                 End If
                 newTask.Triggers.Add(newTrigger)
             ElseIf optOccursWeekly.Checked Then 'Weekly on selected days
                 Dim newTrigger As Trigger = New WeeklyTrigger(DaysOfTheWeek.Sunday, 1)
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
                 End If
@@ -430,7 +431,7 @@ Partial Public Class frmBackup
                 newTask.Triggers.Add(newTrigger)
             Else 'Run once at 'x' time
                 Dim newTrigger As Trigger = New TimeTrigger()
-                newTrigger.StartBoundary = CDate(txtTaskStartDate.Text & " " & tmStart.Text)
+                newTrigger.StartBoundary = Date.Parse(txtTaskStartDate.Text & " " & tmStart.Text, Globalization.CultureInfo.InvariantCulture)
                 If txtTaskEndsOn.Text <> "" AndAlso IsDate(txtTaskEndsOn.Text) Then
                     newTrigger.EndBoundary = CDate(txtTaskEndsOn.Text)
                 End If

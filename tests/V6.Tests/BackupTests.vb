@@ -143,6 +143,24 @@ Public Class BackupTests
         Assert.Equal("-B" & intID, actRun.Arguments)
         Assert.Equal(New DateTime(2027, 1, 5), tskTask.Definition.Triggers.OfType(Of DailyTrigger).Single.StartBoundary.Date)
 
+        ' On a machine that writes dates day-first, the month-first box reads the same, and an empty
+        ' box starts the task today.
+        Dim ciMachine As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim adteStarts As New List(Of Date)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            For Each strStart As String In {"01/05/2027", ""}
+                frm.txtTaskStartDate.Text = strStart
+                frm.cmdSave.PerformClick()
+                Using ts As New TaskService()
+                    adteStarts.Add(ts.RootFolder.Tasks.Single(Function(t) t.Name = strTask).Definition.Triggers.OfType(Of DailyTrigger).Single.StartBoundary.Date)
+                End Using
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = ciMachine
+        End Try
+        Assert.Equal({New DateTime(2027, 1, 5), Today}, adteStarts)
+
         ' Installed, the task starts V6.exe in the program's folder: the task a changed schedule removes.
         Using ts As New TaskService()
             actRun.Path = Path.Combine(V6.My.MyProject.Application.Info.DirectoryPath, "V6.exe")
