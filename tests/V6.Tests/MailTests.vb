@@ -121,6 +121,22 @@ Public Class MailScreenTests
         Next
     End Sub
 
+    ''' <summary>Reads the selected mail; returns what the modal report viewer showed, and closes it.</summary>
+    Private Shared Function ReadShowingReport() As String
+        Dim sReport As String = ""
+        Using tmr As New Timer With {.Interval = 50}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm As frmRptViewer In Application.OpenForms.OfType(Of frmRptViewer).ToList()
+                                         sReport = frm.CrystalReportViewer1.Controls(0).Text
+                                         frm.Close()
+                                     Next
+                                 End Sub
+            tmr.Start()
+            frmMail.cmdRead.PerformClick()
+        End Using
+        Return sReport
+    End Function
+
     Private Function Mail(ByVal sName As String) As DataRow
         Dim tbl As DataTable = V6Database.Query("SELECT * FROM MAIL WHERE NAME=@Name", "@Name", sName)
         If tbl.Rows.Count = 0 Then Return Nothing
@@ -188,17 +204,7 @@ Public Class MailScreenTests
         ' (277Schema.xsd and ClaimStatus.rpt beside the program): the viewer is modal, so a timer
         ' reads what it shows and closes it.
         SelectRow("claim_status.277")
-        Dim sReport As String = ""
-        Using tmr As New Timer With {.Interval = 50}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As frmRptViewer In Application.OpenForms.OfType(Of frmRptViewer).ToList()
-                                         sReport = frm.CrystalReportViewer1.Controls(0).Text
-                                         frm.Close()
-                                     Next
-                                 End Sub
-            tmr.Start()
-            frmMail.cmdRead.PerformClick()
-        End Using
+        Dim sReport As String = ReadShowingReport()
         Assert.Contains("ANSI 277 Claim Status Report", frmMail.rtb.Text)
         Assert.Contains("CLAIM1001", sReport)
         Assert.Contains("Accepted for processing.", sReport)
@@ -439,17 +445,7 @@ Public Class MailScreenTests
             .Replace("STC*A1:20:PR", "STC*A1:19:PR").Replace("SE*15*", "TRN*2*CLAIM1002~STC*A1:19:85*20261201**75~SE*17*").Replace("~", vbLf))
         OpenMailOnAll()
         SelectRow("unix_status.277")
-        Dim sReport As String = ""
-        Using tmr As New Timer With {.Interval = 50}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As frmRptViewer In Application.OpenForms.OfType(Of frmRptViewer).ToList()
-                                         sReport = frm.CrystalReportViewer1.Controls(0).Text
-                                         frm.Close()
-                                     Next
-                                 End Sub
-            tmr.Start()
-            frmMail.cmdRead.PerformClick()
-        End Using
+        Dim sReport As String = ReadShowingReport()
         Dim sText As String = frmMail.rtb.Text
         Assert.Contains("Status: Payer acknowledges receipt", sText)
         Assert.Contains("CLAIM1002", sText.Substring(sText.IndexOf("Payer acknowledges receipt")))
