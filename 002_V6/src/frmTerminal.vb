@@ -241,16 +241,26 @@ Partial Public Class frmTerminal
 
 GetReports:
         ' Each announced report is downloaded and then acknowledged. "ACTIVITY" (choice 1) is
-        ' downloaded last and ends the loop without an acknowledgement. Any other reply goes to
-        ' MyError.
+        ' downloaded last and ends the loop without an acknowledgement. Any other reply, or a
+        ' download that fails, goes to MyError.
         Do
           strArray = Split("SENDING REPORT|ACTIVITY|PAYMENT", "|")
           strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
           Select Case intChoice
             Case 0, 2
-              fileTransfer.Download()
+              Try
+                fileTransfer.Download()
+              Catch ex As Exception
+                MsgBox(ex.Message)
+                GoTo MyError
+              End Try
             Case 1
-              fileTransfer.Download()
+              Try
+                fileTransfer.Download()
+              Catch ex As Exception
+                MsgBox(ex.Message)
+                GoTo MyError
+              End Try
               Exit Do
             Case Else
               GoTo MyError
@@ -1192,7 +1202,16 @@ SkipUp:
         AddStatus("Waiting 10 Seconds")
         WaitTime(10)
         fileTransfer.AutoShowStatusDialog = True
-        fileTransfer.Download()
+        Try
+          fileTransfer.Download()
+        Catch ex As Exception
+          ' "Too many errors" is taken as nothing waiting, as in the other scripts.
+          If ex.Message.Contains("Too many errors") Then
+            AddStatus("No Files Available for Download")
+          Else
+            MsgBox(ex.Message)
+          End If
+        End Try
         WaitTime(10)
         bytes = Encoding.Default.GetBytes("$BCBSF$ LOGOFF EOR=CRLF $BCBSF$")
         ms = New MemoryStream(bytes)
@@ -1313,7 +1332,12 @@ SkipUp:
         If blnTimeOut = False Then
           GoTo MyError
         End If
-        fileTransfer.Download()
+        Try
+          fileTransfer.Download()
+        Catch ex As Exception
+          MsgBox(ex.Message)
+          GoTo MyError
+        End Try
 
       Case "MC", "MP" 'MEDI-CAL
         AddStatus("Attempting to log onto the Medi-Cal system")
@@ -1447,7 +1471,12 @@ SkipUp:
                 strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
                 Select Case intChoice
                   Case 0
-                    fileTransfer.Download()
+                    Try
+                      fileTransfer.Download()
+                    Catch ex As Exception
+                      MsgBox(ex.Message)
+                      GoTo MyError
+                    End Try
                   Case 1
                     GoTo StepQuit
                   Case Else
@@ -1566,7 +1595,12 @@ SkipSend:
           strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
           Select Case intChoice
             Case 0
-              fileTransfer.Download()
+              Try
+                fileTransfer.Download()
+              Catch ex As Exception
+                MsgBox(ex.Message)
+                GoTo MyError
+              End Try
             Case 1
               GoTo StepQuit
             Case Else
@@ -1643,7 +1677,12 @@ SkipSend:
           strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
           Select Case intChoice
             Case 0
-              fileTransfer.Download()
+              Try
+                fileTransfer.Download()
+              Catch ex As Exception
+                MsgBox(ex.Message)
+                GoTo MyError
+              End Try
             Case 1
               AddStatus("No More Files Found to Download")
               Exit Do
@@ -1777,7 +1816,12 @@ SkipSend:
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
         Select Case intChoice
           Case 0
-            fileTransfer.Download()
+            Try
+              fileTransfer.Download()
+            Catch ex As Exception
+              MsgBox(ex.Message)
+              GoTo MyError
+            End Try
             AddStatus("Downloading BCL File")
             strMessage = modemAuto.ReadUntil(3000, "continue", blnTimeOut)
             If blnTimeOut = False Then
@@ -1802,7 +1846,12 @@ SkipSend:
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
         Select Case intChoice
           Case 0
-            fileTransfer.Download()
+            Try
+              fileTransfer.Download()
+            Catch ex As Exception
+              MsgBox(ex.Message)
+              GoTo MyError
+            End Try
             strMessage = modemAuto.ReadUntil(3000, "continue", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
@@ -1826,7 +1875,12 @@ SkipSend:
         strMessage = modemAuto.ReadUntil(4000, strArray, intChoice)
         Select Case intChoice
           Case 0
-            fileTransfer.Download()
+            Try
+              fileTransfer.Download()
+            Catch ex As Exception
+              MsgBox(ex.Message)
+              GoTo MyError
+            End Try
             strMessage = modemAuto.ReadUntil(3000, "continue", blnTimeOut)
             If blnTimeOut = False Then
               GoTo MyError
@@ -1917,7 +1971,12 @@ SkipBPsend:
         Select Case intChoice
           Case 0
             AddStatus("Downloading Acknowledgement Reports")
-            fileTransfer.Download()
+            Try
+              fileTransfer.Download()
+            Catch ex As Exception
+              MsgBox(ex.Message)
+              GoTo MyError
+            End Try
           Case 1
             AddStatus("No Reports Available at this time")
             modemAuto.Write(vbCr)
@@ -1946,7 +2005,12 @@ SkipBPsend:
         Select Case intChoice
           Case 0
             AddStatus("Downloading Submission Analysis Reports")
-            fileTransfer.Download()
+            Try
+              fileTransfer.Download()
+            Catch ex As Exception
+              MsgBox(ex.Message)
+              GoTo MyError
+            End Try
           Case 1
             AddStatus("No Submission Analysis Report Available at this time")
           Case Else
@@ -1970,7 +2034,12 @@ SkipBPsend:
         Select Case intChoice
           Case 0
             AddStatus("Downloading ERA Files")
-            fileTransfer.Download()
+            Try
+              fileTransfer.Download()
+            Catch ex As Exception
+              MsgBox(ex.Message)
+              GoTo MyError
+            End Try
           Case 1
             AddStatus("No Reports Available at this time")
             modemAuto.Write(vbCr & vbCr)
@@ -2118,7 +2187,12 @@ SkipBPsend:
           GoTo MyError
         End If
         AddStatus("Downloading Mail")
-        fileTransfer.Download()
+        Try
+          fileTransfer.Download()
+        Catch ex As Exception
+          MsgBox(ex.Message)
+          GoTo MyError
+        End Try
         strMessage = modemAuto.ReadUntil(3000, "help:", blnTimeOut)
         If blnTimeOut = False Then
           GoTo MyError

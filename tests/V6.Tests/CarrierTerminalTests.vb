@@ -219,6 +219,25 @@ Public Class CarrierTerminalTests
         Assert.Equal("report.txt", V6Database.Query("SELECT NAME FROM MAIL").Rows(0)(0))
     End Sub
 
+    ''' <summary>A report announced that never comes: the run shows it, hangs up and records the batch it sent.</summary>
+    <Fact>
+    Public Sub Terminal_AnnouncedReportThatNeverComesEndsTheRunAndKeepsTheSentBatch()
+        Using bbs As Process = StartBBS("printf 'login:'; rd" & vbLf &
+                                        "printf 'Password:'; rd" & vbLf &
+                                        "printf 'AECN: START'; rd" & vbLf &
+                                        "printf 'OK'; rz -q -y" & vbLf &
+                                        "printf 'RECEIVED CLAIMS'; rd" & vbLf &
+                                        "printf 'SENDING REPORT'" & vbLf)
+            ReadyClaimFile()
+            frmTerminal.Show()
+            frmTerminal.cmdSendReceive.PerformClick()
+            If Not bbs.HasExited Then bbs.Kill()
+        End Using
+        Assert.Contains(msgBoxes.Texts, Function(s) s.Contains("lost connection"))
+        Assert.Equal(0, V6Database.Query("SELECT * FROM OUTBOX").Rows.Count)
+        Assert.False(Application.OpenForms.OfType(Of frmTerminal).Any())
+    End Sub
+
     <Fact>
     Public Sub Terminal_ConnectByHandShowsTheBBSAndHangsUp()
         If Not File.Exists("/usr/bin/socat") Then Return
