@@ -854,32 +854,44 @@ namespace TransferStudio
 		}
 		/// <summary>
 		/// The engine's EndSession gets true only when no exception arrived. The status is set
-		/// before the EndSession event, so handlers read the final outcome. The exception is then
-		/// rethrown to the original caller.
+		/// before the EndSession event, so handlers read the final outcome. As on the download
+		/// side, an exception while ending the session sets the status to Failed, the event fires
+		/// in finally, and the exception that arrived first is rethrown to the original caller.
 		/// </summary>
 		private void AfterUpload(Exception exception)
 		{
-			if (this.transferEngine != null)
+			try
 			{
-				this.transferEngine.EndSession(exception == null);
+				if (this.transferEngine != null)
+				{
+					this.transferEngine.EndSession(exception == null);
+				}
+				if (exception == null) 
+				{
+					this.status = TransferStatus.Completed;
+				}
+				else if (exception is TransferLocalCanceledException) 
+				{
+					this.status = TransferStatus.CanceledByLocal;
+				} 
+				else if (exception is TransferRemoteCanceledException)
+				{
+					this.status = TransferStatus.CanceledByRemote;
+				}
+				else
+				{
+					this.status = TransferStatus.Failed;
+				}
 			}
-			if (exception == null) 
+			catch (Exception e)
 			{
-				this.status = TransferStatus.Completed;
+				status = TransferStatus.Failed;
+				if (exception == null) exception = e;
 			}
-			else if (exception is TransferLocalCanceledException) 
+			finally
 			{
-				this.status = TransferStatus.CanceledByLocal;
-			} 
-			else if (exception is TransferRemoteCanceledException)
-			{
-				this.status = TransferStatus.CanceledByRemote;
+				FireEndSession();
 			}
-			else
-			{
-				this.status = TransferStatus.Failed;
-			}
-			FireEndSession();
 			if (exception != null)
 			{
 				throw exception;

@@ -101,6 +101,25 @@ namespace TransferStudio.Tests
         }
 
         /// <summary>
+        /// A link that is gone before the receiver asks: the upload fails, and so does the cancel
+        /// sequence that ends the session. The session still ends, Failed, with its event.
+        /// </summary>
+        [Fact]
+        public void Ymodem_UploadOnADroppedLink_EndsFailed()
+        {
+            int ended = 0;
+            Raw<object>(TransferProtocol.Ymodem, far => { }, transfer =>
+            {
+                transfer.EndSession += (s, e) => ended++;
+                transfer.Connection.Close();
+                Assert.Throws<TransferException>(() => transfer.Upload(new MemoryStream(data), "claims.837"));
+                Assert.Equal(TransferStatus.Failed, transfer.Status);
+                return null;
+            });
+            Assert.True(ended > 0);
+        }
+
+        /// <summary>
         /// A receiver that answers only with headers whose CRC is wrong: the ZMODEM sender gives up
         /// instead of waiting for ever.
         /// </summary>
