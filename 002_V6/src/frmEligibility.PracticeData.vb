@@ -9,9 +9,9 @@ Partial Public Class frmEligibility
         lblNextAppt.Tag = ""
         lblNextAppt.Text = ""
 
-        ' TOP 1 with ORDER BY [APPT DATE] DESC returns the latest appointment inside the window,
-        ' so the While below sees at most one row.
-        Using SQLcmdApt As New SqlCommand("SELECT TOP 1 Appointment.*, Resource.Name AS Resource_Name FROM [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.[APPOINTMENT] LEFT OUTER JOIN [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.Resource ON [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.Appointment.Resource = [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.Resource.[Resource Key] WHERE [CHART]=@Chart AND [Appt Date] >= @TODAY AND [Appt Date] <= @2Weeks ORDER BY [APPT DATE] DESC", cnSQL)
+        ' TOP 1 with ORDER BY [APPT DATE], [APPT TIME] returns the earliest appointment inside the
+        ' window, so the While below sees at most one row.
+        Using SQLcmdApt As New SqlCommand("SELECT TOP 1 Appointment.*, Resource.Name AS Resource_Name FROM [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.[APPOINTMENT] LEFT OUTER JOIN [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.Resource ON [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.Appointment.Resource = [" & sPracticeDBNames(cboPractices.SelectedIndex) & "].dbo.Resource.[Resource Key] WHERE [CHART]=@Chart AND [Appt Date] >= @TODAY AND [Appt Date] <= @2Weeks ORDER BY [APPT DATE], [APPT TIME]", cnSQL)
 
             With SQLcmdApt
                 .Parameters.AddWithValue("@Chart", txtPAT.Text)
@@ -78,7 +78,7 @@ Partial Public Class frmEligibility
                         asReturnPtInfo(7) = rd2("Middle Initial").ToString
                         asReturnPtInfo(8) = rd2("State").ToString
                         asReturnPtInfo(9) = rd2("Zip Code").ToString
-                        asReturnPtInfo(10) = rd2("Sex")
+                        asReturnPtInfo(10) = rd2("Sex").ToString
 
                         ' For last "Doe", first "Jane" and middle "Q" this gives "Doe, Jane Q".
                         asReturnPtInfo(11) = rd2("Last Name").ToString & ", " & rd2("First Name").ToString & " " & rd2("Middle Initial").ToString
