@@ -168,7 +168,7 @@ Partial Public Class frmEligibility
                     If txtInsCategoryFrom.Text = txtInsCategoryTo.Text Then
                         strWhere &= " AND (INSURANCE.[Pri Ins Category] =@InsCategoryTo OR INSURANCE.[Sec Ins Category] =@InsCategoryTo OR INSURANCE.[Ter Ins Category]=@InsCategoryTo)"
                     Else
-                        strWhere &= " AND ((INSURANCE.[Pri Ins Category] >=@InsCategoryFrom AND INSURANCE.[Pri Ins Category] <=@InsCategoryTo) OR INSURANCE.[Sec Ins Category] <=@InsCategoryTo OR INSURANCE.[Ter Ins Category]<=@InsCategoryTo)"
+                        strWhere &= " AND ((INSURANCE.[Pri Ins Category] >=@InsCategoryFrom AND INSURANCE.[Pri Ins Category] <=@InsCategoryTo) OR (INSURANCE.[Sec Ins Category] >=@InsCategoryFrom AND INSURANCE.[Sec Ins Category] <=@InsCategoryTo) OR (INSURANCE.[Ter Ins Category] >=@InsCategoryFrom AND INSURANCE.[Ter Ins Category]<=@InsCategoryTo))"
                     End If
                 End If
                 strWhere &= BuildWhereClause(txtPrimaryInsuranceFrom.Text, txtPrimaryInsuranceTo.Text, "Patient.[Primary Code]")

@@ -153,6 +153,44 @@ Public Class EligibilityTests
         Assert.False(frmEligibility.cmdAdd.Enabled)
     End Sub
 
+    ''' <summary>
+    ''' A patient is filled in from the practice with the earliest appointment of the next two
+    ''' weeks; one with no sex recorded is filled in all the same, and cannot be added.
+    ''' </summary>
+    <Fact>
+    Public Sub SingleRequest_PatientFilledWithTheNextAppointmentAndNoSexRecorded()
+        V6Database.Query("INSERT INTO [SampleClinic].dbo.Appointment ([Unique ID],[Chart],[Provider],[Resource],[Appt Date],[Appt Time],[Status],[Eligibility Verification Status],[ServiceTypeCode]) VALUES (3,'C0002','CDR1',2,@D,'1753-01-01 08:00:00',0,-1,'')", "@D", Today.AddDays(5))
+        V6Database.Query("UPDATE [SampleClinic].dbo.Patient SET Sex=NULL WHERE [Chart Number]='C0002'")
+        Try
+            Using oAnswer As New Answerer
+                OpenOnPatient("C0002")
+                Assert.Empty(oAnswer.Texts)
+            End Using
+            Assert.Contains(FormatDateTime(Today.AddDays(1), DateFormat.ShortDate), frmEligibility.lblNextAppt.Text)
+            Assert.Equal("MEM2002", frmEligibility.txtInsuranceID.Text)
+            Assert.Equal(-1, frmEligibility.cboPtSex.SelectedIndex)
+            Assert.False(frmEligibility.cmdAdd.Enabled)
+        Finally
+            V6Database.Query("DELETE FROM [SampleClinic].dbo.Appointment WHERE [Unique ID]=3; UPDATE [SampleClinic].dbo.Patient SET Sex=1 WHERE [Chart Number]='C0002'")
+        End Try
+    End Sub
+
+    ''' <summary>A job that looks patients up by insurance category lists those whose categories lie in the range.</summary>
+    <Fact>
+    Public Sub Job_InsuranceCategoryRangeLeavesOutPatientsBelowIt()
+        frmEligibility.Show()
+        frmEligibility.cmdAddJob.PerformClick()
+        frmEligibility.cboJobPractice.SelectedIndex = frmEligibility.cboJobPractice.Items.IndexOf("SampleClinic")
+        frmEligibility.cboJobWhen.SelectedIndex = 1
+        frmEligibility.cboJobSpecialties.SelectedIndex = frmEligibility.cboJobSpecialties.FindString("30 ")
+        frmEligibility.cmdAddSpecialty.PerformClick()
+        frmEligibility.ckJobIgnorePatients.Checked = True
+        frmEligibility.txtInsCategoryFrom.Text = "D"
+        frmEligibility.txtInsCategoryTo.Text = "Z"
+        frmEligibility.cmdJobRunNow.PerformClick()
+        Assert.Equal(1, frmEligibility.flxApptSchedule.Rows.Count)
+    End Sub
+
     <Fact>
     Public Sub Job_SavedReloadedAndRun_ListsTomorrowsPatientsAndSendsThemAsOneBatch()
         frmEligibility.Show()
