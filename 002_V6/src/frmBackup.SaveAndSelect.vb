@@ -406,8 +406,9 @@ FindNextFolder:
                 Exit Sub
             End If
             ' A node whose path starts sServerPath lies on the way down, so its children are
-            ' searched next.
-            If sServerPath.ToUpper.StartsWith(sPath) = True Then
+            ' searched next. Both end in a separator for the test, so a sibling whose name is a
+            ' prefix of the next folder (DATA before DATABACKUP) is passed by.
+            If (sServerPath.ToUpper & "\").StartsWith(sPath.TrimEnd("\"c) & "\") = True Then
                 'See if we have the sub folders
                 If nodThis.Nodes.Count = 0 Then
                     Using cmd As New SqlClient.SqlCommand("xp_dirtree @Folder, 1, 0", cnSQL)

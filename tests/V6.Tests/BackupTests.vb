@@ -75,6 +75,11 @@ Public Class BackupTests
     Public Sub SaveJob_WritesEveryTabAndReloads()
         Dim frm As frmBackup = OpenBackup()
         NewJob(frm, "Nightly")
+        ' The folder is picked out again in the server's tree past a sibling whose name starts it.
+        Directory.CreateDirectory(Path.Combine(strFolder, "Data"))
+        Directory.CreateDirectory(Path.Combine(strFolder, "DataBackup"))
+        Dim strTarget As String = "C:" & Path.Combine(strFolder, "DataBackup").Replace("/", "\")
+        frm.txtFullPath.Text = strTarget
         frm.optOccursWeekly.Checked = True
         frm.ckMonday.Checked = True
         frm.ckFriday.Checked = True
@@ -100,7 +105,8 @@ Public Class BackupTests
         Assert.True(frm.ckCompress.Checked AndAlso frm.ckCompressEncryptZipFile.Checked)
         Assert.Equal("zip-pw", frm.txtCompressPassword.Text)
         Assert.Equal(3D, frm.udRemoveCopies.Value)
-        Assert.Equal(strFolder, frm.txtFullPath.Text)
+        Assert.Equal(strTarget, frm.txtFullPath.Text)
+        Assert.Equal("DataBackup", frm.tvwFiles.SelectedNode.Text)
         Assert.False(frm.cmdSave.Enabled)
     End Sub
 
