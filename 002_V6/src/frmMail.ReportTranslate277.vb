@@ -643,6 +643,8 @@ Partial Public Class frmMail
 						strClaimStatusDesc3 = ""
 						strClaimEntity3 = ""
 						strUDF1 = ""
+						' A status with no DTP*472 of its own keeps no earlier status's service date.
+						dtServiceDate = Nothing
 						' At service level the procedure code was just read from the preceding SVC
 						' segment, so it is cleared only for a claim-level STC.
 						If r277level = "C" Then

@@ -451,6 +451,10 @@ Public Class MailScreenTests
         Assert.Contains("CLAIM1002", sText.Substring(sText.IndexOf("Payer acknowledges receipt")))
         Assert.Contains("Status: Entity acknowledges receipt", sText.Substring(sText.IndexOf("CLAIM1002")))
         Assert.Contains("CLAIM1002", sReport)
+        ' The second claim has no service date of its own, so it shows not the first claim's.
+        Dim sDate As String = New Date(2026, 11, 1).ToShortDateString()
+        Assert.Contains(sDate, sReport.Split(CChar(vbLf)).First(Function(s) s.Contains("CLAIM1001")))
+        Assert.DoesNotContain(sDate, sReport.Split(CChar(vbLf)).First(Function(s) s.Contains("CLAIM1002")))
     End Sub
 
     ''' <summary>
