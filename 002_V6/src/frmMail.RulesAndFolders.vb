@@ -24,12 +24,9 @@ Partial Public Class frmMail
         Using cmd As New SqlCommand(strSQL, cnSQL)
             Try
                 Using drRules As SqlDataReader = cmd.ExecuteReader
-                    If drRules.HasRows Then
-                        dt = New DataTable
-                        dt.Load(drRules)
-                    Else
-                        Exit Sub
-                    End If
+                    ' An empty rules table still loads, so the mail is stamped below.
+                    dt = New DataTable
+                    dt.Load(drRules)
                 End Using
             Catch ex As Exception
                 MsgBox(ex.Message)
@@ -153,7 +150,7 @@ Partial Public Class frmMail
 
                                 If dt.Rows(i).Item(9).ToString = "1" Then
                                     blnMatchMade = True
-                                    strUpdate &= "UPDATE MAIL SET First_Viewed='" & CStr(Now()) & "', Last_Viewed='" & CStr(Now()) & "' WHERE UID=" & drMailToCheck.Item("UID") & ";" & vbNewLine
+                                    strUpdate &= "UPDATE MAIL SET First_Viewed='" & Now.ToString("yyyyMMdd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "', Last_Viewed='" & Now.ToString("yyyyMMdd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "' WHERE UID=" & drMailToCheck.Item("UID") & ";" & vbNewLine
                                 End If
                                 If Not dt.Rows(i).Item(12).ToString = "" Then
                                     blnMatchMade = True
@@ -184,6 +181,8 @@ Partial Public Class frmMail
                     updateCmd.ExecuteNonQuery()
                 Catch ex As Exception
                     MsgBox(ex.Message)
+                    ' The mail stays unstamped, so the rules are applied at the next load.
+                    Exit Sub
                 End Try
             End Using
         End If

@@ -274,17 +274,34 @@ Public Class MailScreenTests
 
     <Fact>
     Public Sub RuleSavedInTheEditorIsAppliedAtTheNextLoad()
+        ' Mail that came while there were no rules is stamped checked, so a later rule leaves it be.
+        File.Copy(MailTests.DataFile("claim_status.277"), Path.Combine(sDownloads, "old_status.277"))
+        OpenMailOnAll()
+        CloseMail()
         frmMailRules.Show()
         Dim tbl As DataTable = CType(frmMailRules.gridRules.DataSource, DataTable)
         Dim rRule As DataRow = tbl.NewRow()
         rRule("PRIORITY") = 1 : rRule("RuleName") = "277s" : rRule("FileType") = "277"
-        rRule("Action_Add_Note") = "claim status" : rRule("Action_Assign_Status") = "CHECK"
+        rRule("Action_Add_Note") = "claim status" : rRule("Action_Assign_Status") = "CHECK" : rRule("Action_Mark_Read") = 1
         tbl.Rows.Add(rRule)
         frmMailRules.cmdSave.PerformClick()
         Assert.Equal(1, V6Database.Query("SELECT * FROM MAIL_RULES WHERE FILETYPE='277'").Rows.Count)
 
         Download("claim_status.277", "carrier_notice.txt")
-        OpenMailOnAll()
+        ' The mark-read time goes into the batch as text that SQL Server reads whatever the
+        ' machine's date format (Korean puts the AM/PM word in its dates).
+        Dim ciMachine As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
+        Using oAnswer As New Answerer("OK")
+            Try
+                OpenMailOnAll()
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = ciMachine
+            End Try
+            Assert.Empty(oAnswer.Texts)
+        End Using
+        Assert.False(IsDBNull(Mail("claim_status.277")("First_Viewed")))
+        Assert.Equal("", Mail("old_status.277")("Note"))
         Assert.Equal("claim status", Mail("claim_status.277")("Note"))
         Assert.Equal("CHECK", Mail("claim_status.277")("Status_Code"))
         Assert.Equal("", Mail("carrier_notice.txt")("Note"))
