@@ -483,7 +483,12 @@ Partial Public Class frmMail
 
             Me.tvwFolders.SelectedNode = TargetNode
 
-            e.Effect = DragDropEffects.Copy
+            ' Rows dropped where there is no folder have nowhere to go.
+            If TargetNode Is Nothing Then
+                e.Effect = DragDropEffects.None
+            Else
+                e.Effect = DragDropEffects.Copy
+            End If
 
             Exit Sub
 

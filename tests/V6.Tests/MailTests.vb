@@ -246,10 +246,10 @@ Public Class MailScreenTests
 
     ''' <summary>
     ''' A folder dragged over itself (the node selected as the drag starts) and over its subfolder, the
-    ''' mouse moving twice within each, as the tree raises DragOver.
+    ''' mouse moving twice within each, as the tree raises DragOver; then mail rows over no folder.
     ''' </summary>
     <Fact>
-    Public Sub AFolderIsNeverDroppedIntoItselfOrItsSubfolder()
+    Public Sub AFolderIsNeverDroppedIntoItselfOrItsSubfolderNorMailOntoNoFolder()
         OpenMailOnAll()
         frmMail.tvwFolders.SelectedNode = Nothing
         Using New Answerer("OK", "Payers")
@@ -270,6 +270,11 @@ Public Class MailScreenTests
             Assert.Same(nodTarget, frmMail.tvwFolders.SelectedNode)
             Assert.Equal(DragDropEffects.None, e.Effect)
         Next
+        ' Mail rows over the empty space below the folders have nowhere to go.
+        Dim ptEmpty As Drawing.Point = frmMail.tvwFolders.PointToScreen(New Drawing.Point(2, frmMail.tvwFolders.ClientSize.Height - 2))
+        Dim eRows As New DragEventArgs(New DataObject("System.Windows.Forms.DataGridViewSelectedRowCollection", frmMail.flxMail.SelectedRows), 0, ptEmpty.X, ptEmpty.Y, DragDropEffects.Copy, DragDropEffects.Copy)
+        miDragOver.Invoke(frmMail, {frmMail.tvwFolders, eRows})
+        Assert.Equal(DragDropEffects.None, eRows.Effect)
     End Sub
 
     <Fact>
