@@ -182,6 +182,13 @@ Public Class CarrierTerminalTests
         Assert.Equal("NNNNNNNNN", V6Database.Query("SELECT FORMAT FROM MATRIX_5010P WHERE CARRIER='ZZ'").Rows(0)(0))
     End Sub
 
+    ''' <summary>The "BC" BBS up to its reports: log-on, then rz takes the claim file.</summary>
+    Private Const sBCLogOnAndUpload As String = "printf 'login:'; rd; echo ""$line"" > login.txt" & vbLf &
+                                                "printf 'Password:'; rd" & vbLf &
+                                                "printf 'AECN: START'; rd; echo ""$line"" > mode.txt" & vbLf &
+                                                "printf 'OK'; rz -q -y" & vbLf &
+                                                "printf 'RECEIVED CLAIMS'; rd" & vbLf
+
     ''' <summary>
     ''' Auto Send with the "BC" script: log-on, ZMODEM upload of the ready claim file to rz, then the
     ''' report that sz sends lands in the download folder, and mail imports it.
@@ -190,12 +197,7 @@ Public Class CarrierTerminalTests
     Public Sub Terminal_AutoSend_UploadsTheBatchAndDownloadsTheReport()
         If Not File.Exists("/usr/bin/sz") OrElse Not File.Exists("/usr/bin/socat") Then Return
         File.WriteAllText(Path.Combine(sBBS, "report.txt"), "Claims acknowledgment report" & vbCrLf & "Batch 77 accepted" & vbCrLf)
-        Using bbs As Process = StartBBS("printf 'login:'; rd; echo ""$line"" > login.txt" & vbLf &
-                                        "printf 'Password:'; rd" & vbLf &
-                                        "printf 'AECN: START'; rd; echo ""$line"" > mode.txt" & vbLf &
-                                        "printf 'OK'; rz -q -y" & vbLf &
-                                        "printf 'RECEIVED CLAIMS'; rd" & vbLf &
-                                        "printf 'ACTIVITY'; sz -q report.txt" & vbLf)
+        Using bbs As Process = StartBBS(sBCLogOnAndUpload & "printf 'ACTIVITY'; sz -q report.txt" & vbLf)
             ReadyClaimFile()
             frmTerminal.Show()
             Assert.Equal("BC", gloCurrentCarrierAbbr)
@@ -222,12 +224,7 @@ Public Class CarrierTerminalTests
     ''' <summary>A report announced that never comes: the run shows it, hangs up and records the batch it sent.</summary>
     <Fact>
     Public Sub Terminal_AnnouncedReportThatNeverComesEndsTheRunAndKeepsTheSentBatch()
-        Using bbs As Process = StartBBS("printf 'login:'; rd" & vbLf &
-                                        "printf 'Password:'; rd" & vbLf &
-                                        "printf 'AECN: START'; rd" & vbLf &
-                                        "printf 'OK'; rz -q -y" & vbLf &
-                                        "printf 'RECEIVED CLAIMS'; rd" & vbLf &
-                                        "printf 'SENDING REPORT'" & vbLf)
+        Using bbs As Process = StartBBS(sBCLogOnAndUpload & "printf 'SENDING REPORT'" & vbLf)
             ReadyClaimFile()
             frmTerminal.Show()
             frmTerminal.cmdSendReceive.PerformClick()
